@@ -1,0 +1,9 @@
+Imports System.Windows.Controls
+
+Public Class BookingControl
+
+    Private Sub dgBooking_SelectionChanged(sender As Object, e As SelectionChangedEventArgs) Handles dgBooking.SelectionChanged
+        ' Keeps the selected booking visible, including selections set from code.
+        dgBooking.ScrollIntoView(dgBooking.SelectedItem)
+    End Sub
+End Class

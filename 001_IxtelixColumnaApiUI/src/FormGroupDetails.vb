@@ -1,0 +1,17 @@
+Public Class FormGroupDetails
+
+
+    ''' <summary>
+    ''' Only the window icon is set here; the hosted control shows the details.
+    ''' </summary>
+    Sub New()
+
+        ' This call is required by the designer.
+        InitializeComponent()
+
+        ' Add any initialization after the InitializeComponent() call.
+        Me.Icon = Utility.GetWindowIcon
+
+    End Sub
+
+End Class

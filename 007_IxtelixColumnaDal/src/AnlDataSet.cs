@@ -503,10 +503,9 @@ namespace Ixtelix.Columna.Dal
             try
             {
                 DataTable table = null;
-                // Always casts to the SQL Server types, so an ODBC or OLE DB connection throws
-                // here. The table is passed as null and the adapter builds it with key information
+                // The table is passed as null and the adapter builds it with key information
                 // from the result.
-                return this.LoadFromTable(table, sql, (System.Data.SqlClient.SqlConnection)this.Connection, (System.Data.SqlClient.SqlTransaction)this.Transaction, MissingSchemaAction.AddWithKey);
+                return this.LoadFromTable(table, sql, this.Connection, this.Transaction, MissingSchemaAction.AddWithKey);
             }
             catch (Exception ex)
             {

@@ -32,7 +32,7 @@ Public Class Accounts
     ''' <param name="id"></param>
     ''' <param name="accountingType"></param>
     ''' <returns>Eine Instanz der <see cref="Account"/> wenn vorhanden oder andernfalls  Nothing.</returns>
-    Public ReadOnly Property ItemById(id As String, accountingType As AccountingType) As Account Implements IAccounts.Item
+    Public ReadOnly Property ItemById(id As String, accountingType As AccountingType) As Account Implements IAccounts.ItemById
         Get
             ' Both Item overloads implement IAccounts.Item. This one selects by id and accounting
             ' type, the other selects by position.

@@ -25,7 +25,7 @@ Public Class Assets
     ''' Shadows hides the base member of the same name. This returns Nothing when no item has
     ''' this Id.
     ''' </summary>
-    Public Shadows ReadOnly Property ItemById(ByVal id As Integer) As Asset
+    Public Shadows ReadOnly Property ItemById(ByVal id As Integer) As Asset Implements IAssets.ItemById
         Get
             Return Where(Function(itm) Object.Equals(itm.Id, id)).FirstOrDefault()
         End Get

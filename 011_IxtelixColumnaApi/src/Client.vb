@@ -375,7 +375,7 @@ Public Class Client
 	End Property
 
 	''' <summary>
-	''' The result depends on the manager's TreeSort. Normal returns SortNr, which is always 0
+	''' The result depends on the manager's TreeSort. Manually returns SortNr, which is always 0
 	''' for a client. Any other setting gives Nothing.
 	''' </summary>
 	Public ReadOnly Property SortValue As Object Implements ITreeNode.SortValue
@@ -383,7 +383,7 @@ Public Class Client
 			Select Case Manager.TreeSort
 				Case TreeSortValue.Alphabetical
 					Return DisplayName
-				Case TreeSortValue.Normal
+				Case TreeSortValue.Manually
 					Return SortNr
 				Case Else
 					Return Nothing

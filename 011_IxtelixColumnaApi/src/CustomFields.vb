@@ -61,7 +61,7 @@ Public Class CustomFields
 
 #Region "Properties"
 
-	Public ReadOnly Property ItemById(byval id as integer) as CustomField
+	Public ReadOnly Property ItemById(byval id as integer) as CustomField Implements ICustomFields.ItemById
 		Get
 			Return FindById(id)
 		End Get

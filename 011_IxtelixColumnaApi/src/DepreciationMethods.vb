@@ -24,7 +24,7 @@ Public Class DepreciationMethods
 	''' This is not a default property, unlike DepreciationMethodNames. The indexer reached
 	''' through IDepreciationMethods.Item is positional.
 	''' </summary>
-	Public ReadOnly Property ItemById(ByVal id As Integer) As DepreciationMethod
+	Public ReadOnly Property ItemById(ByVal id As Integer) As DepreciationMethod Implements IDepreciationMethods.ItemById
 		Get
 			Return FindById(id)
 		End Get

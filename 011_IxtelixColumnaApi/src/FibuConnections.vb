@@ -24,7 +24,7 @@ Public Class FibuConnections
     ''' This and the private index property both implement IFibuConnections.Item. A string
     ''' argument finds by key and an integer argument finds by position.
     ''' </summary>
-    Public ReadOnly Property ItemByKey(key As String) As FibuConnection Implements IFibuConnections.Item
+    Public ReadOnly Property ItemByKey(key As String) As FibuConnection Implements IFibuConnections.ItemByKey
         Get
             Return Me.FindByKey(key)
         End Get

@@ -24,7 +24,7 @@ Public Class Groups
 
 #Region "Collection Access Methods"
     ''' <summary>        ''' The ByID Methods returns the specified item by its ID number    '''</summary>
-    Public ReadOnly Property ItemById(id As Integer) As Group
+    Public ReadOnly Property ItemById(id As Integer) As Group Implements IGroups.ItemById
         Get
             ' Boxed Integers are compared by value. Returns the first match, or Nothing if
             ' there is none.

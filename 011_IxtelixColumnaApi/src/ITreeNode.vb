@@ -1,8 +1,24 @@
+Imports System.Collections.ObjectModel
 Imports System.ComponentModel
 
 Public Interface ITreeNode
 
 #Region " Properties "
+
+    ReadOnly Property Key() As String
+    ReadOnly Property Id() As Integer
+    ReadOnly Property TvType() As Integer
+    ReadOnly Property NodeType() As NodeType
+    ReadOnly Property ParentNode() As ITreeNode
+    Property DisplayName() As String
+    Property PicIndex() As Integer
+    Property IsExpanded() As Boolean
+    Property SortNr() As Integer
+    Property ChildernCount() As Integer
+    ReadOnly Property Nodes() As ObservableCollection(Of ITreeNode)
+    ReadOnly Property SortValue() As Object
+    Property InventoryNumber() As String
+    ReadOnly Property AttachmentsCount() As Integer
 
     ''' <summary>
     ''' Each tree keeps its own sort number: group, location and org unit.

@@ -50,7 +50,7 @@ Public Class OpenInvoices
     ''' </summary>
     ''' <param name="key">Schlüssel der gesuchten Zeile</param>
     ''' <returns>Die gesuchte Zeile</returns>
-    Public ReadOnly Property ItemByKey(ByVal key As String) As OpenInvoice Implements IOpenInvoices.Item
+    Public ReadOnly Property ItemByKey(ByVal key As String) As OpenInvoice Implements IOpenInvoices.ItemByKey
         Get
             Return Me.FindByKey(key)
         End Get
@@ -60,7 +60,7 @@ Public Class OpenInvoices
     Public Function HasDepreciation(assetKey As String) As Boolean
         ' Null, empty and whitespace keys are all rejected with the same exception.
         If (assetKey Is Nothing OrElse String.IsNullOrWhiteSpace(assetKey)) Then Throw New ArgumentNullException("assetKey")
-        Dim sqlStatement As String = CType(Me.DataSet, AnlDataSet).GetSqlStatement(Me.TableName, NameOf(HasDepreciation), assetKey)
+        Dim sqlStatement As String = CType(Me.DataSet, AnlDataSet).GetSqlStatement(Me.TableName, NameOf(HasDepreciation), {assetKey})
         If (String.IsNullOrWhiteSpace(sqlStatement)) Then Throw New InvalidOperationException("SQL Anweisung nicht gefunden.")
         ' The statement is looked up by table name and method name, with the key as argument. A
         ' missing statement throws instead of querying.

@@ -426,6 +426,7 @@ Friend Module TreeNodeExtension
         NewCountForSortNbr(client)
     End Sub
 
+    <Runtime.CompilerServices.Extension>
     Friend Function GetMaxOrder(treeType As TreeType) As Integer
         Select Case treeType
             Case TreeType.Group
@@ -464,6 +465,7 @@ Friend Module TreeNodeExtension
         Return CInt(res)
     End Function
 
+    <Runtime.CompilerServices.Extension>
     Friend Sub UpdateHasChildren(grps As Groups)
         If grps Is Nothing OrElse grps.Count = 0 Then Return
         ' Change events are switched off for the flag updates and the save. Afterwards the
@@ -474,6 +476,7 @@ Friend Module TreeNodeExtension
         grps.Save(False)
         grps.RaiseChangeEvents = rc
     End Sub
+    <Runtime.CompilerServices.Extension>
     Friend Sub UpdateHasChildren(grp As Group)
         If grp Is Nothing Then Return
         Dim rc As Boolean = grp.RaiseChangeEvents
@@ -493,6 +496,7 @@ Friend Module TreeNodeExtension
         Next
     End Sub
 
+    <Runtime.CompilerServices.Extension>
     Friend Sub UpdateHasChildren(locations As Locations)
         If locations Is Nothing OrElse locations.Count = 0 Then Return
         Dim rc As Boolean = locations.RaiseChangeEvents
@@ -501,6 +505,7 @@ Friend Module TreeNodeExtension
         locations.Save(False)
         locations.RaiseChangeEvents = rc
     End Sub
+    <Runtime.CompilerServices.Extension>
     Friend Sub UpdateHasChildren(location As Location)
         If location Is Nothing Then Return
         Dim rc As Boolean = location.RaiseChangeEvents
@@ -518,6 +523,7 @@ Friend Module TreeNodeExtension
         Next
     End Sub
 
+    <Runtime.CompilerServices.Extension>
     Friend Sub UpdateHasChildren(orgUnits As OrganizationalUnits)
         If orgUnits Is Nothing OrElse orgUnits.Count = 0 Then Return
         Dim rc As Boolean = orgUnits.RaiseChangeEvents
@@ -526,6 +532,7 @@ Friend Module TreeNodeExtension
         orgUnits.Save(False)
         orgUnits.RaiseChangeEvents = rc
     End Sub
+    <Runtime.CompilerServices.Extension>
     Friend Sub UpdateHasChildren(orgUnit As OrganizationalUnit)
         If orgUnit Is Nothing Then Return
         Dim rc As Boolean = orgUnit.RaiseChangeEvents

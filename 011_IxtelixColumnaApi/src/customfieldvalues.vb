@@ -79,7 +79,7 @@ Public Class CustomFieldValues
    ''' <param name="manager">Reference to the Application object.</param>
    ''' <param name="filterExpression">A filter to be used to create the DataView.</param>
    Friend Sub New(manager As Application, filterExpression As String)
-      MyBase.New(manager, filterExpression:=filterExpression)
+      MyBase.New(manager, filterExpression:=filterExpression, sort:="")
    End Sub
 
    ''' <summary>

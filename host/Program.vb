@@ -6,12 +6,23 @@
 ''' </summary>
 Module Program
 
+    Private opts As List(Of String)
+
     Function Main(args As String()) As Integer
-        Dim opts = args.TakeWhile(Function(a) a.StartsWith("--")).ToList()
+        opts = args.TakeWhile(Function(a) a.StartsWith("--")).ToList()
         Dim cmd = args.Skip(opts.Count).ToArray()
         If cmd.Length = 0 Then
             Console.WriteLine("usage: ColumnaHost [--profile=NAME] [--client=N] [--year=N] [--user=NAME] <command> [args]")
             Console.WriteLine("commands: licence | language <D|F|I|E> | periods <start> <end> | period <1-4> <date> | zip <zip> <root> <files...> | unzip <zip> <dir> | signin | signoff")
+            Console.WriteLine("          client new <name> | year new <from> <to> | list <collection> | setting get|set <name> [value] | copy-asset <key> | files export|import <dir> | deleteref <column> <value>")
+            Console.WriteLine("          label settings | label print <assetKey>")
+            Console.WriteLine("          fibu init|base|conn|manager|import | fibu export <date> <account> <contra> <text> <amount> [costcentre]")
+            Console.WriteLine("          locations | orgunits | group new <groupKey> <level> | group edit <key> | account new | account edit|copy <key> [pool]")
+            Console.WriteLine("          method new | method edit <id> [viewonly] | manual <methodId> <assetId> <planId> <col> | customfields <groupKey>")
+            Console.WriteLine("          tree <group|location|orgunit> [parentKey] | sort <manual|alphabetical|status|inventory> | move <key> <newParentKey> [tree type] | find <field> <text> [tree type] | filter <group|location|orgunit> <key> [subKey]")
+            Console.WriteLine("          topal profile|ranges <cesFile> | topal import <cesFile> [pool-only] | topal connect <server> <captureAccount...> | topal invoices")
+            Console.WriteLine("          topal export <cesFile> <docNr|0> <date> <account> <contraAccount> <text> <amount> [costCentre] [compound]")
+            Console.WriteLine("          (Topal server side: --topal=PROFILE (Topal) --topal-user=NAME --topal-password=PW --topal-client=N --topal-year=N --topal-range=NAME)")
             Return 2
         End If
 
@@ -66,9 +77,253 @@ Module Program
                 Console.WriteLine(If(app.LicCheckManager Is Nothing, "Sign-in not recorded: no licence check manager (demo state)", "Sign-in recorded: " & app.CurrentUser))
             Case "signoff"
                 Console.WriteLine("Signing off: " & app.CurrentUser)
+            Case "client"
+                Dim c = app.AddNewClient()
+                c.ClientName = cmd(2)
+                Console.WriteLine($"SaveClients: {app.SaveClients()}, client {c.ClientId}: {c.ClientName}")
+            Case "year"
+                Dim y = app.AddNewBusinessYear()
+                y.YearBeginning = Date.Parse(cmd(2))
+                y.YearEnding = Date.Parse(cmd(3))
+                Console.WriteLine($"SaveBusinessYears: {app.SaveBusinessYears()}, year {y.YearId}: {y}")
+                app.BusinessYearNr = y.YearId
+                Console.WriteLine($"CreateNewBussinesYearTable: {app.CreateNewBussinesYearTable()}, booking groups: {app.BookingGroups.Count}")
+            Case "list"
+                Dim n = 0
+                For Each itm In CallByName(app, cmd(1), CallType.Get)
+                    n += 1
+                    Dim props = itm.GetType().GetProperties()
+                    Console.WriteLine(String.Join(", ", From f In {"Id", "Key", "SKey", "Number", "Name", "Description", "Value", "Beginning", "Ending"}
+                                                        Let p = props.FirstOrDefault(Function(pi) pi.Name = f)
+                                                        Where p IsNot Nothing Select $"{f}={p.GetValue(itm)}"))
+                Next
+                Console.WriteLine($"{n} item(s) in {cmd(1)}")
+            Case "setting"
+                If cmd(1) = "set" Then
+                    app.AnlProperties.SetPropertyValue(cmd(2), cmd(3), app.ClientNumber, app.BusinessYearNr)
+                    Console.WriteLine("Save: " & app.AnlProperties.Save(False))
+                End If
+                Console.WriteLine($"{cmd(2)} = {app.AnlProperties.GetPropertyValue(cmd(2), "", app.ClientNumber, app.BusinessYearNr)}")
+            Case "copy-asset"
+                Dim copy = app.Assets.FindByKey(cmd(1)).Copy()
+                Console.WriteLine($"Copied to {copy.Key}: {copy.Name}")
+            Case "files"
+                If cmd(1) = "export" Then
+                    Console.WriteLine("Exported: " & app.ExportAllFileStoreData(cmd(2)))
+                Else
+                    Console.WriteLine("ImportAllFileStoreData: " & app.ImportAllFileStoreData(cmd(2)))
+                End If
+            Case "deleteref"
+                Console.WriteLine("DeleteRefData: " & app.DeleteRefData(cmd(1), cmd(2)))
+            Case "label"
+                If cmd(1) = "print" Then
+                    Dim printer = CreateObject("Columna.PrintLabel")
+                    printer.Application = app
+                    Console.WriteLine($"IsActivated: {printer.IsActivated}, Print: {printer.Print(cmd(2))}")
+                Else
+                    ' The main program shows the settings control in its own window and saves on close.
+                    Dim ctl = CreateObject("Columna.LabelPrinterSettings")
+                    Using frm As New Windows.Forms.Form With {.Text = "Etiketten", .ClientSize = ctl.Size}
+                        frm.Controls.Add(ctl)
+                        AddHandler frm.Shown, Sub() ctl.Application = app
+                        AddHandler frm.FormClosing, Sub() Console.WriteLine($"SaveSettings: {ctl.SaveSettings()}, Save: {app.AnlProperties.Save(False)}")
+                        frm.ShowDialog()
+                    End Using
+                End If
+            Case "tree"
+                Dim client = OpenTree(app, cmd(1))
+                PrintTree(If(cmd.Length > 2, FindNode(client, cmd(2)), client), "")
+            Case "sort"
+                ' The values the tree sort setting (client_year_GruppenTVSort) is stored with.
+                Dim value = {"", "Sorted", "Sorted nach Anlagenstatus", "Sorted-Inventar"}(Array.IndexOf({"manual", "alphabetical", "status", "inventory"}, cmd(1)))
+                app.AnlProperties.SetPropertyValue("GruppenTVSort", value, app.ClientNumber, app.BusinessYearNr)
+                app.UpdateTreeSort()
+                Console.WriteLine("TreeSort: " & app.TreeSort.ToString())
+                PrintTree(OpenTree(app, "group"), "")
+            Case "move"
+                ' What the tree view's drop handler does with a node dropped onto another one.
+                Dim client = OpenTree(app, If(cmd.Length > 3, cmd(3), "group"))
+                Dim src As TreeNode = FindNode(client, cmd(1)), dst As TreeNode = FindNode(client, cmd(2))
+                Console.WriteLine($"CanDragAndDrop: {src.CanDragAndDrop(dst)}, SameParent: {src.SameParent(dst)}")
+                If Not src.CanDragAndDrop(dst) Then Return
+                If src.SameParent(dst) Then
+                    src.InsertAtSpecificPosition(dst, client)
+                ElseIf src.NodeType = dst.NodeType Then
+                    src.UpdateParentKey(dst.ParentNode.Key, client.TreeType)
+                    If src.TvType = 0 Then src.UpdateGrouping(dst, client.TreeType)
+                    src.InsertAtSpecificPosition(dst, client)
+                Else
+                    Dim top = dst.ParentNode Is client
+                    src.UpdateParentKey(dst.Key, client.TreeType)
+                    src.UpdateGrouping(If(top, dst.Key, dst.ParentNode.Key), If(top, "", dst.Key), client.TreeType)
+                End If
+                client.NewCountForSortNbr()
+                client.LoadNodes(True)
+                PrintTree(client, "")
+            Case "find"
+                OpenTree(app, If(cmd.Length > 3, cmd(3), "group"))
+                Dim f As SearchAndFilterHelper = app.FilterHelper
+                f.SearchField = [Enum].Parse(GetType(SearchField), cmd(1), True)
+                f.SearchRequest = cmd(2)
+                For Each stp In {"next", "next", "previous"}
+                    Dim hit = If(stp = "next", f.FindNextAsset(), f.FindPreviousAsset())
+                    Console.WriteLine($"{stp}: {hit?.DisplayName} [{hit?.Key}] {f.SearchResultState}")
+                Next
+            Case "filter"
+                ' As chosen in the filter combo boxes: main item, optionally a sub item.
+                Dim client = OpenTree(app, cmd(1))
+                Dim f As SearchAndFilterHelper = app.FilterHelper, n = client.TreeType.ToString()
+                f.TreeTypeFilter = client.TreeType
+                CallByName(f, $"Sel{n}Filter", CallType.Let, CType(CallByName(f, n & "FilterItems", CallType.Get), IEnumerable(Of FilterItem)).First(Function(i) i.Key = cmd(2)))
+                If cmd.Length > 3 Then CallByName(f, $"SelSub{n}Filter", CallType.Let, CType(CallByName(f, $"Sub{n}FilterItems", CallType.Get), IEnumerable).Cast(Of Object).Select(Function(c) c.Value).OfType(Of FilterItem).First(Function(i) i.Key = cmd(3)))
+                f.RunFilter()
+                Console.WriteLine("Filter: " & CallByName(f, n & "FilterState", CallType.Get))
+                PrintTree(client, "")
+            Case "locations"
+                CreateObject("Columna.LocationsOrgUnitsDataManager").OpenFormLocations(app)
+            Case "orgunits"
+                CreateObject("Columna.LocationsOrgUnitsDataManager").OpenFormOrgUnits(app)
+            Case "group"
+                Dim mgr = CreateObject("Columna.LocationsOrgUnitsDataManager")
+                If cmd(1) = "new" Then
+                    Console.WriteLine("NewGroup: " & mgr.NewGroup(app, cmd(2), CInt(cmd(3))))
+                Else
+                    mgr.EditGroup(app, cmd(2))
+                End If
+            Case "account"
+                Dim mgr = CreateObject("Columna.AccountDataManager")
+                Select Case cmd(1)
+                    Case "new" : mgr.CreateNewAccount(app)
+                    Case "edit" : mgr.EditAccountData(app, cmd(2), cmd.Contains("pool"))
+                    Case "copy" : mgr.CopyAccount(app, cmd(2), cmd.Contains("pool"))
+                End Select
+            Case "method"
+                Dim mgr = CreateObject("Columna.ManualDepreciationManager")
+                If cmd(1) = "new" Then
+                    mgr.NewDepreciationMethod(app)
+                Else
+                    mgr.EditDepreciationMethod(CInt(cmd(2)), cmd.Contains("viewonly"), app)
+                End If
+            Case "manual"
+                Dim mgr = CreateObject("Columna.ManualDepreciationManager")
+                Console.WriteLine("EditManualMethodValues: " & mgr.EditManualMethodValues(CInt(cmd(1)), CInt(cmd(2)), CInt(cmd(3)), CInt(cmd(4)), app))
+            Case "customfields"
+                ' Nothing in the parts opens the custom input fields of a group: the main program does.
+                Using frm As New Ixtelix.Columna.Api.UI.FormСustomFields
+                    frm.ControlCustomFields1.App = app
+                    frm.ControlCustomFields1.ParentKey = cmd(1)
+                    frm.ControlCustomFields1.DataSource = app.CustomFields
+                    frm.ShowDialog()
+                End Using
+            Case "fibu"
+                ' The main program talks to the fibu interface through its COM interface.
+                Dim fibu As Ixtelix.Columna.Interface.IColumnaInterface = CreateObject("Columna.ColumnaFibuInterface")
+                fibu.App = app
+                Console.WriteLine("Initialize: " & fibu.Initialize())
+                Select Case cmd(1)
+                    Case "base"
+                        fibu.SetupBaseConnection()
+                        Console.WriteLine("mirus_url: " & app.AnlProperties.GetValue("mirus_url", 0, 0))
+                    Case "conn"
+                        fibu.SetupConnection()
+                        For Each c In app.SelectedBusinessYear.FibuConnections
+                            Console.WriteLine($"Fibu connection: {c.ConnectionInfo}, {c.DateFrom:d} - {c.DateTo:d}, Nr.-Kreis {c.NumberRange}")
+                        Next
+                    Case "manager" : fibu.OpenConnectionManager()
+                    Case "import"
+                        fibu.ImportAccounts()
+                        Console.WriteLine(app.PoolAccounts.Count & " pool account(s)")
+                    Case "export" : Console.WriteLine("ExportBuchung: " & fibu.ExportBuchung(Date.Parse(cmd(2)), cmd(3), cmd(4), cmd(5), CSng(cmd(6)), If(cmd.Length > 7, cmd(7), "")))
+                End Select
+            Case "topal"
+                Topal(app, cmd)
             Case Else
                 Throw New ArgumentException("unknown command " & cmd(0))
         End Select
+    End Sub
+
+    ''' <summary>
+    ''' The main program drives the Topal import and export over COM and loads open invoices through
+    ''' TopalManager; "connect" stores what its Fibu connection and CrediCapture settings store.
+    ''' </summary>
+    Private Sub Topal(app As Object, cmd As String())
+        Select Case cmd(1)
+            Case "connect"
+                Dim conn = app.SelectedBusinessYear.FibuConnections.AddNew()
+                conn.ConnectionInfo = cmd(2)
+                conn.Username = Opt(opts, "topal-user", "")
+                conn.Password = Opt(opts, "topal-password", "")
+                conn.ExternalClientNumber = CInt(Opt(opts, "topal-client", "1"))
+                conn.ExternalBusinessYearNr = CInt(Opt(opts, "topal-year", "1"))
+                Console.WriteLine("Fibu connection saved: " & app.SelectedBusinessYear.FibuConnections.Save(False))
+                For Each nr In cmd.Skip(3)
+                    app.CrediCaptureAccounts.AddNew().Id = nr
+                Next
+                Console.WriteLine("CrediCapture accounts saved: " & app.CrediCaptureAccounts.Save(False))
+            Case "invoices"
+                Dim mgr As Ixtelix.Columna.CrediCapture.IManager = New Ixtelix.Columna.CrediCapture.Topal.TopalManager(app)
+                mgr.LoadOpenInvoices(0)
+                For Each inv In app.OpenInvoices
+                    Console.WriteLine($"{inv.Id}: {inv.CreditorName}, {inv.Text}, {inv.InvoiceAmount:0.00} (account {inv.AccountNr}, document {inv.DocId}, taken over {inv.OverTaken})")
+                Next
+                Console.WriteLine(app.OpenInvoices.Count & " open invoice(s)")
+            Case Else
+                Dim export = cmd(1) = "export"
+                Dim topal = CreateObject(If(export, "Columna.TopalExport", "Columna.TopalImport"))
+                ' The import reads from the Topal side (From) into the selected client and year (To); the export writes to it.
+                Dim columna = {CInt(app.ClientNumber), CInt(app.BusinessYearNr)}, server = {CInt(Opt(opts, "topal-client", "1")), CInt(Opt(opts, "topal-year", "1"))}
+                Dim src = If(export, columna, server), dst = If(export, server, columna)
+                topal.FromClient = src(0) : topal.FromBusinessYear = src(1) : topal.ToClient = dst(0) : topal.ToBusinessYear = dst(1)
+                topal.ProfileName = app.ProfileName
+                topal.TopalProfileName = Opt(opts, "topal", "Topal")
+                topal.UserName = Opt(opts, "topal-user", "")
+                topal.Password = Opt(opts, "topal-password", "")
+                Select Case cmd(1)
+                    Case "profile" : Console.WriteLine($"CheckTopalProfile: {topal.CheckTopalProfile(cmd(2))}, profile {topal.TopalProfileName}, server {topal.IP}")
+                    Case "ranges" : Console.WriteLine("Number ranges: " & String.Join(", ", CType(topal.FillNumberRange(cmd(2)), String())))
+                    Case "import"
+                        Console.WriteLine("ImportAccountsAndCostcenter: " & topal.ImportAccountsAndCostcenter(cmd(2), Not cmd.Contains("pool-only"), 0))
+                        Console.WriteLine($"{app.Accounts.Count} account(s), {app.PoolAccounts.Count} pool account(s)")
+                    Case "export"
+                        topal.NumberRangeName = Opt(opts, "topal-range", "")
+                        If topal.CheckTopalProfile(cmd(2)) AndAlso topal.Login(topal.IP, topal.UserName, topal.Password) Then
+                            Console.WriteLine("ExportBooking: " & topal.ExportBooking(CInt(cmd(3)), Date.Parse(cmd(4)), cmd(5), cmd(6), cmd(7), CDec(cmd(8)),
+                                                                             If(cmd.Length > 9, cmd(9), ""), cmd.Length > 10 AndAlso cmd(10) = "compound"))
+                        End If
+                        If topal.LastError <> "" Then Console.WriteLine("LastError: " & topal.LastError)
+                End Select
+                topal.Dispose()
+        End Select
+    End Sub
+
+    ''' <summary>Opens the tree as the tree view does: shared filter helper, tree type, sort-number check.</summary>
+    Private Function OpenTree(app As Application, treeType As String) As Client
+        If app.FilterHelper Is Nothing Then app.FilterHelper = New SearchAndFilterHelper(app)
+        app.SelectedClient.TreeType = [Enum].Parse(GetType(TreeType), treeType, True)
+        app.SelectedClient.CheckSortNr()
+        Return app.SelectedClient
+    End Function
+
+    Private Function FindNode(root As ITreeNode, key As String) As ITreeNode
+        Dim stack As New Stack(Of ITreeNode)(root.Nodes)
+        While stack.Count > 0
+            Dim n = stack.Pop()
+            n.LoadNodes(False)
+            If n.Key = key Then Return n
+            For Each c In n.Nodes
+                stack.Push(c)
+            Next
+        End While
+        Throw New ArgumentException("no tree node " & key)
+    End Function
+
+    ''' <summary>Siblings in the order the tree view shows them (TreeItemsSourceConverter): type, sort value, name.</summary>
+    Private Sub PrintTree(node As ITreeNode, indent As String)
+        For Each n In node.Nodes.OrderByDescending(Function(x) x.TvType).ThenBy(Function(x) x.SortValue).ThenBy(Function(x) x.DisplayName).ToList()
+            n.LoadNodes(False)
+            Console.WriteLine($"{indent}{n.DisplayName} [{n.Key}] {n.NodeType}, sort {n.SortNr}, children {n.ChildernCount}")
+            PrintTree(n, indent & "  ")
+        Next
     End Sub
 
 End Module

@@ -33,7 +33,7 @@ Public Class AccountDataManager
                     Dim account As Columna.Api.Account = CType(anlApp.Accounts.ItemByKey(accountKey).Copy(), Columna.Api.Account)
                     anlApp.Accounts.Add(account)
 
-                    Dim poolAccount As Columna.Api.PoolAccount = CType(account.Copy(), PoolAccount)
+                    Dim poolAccount As Columna.Api.PoolAccount = CType(account, PoolAccount)
                     poolAccount.Status = 1
                     anlApp.PoolAccounts.Add(poolAccount)
 

@@ -286,6 +286,9 @@ AttributeProvider(GetType(IListSource)), RefreshProperties(RefreshProperties.Rep
             ' AddNew puts a pending item into the list. On any result other than OK, Cancel
             ' discards that item, so an abandoned dialog leaves nothing behind.
             loc.ControlLocation1.CurrentLocation = locationsParam.AddNew
+            ' The lists are filtered views, so the new row is placed under its parent by key: the
+            ' client for a main location, the current location for a sub-location.
+            loc.ControlLocation1.CurrentLocation.ParentPlaceKey = If(locationsParam Is Locations, App.SelectedClient.Key, CurrentLocation.Key)
 
             If loc.ShowDialog = DialogResult.OK Then
                 SaveNew(locationsParam, loc.ControlLocation1.CurrentLocation)

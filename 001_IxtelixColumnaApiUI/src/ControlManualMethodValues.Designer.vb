@@ -112,7 +112,7 @@ Partial Class ControlManualMethodValues
         '
         'AssetBindingSource
         '
-        Me.AssetBindingSource.DataSource = GetType(Global.Columna.Dal.Asset)
+        Me.AssetBindingSource.DataSource = GetType(Global.Ixtelix.Columna.Api.Asset)
         '
         'lblDepreciationMethod
         '
@@ -140,7 +140,7 @@ Partial Class ControlManualMethodValues
         '
         'DepreciationMethodBindingSource
         '
-        Me.DepreciationMethodBindingSource.DataSource = GetType(Global.Columna.Dal.DepreciationMethod)
+        Me.DepreciationMethodBindingSource.DataSource = GetType(Global.Ixtelix.Columna.Api.DepreciationMethod)
         '
         'dgvManualMethodValues
         '
@@ -225,7 +225,7 @@ Partial Class ControlManualMethodValues
         '
         'ManualMethodValuesBindingSource
         '
-        Me.ManualMethodValuesBindingSource.DataSource = GetType(Global.Columna.Dal.ManualMethodValues)
+        Me.ManualMethodValuesBindingSource.DataSource = GetType(Global.Ixtelix.Columna.Api.ManualMethodValues)
         '
         'lblTotals
         '

@@ -359,7 +359,7 @@ Public Class ControlManualMethodValues
                     Next
 
                     ' A total of exactly 100 is accepted.
-                    If Me.DepreciationMethod.PercentOrAmount = PercentAmount.Percent Then
+                    If Me.DepreciationMethod.ProzentBetrag = PercentAmount.Percent Then
                         If total > 100 Then
                             MessageBox.Show(GetLabelsMessages.GetLabel(230, 11, "Prozent darf 100% nicht überschreiten") _
                             , lblError, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -495,7 +495,7 @@ Public Class ControlManualMethodValues
                 End If
             Next
 
-            If Me.DepreciationMethod.PercentOrAmount = PercentAmount.Percent Then
+            If Me.DepreciationMethod.ProzentBetrag = PercentAmount.Percent Then
                 Me.txtTotalAnbu.Text = (totAmount / 100).ToString("P")
             Else
                 Me.txtTotalAnbu.Text = totAmount.ToString("N")
@@ -563,7 +563,7 @@ Public Class ControlManualMethodValues
                 Me.dgvManualMethodValues.DataSource = ManualMethodValueList
                 ' The Year column is read-only and greyed to show it.
                 Me.dgvManualMethodValues.Columns("dgvTxtYear").DefaultCellStyle.BackColor = Color.LightGray
-                If Me.DepreciationMethod().PercentOrAmount = PercentAmount.Percent Then
+                If Me.DepreciationMethod().ProzentBetrag = PercentAmount.Percent Then
                     dgvTxtAmount.HeaderText = GetLabelsMessages.GetLabel(230, 6, "Prozent")
                 Else
                     dgvTxtAmount.HeaderText = GetLabelsMessages.GetLabel(230, 5, "Betrag")

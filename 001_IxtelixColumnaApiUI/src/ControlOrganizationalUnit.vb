@@ -43,7 +43,7 @@ Public Class ControlOrganizationalUnit
     ''' </summary>
     Public Sub LoadComboboxData()
         Dim accounts As PoolAccounts
-        accounts = App.PoolAccounts.FilterByAccountTypes(AccountTypes.AgendaEntry)
+        accounts = App.PoolAccounts.FilterByAccountTypes(AccountTypes.CostCenter Or AccountTypes.ProfitCenter)
         ComboBox1.DataSource = accounts
         ComboBox1.DisplayMember = "CboDisplayMember"
         ComboBox1.ValueMember = "Id"

@@ -13,7 +13,7 @@ Public Class ControlOrganizationalUnits
     Implements System.ComponentModel.ISupportInitialize 'hinzugefügt
 
     Public newMode As Boolean
-    Private _app As Current.Application
+    Private _app As Application
 
     Public Sub New()
         InitializeComponent()
@@ -25,11 +25,11 @@ Public Class ControlOrganizationalUnits
         GetLabelsMessages.FileNameSuffix = ""
     End Sub
 
-    Property App() As Current.Application
+    Property App() As Application
         Get
             App = _app
         End Get
-        Set(ByVal value As Current.Application)
+        Set(ByVal value As Application)
             _app = value
         End Set
     End Property
@@ -172,13 +172,13 @@ Public Class ControlOrganizationalUnits
     ''' both grids until EndInit.
     ''' </summary>
     Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
-        OrganizationalUnitsBindingSource.BeginInit()
-        SubOrganizationalUnitsBindingSource.BeginInit()
+        CType(OrganizationalUnitsBindingSource, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(SubOrganizationalUnitsBindingSource, System.ComponentModel.ISupportInitialize).BeginInit()
     End Sub
 
     Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
-        OrganizationalUnitsBindingSource.EndInit()
-        SubOrganizationalUnitsBindingSource.EndInit()
+        CType(OrganizationalUnitsBindingSource, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(SubOrganizationalUnitsBindingSource, System.ComponentModel.ISupportInitialize).EndInit()
     End Sub
 
     ''' <summary>
@@ -211,6 +211,8 @@ Public Class ControlOrganizationalUnits
             ' The dialog edits the item created by AddNew. That is why a cancelled dialog calls
             ' Cancel on the same collection instead of removing an item.
             u.ControlOrganizationalUnit1.CurrentOrganizationalUnit = organizationalUnitsParam.AddNew
+            ' Placed under its parent by key, as in the locations dialog.
+            u.ControlOrganizationalUnit1.CurrentOrganizationalUnit.ParentOrgUnitKey = If(organizationalUnitsParam Is OrganizationalUnits, App.SelectedClient.Key, CurrentOrganizationalUnit.Key)
 
             If u.ShowDialog = DialogResult.OK Then
                 SaveNew(organizationalUnitsParam, u.ControlOrganizationalUnit1.CurrentOrganizationalUnit)

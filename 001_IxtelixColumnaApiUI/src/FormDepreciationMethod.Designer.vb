@@ -53,5 +53,5 @@ Partial Class FormDepreciationMethod
     End Sub
 
     Private WithEvents ControlDepreciationMethod1 As ControlDepreciationMethod
-    Private WithEvents FormStateSaver1 As Utilities.PositionSaver.FormStateSaver
+    Private WithEvents FormStateSaver1 As Ixtelix.Utilities.PositionSaver.FormStateSaver
 End Class

@@ -14,11 +14,11 @@ Public Class FormDepreciationMethod
 
         Me.Text = TextTranslation.GetLabelsMessages.GetLabel(105, 15, Me.Text)
     End Sub
-    Public Property DepreciationMethod() As Columna.Dal.DepreciationMethod
+    Public Property DepreciationMethod() As Columna.Api.DepreciationMethod
         Get
             Return ControlDepreciationMethod1.DepreciationMethod
         End Get
-        Set(ByVal Value As Columna.Dal.DepreciationMethod)
+        Set(ByVal Value As Columna.Api.DepreciationMethod)
             ControlDepreciationMethod1.DepreciationMethod = Value
         End Set
     End Property

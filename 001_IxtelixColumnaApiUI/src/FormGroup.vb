@@ -1,7 +1,7 @@
 Public Class FormGroup
 
-    Private _group As Columna.Dal.Group
-    Private _groups As Columna.Dal.Groups
+    Private _group As Columna.Api.Group
+    Private _groups As Columna.Api.Groups
 
 
     ''' <summary>
@@ -22,16 +22,16 @@ Public Class FormGroup
 
 
     End Sub
-    Public ReadOnly Property [Group]() As Ixtelix.Columna.Dal.Group
+    Public ReadOnly Property [Group]() As Ixtelix.Columna.Api.Group
         Get
             Return ControlGroup1.CurrentGroup
         End Get
     End Property
-    Public Property Groups() As Ixtelix.Columna.Dal.Groups
+    Public Property Groups() As Ixtelix.Columna.Api.Groups
         Get
             Return _groups
         End Get
-        Set(ByVal Value As Ixtelix.Columna.Dal.Groups)
+        Set(ByVal Value As Ixtelix.Columna.Api.Groups)
             _groups = Value
 
             If newMode Then

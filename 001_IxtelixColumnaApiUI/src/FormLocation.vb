@@ -16,13 +16,13 @@ Public Class FormLocation
         ' A blank or whitespace-only name keeps the dialog open. OK is the AcceptButton, so Enter
         ' passes this same check.
         If Not String.IsNullOrWhiteSpace(Me.ControlLocation1.CurrentLocation.Name) Then
-            Me.DialogResult = Windows.Forms.DialogResult.OK
+            Me.DialogResult = System.Windows.Forms.DialogResult.OK
             Me.Close()
         End If
     End Sub
 
     Private Sub cmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
-        Me.DialogResult = Windows.Forms.DialogResult.Cancel
+        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.Close()
     End Sub
 

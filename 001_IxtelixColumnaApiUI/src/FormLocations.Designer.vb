@@ -35,14 +35,14 @@ Partial Class FormLocations
         'ControlLocations1
         '
         Me.ControlLocations1.App = Nothing
-        Me.ControlLocations1.DataSource = GetType(Ixtelix.Columna.Api.UI.Locations)
+        Me.ControlLocations1.DataSource = GetType(Ixtelix.Columna.Api.Locations)
         Me.ControlLocations1.Dock = System.Windows.Forms.DockStyle.Fill
         Me.ControlLocations1.Location = New System.Drawing.Point(3, 3)
         Me.ControlLocations1.Name = "ControlLocations1"
         Me.ControlLocations1.Size = New System.Drawing.Size(699, 347)
-        Me.ControlLocations1.SubLocationsDataSource = GetType(Ixtelix.Columna.Api.UI.Locations)
+        Me.ControlLocations1.SubLocationsDataSource = GetType(Ixtelix.Columna.Api.Locations)
         Me.ControlLocations1.TabIndex = 0
-        Me.ControlLocations1.Type = Ixtelix.Columna.Api.AssetType.Assets
+        Me.ControlLocations1.Type = Ixtelix.Columna.Api.AssetType.Asset
         '
         'cmdClose
         '

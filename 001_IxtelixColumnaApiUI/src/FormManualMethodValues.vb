@@ -85,9 +85,9 @@ Public Class FormManualMethodValues
 
 	Private Sub FormManualMethodValues_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
-		' FormClosing fires on every close path, including Close called from code, so the
-		' control's Cancel runs even after a save method was called.
-		Me.ControlManualMethodValues1.Cancel()
+		' FormClosing fires on every close path, including Close called from code; after OK the
+		' values are saved and the result stays OK.
+		If Me.DialogResult <> DialogResult.OK Then Me.ControlManualMethodValues1.Cancel()
 
 	End Sub
 End Class

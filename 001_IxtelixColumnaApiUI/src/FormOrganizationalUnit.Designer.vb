@@ -93,6 +93,6 @@ Partial Class FormOrganizationalUnit
     Friend WithEvents ControlOrganizationalUnit1 As ControlOrganizationalUnit
     Friend WithEvents cmdOk As Button
     Friend WithEvents cmdCancel As Button
-    Private WithEvents FormStateSaver1 As Utilities.PositionSaver.FormStateSaver
+    Private WithEvents FormStateSaver1 As Ixtelix.Utilities.PositionSaver.FormStateSaver
     Friend WithEvents TxtLabelProvider1 As TextTranslation.Component.TxtLabelProvider
 End Class

@@ -65,12 +65,12 @@ Partial Class FormOrganizationalUnits
         'ControlOrganizationalUnits1
         '
         Me.ControlOrganizationalUnits1.App = Nothing
-        Me.ControlOrganizationalUnits1.DataSource = GetType(Ixtelix.Columna.Dal.OrganizationalUnits)
+        Me.ControlOrganizationalUnits1.DataSource = GetType(Ixtelix.Columna.Api.OrganizationalUnits)
         Me.ControlOrganizationalUnits1.Dock = System.Windows.Forms.DockStyle.Fill
         Me.ControlOrganizationalUnits1.Location = New System.Drawing.Point(3, 3)
         Me.ControlOrganizationalUnits1.Name = "ControlOrganizationalUnits1"
         Me.ControlOrganizationalUnits1.Size = New System.Drawing.Size(703, 318)
-        Me.ControlOrganizationalUnits1.SubOrganizationalUnitsDataSource = GetType(Ixtelix.Columna.Dal.OrganizationalUnits)
+        Me.ControlOrganizationalUnits1.SubOrganizationalUnitsDataSource = GetType(Ixtelix.Columna.Api.OrganizationalUnits)
         Me.ControlOrganizationalUnits1.TabIndex = 0
         '
         'FormStateSaver1
@@ -103,6 +103,6 @@ Partial Class FormOrganizationalUnits
     Public WithEvents ControlOrganizationalUnits1 As ControlOrganizationalUnits
     Friend WithEvents cmdClose As Button
     Friend WithEvents TableLayoutPanel1 As TableLayoutPanel
-    Private WithEvents FormStateSaver1 As Utilities.PositionSaver.FormStateSaver
+    Private WithEvents FormStateSaver1 As Ixtelix.Utilities.PositionSaver.FormStateSaver
     Friend WithEvents TxtLabelProvider1 As TextTranslation.Component.TxtLabelProvider
 End Class

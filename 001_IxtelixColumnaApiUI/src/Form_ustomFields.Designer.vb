@@ -33,7 +33,7 @@ Partial Class FormСustomFields
         'ControlCustomFields1
         '
         Me.ControlCustomFields1.App = Nothing
-        Me.ControlCustomFields1.DataSource = GetType(Ixtelix.Columna.Dal.CustomFields)
+        Me.ControlCustomFields1.DataSource = GetType(Ixtelix.Columna.Api.CustomFields)
         Me.ControlCustomFields1.Location = New System.Drawing.Point(1, 0)
         Me.ControlCustomFields1.Name = "ControlCustomFields1"
         Me.ControlCustomFields1.ParentKey = Nothing
@@ -76,8 +76,8 @@ Partial Class FormСustomFields
 
     End Sub
 
-    Friend WithEvents ControlCustomFields1 As ControlCustomFields
+    Public WithEvents ControlCustomFields1 As ControlCustomFields
     Friend WithEvents cmdClose As Button
-    Private WithEvents FormStateSaver1 As Utilities.PositionSaver.FormStateSaver
+    Private WithEvents FormStateSaver1 As Ixtelix.Utilities.PositionSaver.FormStateSaver
     Friend WithEvents TxtLabelProvider1 As TextTranslation.Component.TxtLabelProvider
 End Class

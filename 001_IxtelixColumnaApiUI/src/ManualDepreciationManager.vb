@@ -58,7 +58,7 @@ Public Class ManualDepreciationManager
         If deprecationMethod Is Nothing Then
             Return 2
         End If
-        If deprecationMethod.MethodType <> MethodType.mtManual Then
+        If deprecationMethod.MethodType <> MethodType.Manuell Then
             Return 2
         End If
 
@@ -94,7 +94,7 @@ Public Class ManualDepreciationManager
         If deprecationMethod Is Nothing Then
             Exit Sub
         End If
-        If deprecationMethod.MethodType <> MethodType.mtManual Then
+        If deprecationMethod.MethodType <> MethodType.Manuell Then
             Exit Sub
         End If
         anlApp.ManualMethodValues.Requery()
@@ -121,7 +121,7 @@ Public Class ManualDepreciationManager
         If deprecationMethod Is Nothing Then
             Exit Sub
         End If
-        If deprecationMethod.MethodType <> MethodType.mtManual Then
+        If deprecationMethod.MethodType <> MethodType.Manuell Then
             Exit Sub
         End If
         Using form As New FormManualMethodValues
@@ -142,7 +142,7 @@ Public Class ManualDepreciationManager
         If deprecationMethod Is Nothing Then
             Exit Sub
         End If
-        If deprecationMethod.MethodType <> MethodType.mtManual Then
+        If deprecationMethod.MethodType <> MethodType.Manuell Then
             Exit Sub
         End If
         anlApp.ManualMethodValues.Requery()

@@ -52,8 +52,6 @@ namespace Ixtelix.Columna.LabelPrinter
                 throw new System.ArgumentException("Es wurden keine Daten zum Ausdrucken gefunden!");
             }
 
-            e.PageSettings.Landscape = _landScape;
-
             int num = _distanceFromLeftBorder;
             // The stored distance is divided by 0.0254 before drawing, e.g. 10 becomes 394;
             // checked makes an overflowing result throw instead of wrapping.
@@ -89,7 +87,8 @@ namespace Ixtelix.Columna.LabelPrinter
                     // The printer name is stored in 50-character chunks, which is why it goes
                     // through LoadLongText.
                     _pd.PrinterSettings.PrinterName = LoadLongText("Printer"); // Printername
-                    _landScape = GetSetting<bool>("Landscape");
+                    // Set on the document: a page's own settings only take effect from the next page.
+                    _pd.DefaultPageSettings.Landscape = _landScape = GetSetting<bool>("Landscape");
                     _distanceFromLeftBorder = GetSetting<int>("DistanceFromLeftBorder");
                     _numberOfPrints = GetSetting<int>("NumberOfPrints");
 

@@ -35,6 +35,7 @@ Public Class FibuConnValidator
     Public Function CheckAll3(ByRef errorMsg As String) As Boolean
         If Not CheckHasFibuCon() Then
             errorMsg = "Kein Fibu-Verzeichnis angegeben."
+            Return False
         ElseIf Not CheckGjahr() Then
             Dim bYear = _app.SelectedBusinessYear
             errorMsg = String.Format("Das Fibu-Verzeichnis liegt ausserhalb des Anlagenbuchhaltungs-GJs({0:MM.yyyy} - {1:MM.yyyy}).", bYear.Beginning, bYear.Ending)

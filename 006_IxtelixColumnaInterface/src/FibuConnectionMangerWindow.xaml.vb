@@ -67,7 +67,7 @@ Public Class FibuConnectionMangerWindow
         AddHandler control.btn_close.Click, AddressOf ClickedClose
 
         If _fibuUI.App.GetFibuType <> FibuApi.FibuType.DATEV Then
-            control.btn_password.Visibility = Windows.Visibility.Collapsed
+            control.btn_password.Visibility = System.Windows.Visibility.Collapsed
         End If
 
         ' Preselects a link only when exactly one exists; with none this is Nothing, and with
@@ -75,20 +75,20 @@ Public Class FibuConnectionMangerWindow
         SelFibuConn = FibuConns.SingleOrDefault
     End Sub
 
-    Private Sub ClickedAppend(ByVal sender As Object, e As Windows.RoutedEventArgs)
+    Private Sub ClickedAppend(ByVal sender As Object, e As System.Windows.RoutedEventArgs)
         _fibuUI.SetupManGjahr()
     End Sub
 
-    Private Sub ClickedDelete(ByVal sender As Object, e As Windows.RoutedEventArgs)
+    Private Sub ClickedDelete(ByVal sender As Object, e As System.Windows.RoutedEventArgs)
         FibuConns.Remove(SelFibuConn)
         FibuConns.Save(False)
     End Sub
 
-    Private Sub ClickedPassword(sender As Object, e As Windows.RoutedEventArgs)
+    Private Sub ClickedPassword(sender As Object, e As System.Windows.RoutedEventArgs)
     End Sub
 
-    Private Sub ClickedClose(sender As Object, e As Windows.RoutedEventArgs)
-        Windows.Window.GetWindow(Me).Close()
+    Private Sub ClickedClose(sender As Object, e As System.Windows.RoutedEventArgs)
+        System.Windows.Window.GetWindow(Me).Close()
     End Sub
 
     Private Sub OnGjahrSelectionChanged(sender As Object, e As Controls.SelectionChangedEventArgs)

@@ -15,7 +15,7 @@ Public Class KontoDenormalizer
             .Balance = originItem.Balance,
             .BalanceUpdated = Date.Now,
             .SourceId = originItem.Oid.ToString(),
-            .AccountingType = AccountingType.Konto
+            .AccountingType = AccountingType.Fibu
         }
         SetTypes(kont, originItem)
         Return kont
@@ -23,23 +23,23 @@ Public Class KontoDenormalizer
 
 
     ''' <summary>
-    ''' Revenue and expense subtypes both map to AccountTypes.Revenue. Any other subtype leaves
+    ''' Revenue and expense subtypes both map to AccountTypes.Profit. Any other subtype leaves
     ''' Type and SubType at the PoolAccount defaults.
     ''' </summary>
     Private Sub SetTypes(colKonto As PoolAccount, nAcc As NAccount)
         Select Case nAcc.SubType
             Case NSub.Betriebsertrag
-                colKonto.Type = AccountTypes.Revenue
-                colKonto.SubType = AccountSubTypes.Betriebsertrag
+                colKonto.Type = AccountTypes.Profit
+                colKonto.SubType = AccountSubTypes.Revenue
             Case NSub.Betriebsaufwand
-                colKonto.Type = AccountTypes.Revenue
-                colKonto.SubType = AccountSubTypes.Betriebsaufwand
+                colKonto.Type = AccountTypes.Profit
+                colKonto.SubType = AccountSubTypes.Expense
             Case NSub.HabenBestandskonto
                 colKonto.Type = AccountTypes.Balance
-                colKonto.SubType = AccountSubTypes.HabenBestandskonto
+                colKonto.SubType = AccountSubTypes.Passive
             Case NSub.SollBestandskonto
                 colKonto.Type = AccountTypes.Balance
-                colKonto.SubType = AccountSubTypes.SollBestandskonto
+                colKonto.SubType = AccountSubTypes.Active
         End Select
     End Sub
 End Class

@@ -6,7 +6,7 @@ Public Class KostenstelleDenormalizer
     Inherits GenericConverter(Of NAcc, PoolAccount)
 
     ''' <summary>
-    ''' Cost centers also get AccountingType.Konto; only Type and SubType mark them as cost
+    ''' Cost centers also get AccountingType.Fibu; only Type and SubType mark them as cost
     ''' centers, and no balance is copied.
     ''' </summary>
     Protected Overrides Function ConvertOriginItemToTarget(originItem As NAcc) As PoolAccount
@@ -14,7 +14,7 @@ Public Class KostenstelleDenormalizer
             .Id = originItem.Id,
             .Name = originItem.Name,
             .SourceId = originItem.Oid.ToString(),
-            .AccountingType = AccountingType.Konto,
+            .AccountingType = AccountingType.Fibu,
             .Type = AccountTypes.Costcenter,
             .SubType = AccountSubTypes.Costcenter
         }

@@ -337,7 +337,7 @@ Public Class TopalImport
                                ByVal balance As Double,
                                ByVal startingbalance As Double)
         Try
-            Dim account As Columna.Api.Account = anlApp.Accounts.ItemById(accountid, Api.AccountingType.Finance)
+            Dim account As Columna.Api.Account = anlApp.Accounts.ItemById(accountid, Api.AccountingType.Fibu)
             If account Is Nothing Then
                 account = New Api.Account()
                 account.Id = accountid
@@ -352,7 +352,7 @@ Public Class TopalImport
                     account.Name = tmpName
                     account.Description = accountname.Substring(50)
                 End If
-                account.AccountingType = Api.AccountingType.Finance
+                account.AccountingType = Api.AccountingType.Fibu
 
                 Select Case accounttype
                     Case 1
@@ -392,7 +392,7 @@ Public Class TopalImport
                     account.Name = tmpName
                     account.Description = accountname.Substring(50)
                 End If
-                account.AccountingType = Api.AccountingType.Finance
+                account.AccountingType = Api.AccountingType.Fibu
 
                 Select Case accounttype
                     Case 1
@@ -409,7 +409,7 @@ Public Class TopalImport
                         Exit Select
                     Case 4
                         account.Type = Api.AccountTypes.Supplier
-                        account.SubType = Api.AccountSubTypes.EmployeeLiability
+                        account.SubType = Api.AccountSubTypes.WithholdingTaxHoldingAccount
                         Exit Select
                 End Select
                 account.SourceAccountNr = accountid
@@ -436,7 +436,7 @@ Public Class TopalImport
                                ByVal startingbalance As Double,
                                ByVal isActive As Boolean)
         Try
-            Dim poolAccount As Columna.Api.PoolAccount = anlApp.PoolAccounts.ItemById(poolaccountid, Api.AccountingType.Finance)
+            Dim poolAccount As Columna.Api.PoolAccount = anlApp.PoolAccounts.ItemById(poolaccountid, Api.AccountingType.Fibu)
             If poolAccount Is Nothing Then
                 poolAccount = New Api.PoolAccount()
                 poolAccount.Id = poolaccountid
@@ -448,7 +448,7 @@ Public Class TopalImport
                     poolAccount.Name = tmpName
                     poolAccount.Description = poolaccountname.Substring(50)
                 End If
-                poolAccount.AccountingType = Api.AccountingType.Finance
+                poolAccount.AccountingType = Api.AccountingType.Fibu
 
                 Select Case poolaccounttype
                     Case 1
@@ -490,7 +490,7 @@ Public Class TopalImport
                     poolAccount.Name = tmpName
                     poolAccount.Description = poolaccountname.Substring(50)
                 End If
-                poolAccount.AccountingType = Api.AccountingType.Finance
+                poolAccount.AccountingType = Api.AccountingType.Fibu
 
                 Select Case poolaccounttype
                     Case 1
@@ -507,7 +507,7 @@ Public Class TopalImport
                         Exit Select
                     Case 4
                         poolAccount.Type = Api.AccountTypes.Supplier
-                        poolAccount.SubType = Api.AccountSubTypes.EmployeeLiability
+                        poolAccount.SubType = Api.AccountSubTypes.WithholdingTaxHoldingAccount
                         Exit Select
                 End Select
                 poolAccount.SourceAccountNr = poolaccountid
@@ -518,7 +518,7 @@ Public Class TopalImport
                 ' Finds an account written by an earlier run or by ConvertAccount earlier in
                 ' the same loop. When found, Status becomes 1 and that account is refreshed
                 ' too.
-                Dim outAcc As Columna.Api.Account = anlApp.Accounts.ItemById(poolAccount.Id, Api.AccountingType.Finance)
+                Dim outAcc As Columna.Api.Account = anlApp.Accounts.ItemById(poolAccount.Id, Api.AccountingType.Fibu)
                 If outAcc Is Nothing Then
                     poolAccount.Status = 0
                 Else
@@ -535,11 +535,11 @@ Public Class TopalImport
     ''' <summary>
     ''' Writes a cost center as an active finance account, looked up by its code in the same
     ''' collection and key form as accounts. Projects get type Project with no subtype; all
-    ''' others get CostCenterWithoutSum.
+    ''' others get CostCenter.
     ''' </summary>
     Private Sub ConvertCostCenter(ByVal costCenterId As String, ByVal isProject As Boolean, ByVal costCenterName As String)
         Try
-            Dim account As Columna.Api.Account = anlApp.Accounts.ItemById(costCenterId, Api.AccountingType.Finance)
+            Dim account As Columna.Api.Account = anlApp.Accounts.ItemById(costCenterId, Api.AccountingType.Fibu)
             If account Is Nothing Then
                 account = New Api.Account()
                 account.Id = costCenterId
@@ -552,13 +552,13 @@ Public Class TopalImport
                 End If
                 If isProject Then
                     account.Type = Api.AccountTypes.Project
-                    account.SubType = Api.AccountSubTypes.NoSubtype
+                    account.SubType = Api.AccountSubTypes.None
                 Else
-                    account.Type = Api.AccountTypes.CostCenterWithoutSum
+                    account.Type = Api.AccountTypes.CostCenter
                     account.SubType = Api.AccountSubTypes.FunctionForCostTrueing
                 End If
                 account.SourceAccountNr = costCenterId
-                account.AccountingType = Api.AccountingType.Finance
+                account.AccountingType = Api.AccountingType.Fibu
 
                 anlApp.Accounts.Add(account)
             Else
@@ -573,13 +573,13 @@ Public Class TopalImport
                 End If
                 If isProject Then
                     account.Type = Api.AccountTypes.Project
-                    account.SubType = Api.AccountSubTypes.NoSubtype
+                    account.SubType = Api.AccountSubTypes.None
                 Else
-                    account.Type = Api.AccountTypes.CostCenterWithoutSum
+                    account.Type = Api.AccountTypes.CostCenter
                     account.SubType = Api.AccountSubTypes.FunctionForCostTrueing
                 End If
                 account.SourceAccountNr = costCenterId
-                account.AccountingType = Api.AccountingType.Finance
+                account.AccountingType = Api.AccountingType.Fibu
                 account.EndEdit()
             End If
         Catch e As Exception
@@ -593,7 +593,7 @@ Public Class TopalImport
     ''' </summary>
     Private Sub PConvertCostCenter(ByVal costCenterId As String, ByVal isProject As Boolean, ByVal costCenterName As String, ByVal isActive As Boolean)
         Try
-            Dim costcenter As Columna.Api.PoolAccount = anlApp.PoolAccounts.ItemById(costCenterId, Api.AccountingType.Finance)
+            Dim costcenter As Columna.Api.PoolAccount = anlApp.PoolAccounts.ItemById(costCenterId, Api.AccountingType.Fibu)
             If costcenter Is Nothing Then
                 costcenter = New Api.PoolAccount()
                 costcenter.Id = costCenterId
@@ -606,13 +606,13 @@ Public Class TopalImport
                 End If
                 If isProject Then
                     costcenter.Type = Api.AccountTypes.Project
-                    costcenter.SubType = Api.AccountSubTypes.NoSubtype
+                    costcenter.SubType = Api.AccountSubTypes.None
                 Else
-                    costcenter.Type = Api.AccountTypes.CostCenterWithoutSum
+                    costcenter.Type = Api.AccountTypes.CostCenter
                     costcenter.SubType = Api.AccountSubTypes.FunctionForCostTrueing
                 End If
                 costcenter.SourceAccountNr = costCenterId
-                costcenter.AccountingType = Api.AccountingType.Finance
+                costcenter.AccountingType = Api.AccountingType.Fibu
 
                 If isActive Then
                     costcenter.Status = 1
@@ -633,14 +633,14 @@ Public Class TopalImport
                 End If
                 If isProject Then
                     costcenter.Type = Api.AccountTypes.Project
-                    costcenter.SubType = Api.AccountSubTypes.NoSubtype
+                    costcenter.SubType = Api.AccountSubTypes.None
                 Else
-                    costcenter.Type = Api.AccountTypes.CostCenterWithoutSum
+                    costcenter.Type = Api.AccountTypes.CostCenter
                     costcenter.SubType = Api.AccountSubTypes.FunctionForCostTrueing
                 End If
                 costcenter.SourceAccountNr = costCenterId
-                costcenter.AccountingType = Api.AccountingType.Finance
-                Dim outAcc As Columna.Api.Account = anlApp.Accounts.ItemById(costcenter.Id, Api.AccountingType.Finance)
+                costcenter.AccountingType = Api.AccountingType.Fibu
+                Dim outAcc As Columna.Api.Account = anlApp.Accounts.ItemById(costcenter.Id, Api.AccountingType.Fibu)
                 If outAcc Is Nothing Then
                     costcenter.Status = 0
                 Else

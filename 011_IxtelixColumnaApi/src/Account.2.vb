@@ -14,6 +14,9 @@ Imports Ixtelix.TextTranslation
     <TxDescription(25, 162, 2, "Kostenträger"), Description("Kostenträger")> ProfitCenter = 4
     <TxDescription(25, 177, 7, "Bilanz"), Description("Bilanz")> Balance = 8
     <TxDescription(25, 177, 8, "Erfolg"), Description("Erfolg")> Profit = 16
+    <Description("Debitor")> Customer = 32
+    <Description("Kreditor")> Supplier = 64
+    <Description("Projekt")> Project = 128
 End Enum
 
 ''' <summary>
@@ -30,4 +33,10 @@ End Enum
     <TxDescription(25, 177, 11, "aktiv"), Description("aktiv")> Active = 32
     <TxDescription(25, 177, 12, "passiv"), Description("passiv")> Passive = 64
     <TxDescription(25, 178, 6, "Kosten"), Description("Kosten")> Cost = 128
+    <Description("Debitoren-Kontokorrent")> DebitorCurrentAccount = 256
+    <Description("Zwischenkonto")> SuspenseAccount = 512
+    <Description("Kreditoren-Kontokorrent")> CreditorCurrentAccount = 1024
+    <Description("Quellensteuer")> WithholdingTaxHoldingAccount = 2048
+    <Description("Kostenumlage")> FunctionForCostTrueing = 4096
+    <Description("Kostenstelle")> CostCenter = 8192
 End Enum

@@ -76,7 +76,7 @@ Public Class AnlProperties
     ''' <param name="cliNr">Mandantennummer, unter welcher das gesuchte Setting abgespeichert wurde.</param>
     ''' <param name="defValue">Standartwert, der zurückgegeben wird, falls kein Setting mit dem angegebenen Namen gefunden wird.</param>
     ''' <returns>Wert des <see cref="Property">Property</see> gemäss den Übergabeparametern. Ist kein <see cref="Property">Property</see> gefunden worden, wird <paramref name="defValue">Standartwert</paramref> zurückgegeben.</returns>
-    Friend Function GetValue(id As String, cliNr As Integer, byNr As Integer, Optional defValue As String = Nothing) As String
+    Public Function GetValue(id As String, cliNr As Integer, byNr As Integer, Optional defValue As String = Nothing) As String
 
         ' With defValue omitted, a missing entry returns Nothing, which callers use to detect
         ' absence.
@@ -95,7 +95,7 @@ Public Class AnlProperties
     ''' <param name="id">ID des <see cref="Property">Property</see>. Wird ein <see cref="Property">Property</see> mit gleicher ID und Mandantennummer gefunden, wird dessen Wert geändert, andernfalls wird es neu erstellt.</param>
     ''' <param name="cliNr">MandantenNr, unter welcher ein bestehendes <see cref="Property">Property</see> gefunden oder ein neues erstellt wird.</param>
     ''' <param name="value">Wert des <see cref="Property">Property</see>.</param>
-    Friend Sub AddOrUpdateValue(id As String, cliNr As Integer, byNr As Integer, value As String)
+    Public Sub AddOrUpdateValue(id As String, cliNr As Integer, byNr As Integer, value As String)
 
         ' An existing entry for the same id, client and year is updated in place, so no second
         ' entry is created.

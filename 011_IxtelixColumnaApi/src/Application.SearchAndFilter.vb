@@ -249,6 +249,7 @@ Public Class SearchAndFilterHelper
                     End If
                 ElseIf String.IsNullOrWhiteSpace(resultItem.GrpNodeKey) = False Then
                     Dim grpNote As ITreeNode = Client.Nodes.Where(Function(itm) Equals(itm.Key.ToString(), resultItem.GrpNodeKey)).FirstOrDefault
+                    grpNote.LoadNodes(False)
                     If String.Equals(resultItem.ParentKey, resultItem.GrpNodeKey) Then
                         reqNote = grpNote.Nodes.Where(Function(itm) Equals(itm.Key.ToString(), resultItem.Key)).FirstOrDefault
                         Return reqNote
@@ -664,7 +665,7 @@ Public Class SearchAndFilterHelper
         End Select
     End Sub
 
-    Friend Sub RunFilter()
+    Public Sub RunFilter()
         IsFilterActive = True
         Client.ClearTree(TreeTypeFilter)
     End Sub
@@ -673,7 +674,7 @@ Public Class SearchAndFilterHelper
     ''' Clearing the main selection goes through OnPropertyChanged, which resets the sub index and
     ''' reloads the sub items. Raising the items property makes bindings re-read the cached list.
     ''' </summary>
-    Friend Sub ResetFilters(selTreeType As TreeType)
+    Public Sub ResetFilters(selTreeType As TreeType)
         Select Case selTreeType
             Case TreeType.Group
                 SelGroupFilter = Nothing
@@ -779,7 +780,7 @@ Public Class SearchAndFilterHelper
     ''' 0. A stale request is re-queried first, which resets the index to -1, so the first call
     ''' after a new search shows hit 1.
     ''' </summary>
-    Friend Function FindNextAsset() As ITreeNode
+    Public Function FindNextAsset() As ITreeNode
         If SearchRequestChanged Then Search()
         If HasSearchResult Then
             If searchSelIdx = SearchResult.Count - 1 Then
@@ -802,7 +803,7 @@ Public Class SearchAndFilterHelper
     ''' Steps backward and wraps. With 3 hits, an index of -1 or 0 becomes 3 and then 2, so the
     ''' first call after a new search shows the last hit.
     ''' </summary>
-    Friend Function FindPreviousAsset() As ITreeNode
+    Public Function FindPreviousAsset() As ITreeNode
         If SearchRequestChanged Then Search()
         If HasSearchResult Then
             If searchSelIdx <= 0 Then

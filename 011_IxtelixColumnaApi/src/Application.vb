@@ -1485,7 +1485,7 @@ Public Class Application
         Dim files = dirInfo.GetFiles()
         If files.Length <= 0 Then Return True
 
-        Array.Sort(files)
+        Array.Sort(files, Function(a, b) String.CompareOrdinal(a.Name, b.Name))
 
         For Each fi In files
             ' File names are expected as branch_client_id. For example, "1_5_42.pdf" gives
@@ -1554,7 +1554,7 @@ Public Class Application
         Return out
     End Function
 
-    Friend Sub DeleteOldMirusSettings()
+    Public Sub DeleteOldMirusSettings()
         Try
             Dim sql As String = "DELETE FROM [def_eist] WHERE ([deist_key] LIKE 'fibu_%' OR [deist_key] LIKE '0_0_fibu_%')"
             AnlDataSet.GetInstance.ExecuteNonQuery(sql)

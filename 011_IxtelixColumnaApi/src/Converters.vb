@@ -5,7 +5,7 @@
 Friend Module Converters
 
     ''' <summary>
-    ''' Codes 1 to 5 map to an account type, and any other value becomes None. For example, 9
+    ''' Codes 1 to 8 map to an account type, and any other value becomes None. For example, 9
     ''' gives None, which converts back to 0, so an unknown code does not survive a round trip.
     ''' </summary>
     Friend Function ConvertType(ByVal value As Integer) As AccountTypes
@@ -20,6 +20,12 @@ Friend Module Converters
                 Return AccountTypes.Balance
             Case 5
                 Return AccountTypes.Profit
+            Case 6
+                Return AccountTypes.Customer
+            Case 7
+                Return AccountTypes.Supplier
+            Case 8
+                Return AccountTypes.Project
             Case Else
                 Return AccountTypes.None
         End Select
@@ -40,13 +46,19 @@ Friend Module Converters
                 Return 4
             Case AccountTypes.Profit
                 Return 5
+            Case AccountTypes.Customer
+                Return 6
+            Case AccountTypes.Supplier
+                Return 7
+            Case AccountTypes.Project
+                Return 8
             Case Else
                 Return 0
         End Select
     End Function
 
     ''' <summary>
-    ''' Codes 1 to 8 map to a sub-type, and anything else, including 0 and negative values,
+    ''' Codes 1 to 14 map to a sub-type, and anything else, including 0 and negative values,
     ''' becomes None.
     ''' </summary>
     Friend Function ConvertSubTypes(ByVal value As Integer) As AccountSubTypes
@@ -67,6 +79,18 @@ Friend Module Converters
                 Return AccountSubTypes.Passive
             Case 8
                 Return AccountSubTypes.Expense
+            Case 9
+                Return AccountSubTypes.DebitorCurrentAccount
+            Case 10
+                Return AccountSubTypes.SuspenseAccount
+            Case 11
+                Return AccountSubTypes.CreditorCurrentAccount
+            Case 12
+                Return AccountSubTypes.WithholdingTaxHoldingAccount
+            Case 13
+                Return AccountSubTypes.FunctionForCostTrueing
+            Case 14
+                Return AccountSubTypes.CostCenter
             Case Else
                 Return AccountSubTypes.None
         End Select
@@ -93,6 +117,18 @@ Friend Module Converters
                 Return 7
             Case AccountSubTypes.Expense
                 Return 8
+            Case AccountSubTypes.DebitorCurrentAccount
+                Return 9
+            Case AccountSubTypes.SuspenseAccount
+                Return 10
+            Case AccountSubTypes.CreditorCurrentAccount
+                Return 11
+            Case AccountSubTypes.WithholdingTaxHoldingAccount
+                Return 12
+            Case AccountSubTypes.FunctionForCostTrueing
+                Return 13
+            Case AccountSubTypes.CostCenter
+                Return 14
             Case Else
                 Return 0
         End Select

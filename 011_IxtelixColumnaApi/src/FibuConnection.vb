@@ -300,11 +300,12 @@ Public Class FibuConnection
 #Region "Interface Ixtelix.Common.UI.IFibuConnection - Methoden"
 
     Sub Cancel() Implements Ixtelix.Common.UI.IFibuConnection.Cancel
-        ' Cancel, Save and Delete through Ixtelix.Common.UI.IFibuConnection always throw.
+        ' Cancel, Save and Delete through Ixtelix.Common.UI.IFibuConnection always throw; Save
+        ' overloads, so the base Save(flag) stays callable on the record.
         Throw New NotSupportedException()
     End Sub
 
-    Sub Save() Implements Ixtelix.Common.UI.IFibuConnection.Save
+    Overloads Sub Save() Implements Ixtelix.Common.UI.IFibuConnection.Save
         Throw New NotSupportedException()
     End Sub
 

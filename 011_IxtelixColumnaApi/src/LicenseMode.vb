@@ -6,4 +6,6 @@ Public Enum LicenseMode
     Inventory
     Finance
     Expert
+    ' The label settings (012) compare with Demo; the Application's LicenseMode never reports it.
+    Demo
 End Enum

@@ -177,8 +177,8 @@ Public Class OpenInvoice
     ''' <param name="objB">object B</param>
     ''' <returns>Boolean</returns>
     Public Shared Operator =(ByVal objA As OpenInvoice, ByVal objB As OpenInvoice) As Boolean
-        ' A left-hand Nothing always yields False, whatever the right side is.
-        If objA Is Nothing Then Return False
+        ' A left-hand Nothing equals only Nothing.
+        If objA Is Nothing Then Return objB Is Nothing
         Return objA.Equals(objB)
     End Operator
     ''' <summary>
@@ -188,9 +188,8 @@ Public Class OpenInvoice
     ''' <param name="objB">object B</param>
     ''' <returns>Boolean</returns>
     Public Shared Operator <>(ByVal objA As OpenInvoice, ByVal objB As OpenInvoice) As Boolean
-        ' A left-hand Nothing yields False here as well, so = and <> can both be False for the
-        ' same pair.
-        If objA Is Nothing Then Return False
+        ' Always the opposite of =.
+        If objA Is Nothing Then Return objB IsNot Nothing
         Return Not objA.Equals(objB)
     End Operator
 

@@ -2,7 +2,7 @@ Imports Ixtelix.Data
 Imports Ixtelix.Columna.Dal
 Imports Ixtelix.Ces.Api
 
-Friend Module TreeNodeExtension
+Public Module TreeNodeExtension
 
 #Region "NodeOrder Permanent"
     Private _sortingInProgress As Boolean
@@ -365,7 +365,8 @@ Friend Module TreeNodeExtension
         Return True
     End Function
 
-    Friend Sub NewCountForSortNbr(client As Client, Optional newPbAssetSortNr As Integer = -1, Optional realodOneNodeList As Boolean = True)
+    <Runtime.CompilerServices.Extension>
+    Public Sub NewCountForSortNbr(client As Client, Optional newPbAssetSortNr As Integer = -1, Optional realodOneNodeList As Boolean = True)
         If client Is Nothing Then Throw New ArgumentNullException(NameOf(client))
         ' A call made while a renumber is running returns without doing anything.
         If _sortingInProgress Then Return
@@ -399,7 +400,8 @@ Friend Module TreeNodeExtension
         _sortingInProgress = False
     End Sub
 
-    Friend Sub CheckSortNr(client As Client)
+    <Runtime.CompilerServices.Extension>
+    Public Sub CheckSortNr(client As Client)
         If client Is Nothing Then Throw New ArgumentNullException(NameOf(client))
         LoadOneNodeList(client)
         ' Any node still at 0 means the numbering is incomplete, so a full renumber runs without

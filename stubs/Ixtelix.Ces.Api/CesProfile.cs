@@ -5,6 +5,8 @@ using System.IO;
 using System.Linq;
 using System.Xml.Linq;
 
+[assembly: System.Runtime.CompilerServices.InternalsVisibleTo("Ixtelix.InterfaceTo")]
+
 namespace Ixtelix.Ces.Api
 {
     /// <summary>A named database profile: where the database is and how ADO.NET reaches it.</summary>
@@ -51,9 +53,11 @@ namespace Ixtelix.Ces.Api
             }
         }
 
-        public static List<CesProfile> Load()
+        public static List<CesProfile> Load() => Load(FilePath);
+
+        /// <summary>The profiles of a profile file; none when the file does not exist.</summary>
+        public static List<CesProfile> Load(string file)
         {
-            var file = FilePath;
             if (!File.Exists(file)) return new List<CesProfile>();
             return XDocument.Load(file).Root.Elements("profile").Select(e => new CesProfile(
                 (string)e.Attribute("name"),

@@ -20,7 +20,7 @@ namespace Ixtelix.Data
         public event PropertyChangedEventHandler PropertyChanged;
 
         protected TDataSet DS { get; }
-        protected string ConnectionString => DS.ConnectionString;
+        public string ConnectionString => DS.ConnectionString;
         protected string ProviderName => DS.ProviderName;
 
         protected virtual void Init()

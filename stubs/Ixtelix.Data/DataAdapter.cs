@@ -238,8 +238,12 @@ namespace Ixtelix.DataAdapter
 
     public static class OdbcAdapter
     {
+        /// <summary>
+        /// SQLite has no T-SQL "CONVERT(varchar(10), x, 104)" (date as dd.MM.yyyy); that one construct
+        /// is turned into "strftime('%d.%m.%Y', x)" before it runs.
+        /// </summary>
         public static DataTable LoadFromTable(DataTable dt, string sql, OdbcConnection conn, OdbcTransaction tx, MissingSchemaAction missingSchemaAction, bool acceptChanges)
-            => DbAdapter.LoadFromTable(new OdbcDataAdapter(), dt, sql, conn, tx, missingSchemaAction, acceptChanges);
+            => DbAdapter.LoadFromTable(new OdbcDataAdapter(), dt, Regex.Replace(sql, @"CONVERT\(\s*varchar\(10\)\s*,\s*([^,()]+?)\s*,\s*104\s*\)", "strftime('%d.%m.%Y', $1)", RegexOptions.IgnoreCase), conn, tx, missingSchemaAction, acceptChanges);
 
         public static DataSet LoadFromTable(DataSet ds, string tableName, string sql, OdbcConnection conn, OdbcTransaction tx, MissingSchemaAction missingSchemaAction, bool acceptChanges)
             => DbAdapter.LoadFromTable(new OdbcDataAdapter(), ds, tableName, sql, conn, tx, missingSchemaAction, acceptChanges);

@@ -54,6 +54,14 @@ namespace Ixtelix.Data
             _manager = manager;
         }
 
+        /// <summary>Once its deletion is written the entity is detached again and keeps its last values.</summary>
+        internal void Unbind()
+        {
+            foreach (DataColumn column in _row.Table.Columns) _values[column.ColumnName] = _row[column, DataRowVersion.Original];
+            _row = null;
+            _owner = null;
+        }
+
         /// <summary>Moves the values kept while detached into the new row's columns.</summary>
         internal void MoveValuesTo(DataRow row)
         {

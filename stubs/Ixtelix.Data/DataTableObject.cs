@@ -219,13 +219,16 @@ namespace Ixtelix.Data
             }
         }
 
-        /// <summary>Views over this list follow its changes (added, removed or edited entities).</summary>
+        /// <summary>
+        /// Views over this list follow its changes (added, removed or edited entities), except a view
+        /// whose change events are held (RaiseChangeEvents False) while its caller walks and edits it.
+        /// </summary>
         protected override void OnListChanged(ListChangedEventArgs e)
         {
             base.OnListChanged(e);
             _views.RemoveAll(view => !view.TryGetTarget(out _));
             foreach (var view in _views.ToList())
-                if (view.TryGetTarget(out var target)) target.Refresh();
+                if (view.TryGetTarget(out var target) && target.RaiseListChangedEvents) target.Refresh();
         }
 
         protected override object AddNewCore()
@@ -240,11 +243,11 @@ namespace Ixtelix.Data
         {
             if (!_quiet)
             {
-                _removed.Remove(item);
+                _removed.RemoveAll(x => ReferenceEquals(x, item));
                 if (_source != null)
                 {
                     _busy = true;
-                    try { if (!_source.Contains(item)) _source.Add(item); } finally { _busy = false; }
+                    try { if (_source.IndexOfRef(item) < 0) _source.Add(item); } finally { _busy = false; }
                 }
                 else if (item.Row is null || item.Row.RowState == DataRowState.Detached)
                 {
@@ -270,13 +273,28 @@ namespace Ixtelix.Data
             if (row != null && row.RowState != DataRowState.Deleted && row.RowState != DataRowState.Detached) row.Delete();
             if (row != null && row.RowState == DataRowState.Deleted) _removed.Add(item);
             _busy = true;
-            try { _source?.Remove(item); } finally { _busy = false; }
+            try { _source?.RemoveRef(item); } finally { _busy = false; }
+        }
+
+        // Entities may define Equals by their values (two new clients are equal), so the
+        // framework finds its own items by reference.
+        private int IndexOfRef(T item)
+        {
+            for (int i = 0; i < Count; i++) if (ReferenceEquals(this[i], item)) return i;
+            return -1;
+        }
+
+        private bool RemoveRef(T item)
+        {
+            int i = IndexOfRef(item);
+            if (i >= 0) RemoveAt(i);
+            return i >= 0;
         }
 
         private void RemoveQuietly(T item)
         {
             _quiet = true;
-            try { Remove(item); } finally { _quiet = false; }
+            try { RemoveRef(item); } finally { _quiet = false; }
         }
 
         private void AddQuietly(T item)
@@ -301,15 +319,16 @@ namespace Ixtelix.Data
         {
             foreach (var row in candidates.Select(item => item.Row).Where(row => row != null && row.HasVersion(DataRowVersion.Proposed))) row.EndEdit();
             var items = candidates.Where(item => item.Row != null && (item.Row.RowState == DataRowState.Added
-                || item.Row.RowState == DataRowState.Modified || item.Row.RowState == DataRowState.Deleted)).Distinct().ToList();
+                || item.Row.RowState == DataRowState.Modified || item.Row.RowState == DataRowState.Deleted)).Distinct(ReferenceComparer.Instance).ToList();
             if (items.Count == 0) return true;
             if (items.Any(item => item.Row.RowState != DataRowState.Deleted && !item.Validate())) return false;
 
-            var states = items.ToDictionary(item => item, item => item.Row.RowState);
+            var states = items.ToDictionary(item => item, item => item.Row.RowState, ReferenceComparer.Instance);
             var ds = DataSet;
             foreach (var group in items.GroupBy(item => item.Row.Table))
             {
-                var rows = group.Select(item => item.Row).ToList();
+                var saved = group.ToList();
+                var rows = saved.Select(item => item.Row).ToList();
                 var part = group.Key.Clone();
                 foreach (var row in rows) part.ImportRow(row);
                 string sql = ds.GetSqlStatment(group.Key.TableName, SqlStringTypes.Update, null)
@@ -317,7 +336,7 @@ namespace Ixtelix.Data
                 ds.StoreTable(part, sql, Metadata?.ConflictOption ?? ConflictOption.OverwriteChanges, Connection, ds.Transaction, 0);
                 for (int i = 0; i < rows.Count; i++)
                 {
-                    if (rows[i].RowState != DataRowState.Deleted) CopyValues(part.Rows[i], rows[i]);
+                    if (rows[i].RowState == DataRowState.Deleted) saved[i].Unbind(); else CopyValues(part.Rows[i], rows[i]);
                     rows[i].AcceptChanges();
                 }
             }
@@ -325,7 +344,7 @@ namespace Ixtelix.Data
             bool ok = true;
             foreach (var item in items)
                 ok &= states[item] == DataRowState.Deleted ? item.RunDeleteReferenceData() : item.RunSaveReferenceData();
-            _removed.RemoveAll(item => item.Row.RowState == DataRowState.Detached);
+            _removed.RemoveAll(item => item.Row is null);
             foreach (var item in items)
                 item.RunAfterSaving(states[item] != DataRowState.Modified);
             if (collectionSave) OnAfterSaving(states.Values.Any(state => state != DataRowState.Modified));
@@ -364,13 +383,13 @@ namespace Ixtelix.Data
         private void AfterReject(T item, DataRowState state)
         {
             if (state == DataRowState.Added) RemoveQuietly(item);
-            if (state == DataRowState.Deleted && _removed.Remove(item)) AddQuietly(item);
+            if (state == DataRowState.Deleted && _removed.RemoveAll(x => ReferenceEquals(x, item)) > 0) AddQuietly(item);
             _source?.AfterReject(item, state);
         }
 
         bool IRowOwner.DeleteItem(DataRowObject item)
         {
-            if (!Remove((T)item) && item.Row.RowState != DataRowState.Deleted)
+            if (!RemoveRef((T)item) && item.Row.RowState != DataRowState.Deleted)
             {
                 item.Row.Delete();
                 if (item.Row.RowState == DataRowState.Deleted) _removed.Add((T)item);
@@ -470,5 +489,12 @@ namespace Ixtelix.Data
         }
 
         public TManager Manager => ManagerObject is TManager manager ? manager : default(TManager);
+    }
+
+    internal sealed class ReferenceComparer : IEqualityComparer<DataRowObject>
+    {
+        internal static readonly ReferenceComparer Instance = new ReferenceComparer();
+        public bool Equals(DataRowObject a, DataRowObject b) => ReferenceEquals(a, b);
+        public int GetHashCode(DataRowObject obj) => System.Runtime.CompilerServices.RuntimeHelpers.GetHashCode(obj);
     }
 }

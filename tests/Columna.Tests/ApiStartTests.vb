@@ -77,6 +77,25 @@ Public Class ApiStartTests
     End Sub
 
     <Fact>
+    Public Sub PeriodDatesFollowTheSelectedBusinessYear()
+        Dim app = StartApi()
+        app.AddNewClient().ClientName = "Acme"
+        app.SaveClients()
+        Dim y = app.AddNewBusinessYear()
+        y.YearBeginning = #4/1/2023#
+        y.YearEnding = #3/31/2024#
+        app.SaveBusinessYears()
+        ' A year from April to March: halves start in April and October, quarters run into the
+        ' next calendar year, and the step from the last quarter leaves the year.
+        Assert.Equal(#4/1/2023#, app.GetPeriodDate(1, #2/10/2024#))
+        Assert.Equal(#10/1/2023#, app.GetPeriodDate(2, #2/10/2024#))
+        Assert.Equal(#1/1/2024#, app.GetPeriodDate(3, #2/10/2024#))
+        Assert.Equal(#4/1/2024#, app.GetNextPeriodDate(3, #1/1/2024#))
+        Assert.Throws(Of ArgumentException)(Function() app.GetPeriodDate(4, #4/1/2024#))
+        app.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub ZipRoundTripKeepsTheFolderLayout()
         Dim app = StartApi()
         Dim root = IO.Path.Combine(IO.Path.GetTempPath(), "columna-tests", Guid.NewGuid().ToString("N"))

@@ -7,7 +7,7 @@ using TopalServerAPI;
 
 namespace Ixtelix.Columna.CrediCapture.Topal
 {
-    public class TopalManager
+    public class TopalManager : IManager
     {
         private Api.Application _app;
         private string _userName;
@@ -16,7 +16,7 @@ namespace Ixtelix.Columna.CrediCapture.Topal
         private int _fromClient;
         private int _fromBusinessYear;
 
-        private IManager topalManager;
+        private TopalServerAPI.IManager topalManager;
         private StatusInfo status;
 
         public string UserName
@@ -64,22 +64,22 @@ namespace Ixtelix.Columna.CrediCapture.Topal
         /// Creates the manager on first use; returns null when not logged in or when no client has
         /// this id.
         /// </summary>
-        Client GetClient(int id)
+        TopalServerAPI.Client GetClient(int id)
         {
-            if (topalManager == null) topalManager = new Manager();
+            if (topalManager == null) topalManager = new TopalServerAPI.Manager();
             if (!topalManager.IsLogined) return null;
-            foreach (Client client in topalManager.Clients)
+            foreach (TopalServerAPI.Client client in topalManager.Clients)
             {
                 if (client.ID == id) return client;
             }
             return null;
         }
 
-        Client GetClient(string name)
+        TopalServerAPI.Client GetClient(string name)
         {
-            if (topalManager == null) topalManager = new Manager();
+            if (topalManager == null) topalManager = new TopalServerAPI.Manager();
             if (!topalManager.IsLogined) return null;
-            foreach (Client client in topalManager.Clients)
+            foreach (TopalServerAPI.Client client in topalManager.Clients)
             {
                 if (String.Equals(client.Name, name, StringComparison.OrdinalIgnoreCase))
                     return client;
@@ -89,7 +89,7 @@ namespace Ixtelix.Columna.CrediCapture.Topal
 
         FiscalYear GetYear(int id)
         {
-            if (topalManager == null) topalManager = new Manager();
+            if (topalManager == null) topalManager = new TopalServerAPI.Manager();
             if (!topalManager.IsLogined) return null;
             foreach (FiscalYear year in topalManager.Client.FiscalYears)
             {
@@ -114,10 +114,10 @@ namespace Ixtelix.Columna.CrediCapture.Topal
             System.Windows.Forms.Application.DoEvents();
             System.Windows.Forms.Application.UseWaitCursor = true;
 
-            // The connection info must contain a "|"; only the part before it, trimmed of spaces,
-            // is used as the server address. Without a "|", IndexOf returns -1 and Substring
-            // throws.
+            // The server address is the part of the connection info before a "|" (all of it when
+            // there is none), trimmed of spaces.
             var index = Application.SelectedBusinessYear.FibuConnections[0].ConnectionInfo.IndexOf("|");
+            if (index < 0) index = Application.SelectedBusinessYear.FibuConnections[0].ConnectionInfo.Length;
             IP = Application.SelectedBusinessYear.FibuConnections[0].ConnectionInfo.Substring(0, index).Trim(new char[] { ' ' });
             UserName = Application.SelectedBusinessYear.FibuConnections[0].Username;
             Password = Application.SelectedBusinessYear.FibuConnections[0].Password;
@@ -148,9 +148,10 @@ namespace Ixtelix.Columna.CrediCapture.Topal
                             // with the capture account id.
                             if (GetTopalAccountNumber(p.AccountFID)==account.Id && p.InvoiceNum != -1)
                             {
-                                // Returns null when no loaded invoice has this id, and the next
-                                // line would then throw.
+                                // Null when no loaded (open) invoice has this id; the posting is
+                                // then skipped.
                                 Invoice Invoice = GetInvoiceById(p.InvoiceFID);
+                                if (Invoice == null) continue;
                                 // Invoices are keyed by invoice number, so an invoice met again,
                                 // from another posting or another account, updates the existing
                                 // entry instead of adding a duplicate.
@@ -160,7 +161,7 @@ namespace Ixtelix.Columna.CrediCapture.Topal
                                     item = Application.OpenInvoices.AddNew();
                                     item.Id = Invoice.InvoiceNum.ToString();
                                     item.Show = true;
-                                    item.Source = OpenInvoice.SourceType.Topal;
+                                    item.Source = (int)OpenInvoiceSource.FibuImported;
                                 }
                                 // Entries already taken over keep their data; EndEdit below is
                                 // still called for them.
@@ -258,7 +259,7 @@ namespace Ixtelix.Columna.CrediCapture.Topal
             if (username == null || String.IsNullOrWhiteSpace(username))
                 throw new ArgumentException("Es wurde kein Benutzername angegeben.", "username");
 
-            if (topalManager == null) topalManager = new Manager();
+            if (topalManager == null) topalManager = new TopalServerAPI.Manager();
             bool success = false;
             string res = "";
             int result = 0;
@@ -298,7 +299,7 @@ namespace Ixtelix.Columna.CrediCapture.Topal
         /// </summary>
         public string GetTopalAccountNumber(int topalAccountFid)
         {
-            foreach (Account account in topalManager.Accounts)
+            foreach (TopalServerAPI.Account account in topalManager.Accounts)
             {
                 if (account.ID == topalAccountFid)
                 {

@@ -1,0 +1,313 @@
+Imports Ixtelix.Columna.Api
+Imports Xunit
+
+''' <summary>
+''' The asset tree (011.12), node moves and re-sorting (011.13), search and filter (011.14), on
+''' rows made through the Api's collections.
+''' </summary>
+Public Class TreeTests
+
+    ''' <summary>
+    ''' Client 1 with one business year; groups Maschinen (sub group Drehbänke) and Fahrzeuge,
+    ''' locations Halle A (sub location Raum 1) and Halle B, org units Produktion and Verwaltung,
+    ''' and five assets, Lieferwagen retired (icon 25). The tree is opened as the tree view does.
+    ''' </summary>
+    Private Shared Function Seed(treeType As TreeType) As Application
+        Dim app = StartApi()
+        app.Clients.AddNew().Name = "Muster AG"
+        app.Clients.Save()
+        Dim y = app.SelectedClient.BusinessYears.AddNew()
+        y.Beginning = #1/1/2024#
+        y.Ending = #12/31/2024#
+        app.SelectedClient.BusinessYears.Save()
+        Dim root = app.SelectedClient.Key
+        Dim g1 = NewNode(app.Groups, "Maschinen", root), g2 = NewNode(app.Groups, "Fahrzeuge", root)
+        Dim l1 = NewNode(app.Locations, "Halle A", root), l2 = NewNode(app.Locations, "Halle B", root)
+        Dim o1 = NewNode(app.OrganizationalUnits, "Produktion", root), o2 = NewNode(app.OrganizationalUnits, "Verwaltung", root)
+        Dim sg = NewNode(app.Groups, "Drehbänke", g1.Key), sl = NewNode(app.Locations, "Raum 1", l1.Key)
+        NewAsset(app, "Drehbank X", g1.Key, sg.Key, l1.Key, sl.Key, o1.Key, "INV-003", #3/15/2020#, 3)
+        NewAsset(app, "Fräse Y", g1.Key, "", l1.Key, "", o1.Key, "INV-001", #7/1/2021#, 3)
+        NewAsset(app, "Lieferwagen", g2.Key, "", l2.Key, "", o2.Key, "INV-002", #5/20/2019#, 25)
+        Dim a = NewAsset(app, "O'Brien's Stapler", g2.Key, "", l2.Key, "", o2.Key, "INV-004", #3/1/2022#, 7)
+        NewAsset(app, "Anhänger", g2.Key, "", l2.Key, "", o2.Key, "INV-005", #1/10/2023#, 3)
+        a.MarketValue = 9100
+        a.InsuranceValue = 16000
+        a.PolicyNumber = "POL-77"
+        a.SerialNumber = "SN-4711"
+        a.UserDefined = "Lager Nord"
+        Assert.True(app.Assets.Save())
+        app.FilterHelper = New SearchAndFilterHelper(app)
+        app.SelectedClient.TreeType = treeType
+        app.SelectedClient.CheckSortNr()
+        Return app
+    End Function
+
+    Private Shared Function NewNode(Of T As {Ixtelix.Data.DataRowObject, New})(list As Ixtelix.Data.DataTableObject(Of T), name As String, parentKey As String) As Object
+        Dim n As Object = list.AddNew()
+        n.Name = name
+        CallByName(n, {"ParentGroupKey", "ParentPlaceKey", "ParentOrgUnitKey"}(n.Type - 1), CallType.Let, parentKey)
+        Assert.True(list.Save())
+        Return n
+    End Function
+
+    Private Shared Function NewAsset(app As Application, name As String, grp As String, subGrp As String, loc As String, subLoc As String, org As String, inv As String, bought As Date, icon As Integer) As Asset
+        Dim a = app.Assets.AddNew()
+        a.Name = name
+        a.GroupKey = grp
+        a.SubGroupKey = subGrp
+        a.PlaceKey = loc
+        a.SubPlaceKey = subLoc
+        a.OrgUnitKey = org
+        a.InventoryNumber = inv
+        a.PurchaseDate = bought
+        a.PurchasePrice = 1000 * icon
+        a.IconIndex = icon
+        Assert.True(app.Assets.Save())
+        Return a
+    End Function
+
+    ''' <summary>The node with the given display name, loading collapsed nodes on the way.</summary>
+    Private Shared Function Node(parent As ITreeNode, name As String) As TreeNode
+        For Each n In parent.Nodes.ToList()
+            n.LoadNodes(False)
+            If n.DisplayName = name Then Return n
+            Dim found = Node(n, name)
+            If found IsNot Nothing Then Return found
+        Next
+        Return Nothing
+    End Function
+
+    Private Shared Function Names(parent As ITreeNode) As String
+        Return String.Join(", ", parent.Nodes.Select(Function(n) $"{n.DisplayName}:{n.SortNr}"))
+    End Function
+
+    <Fact>
+    Public Sub TheGroupTreeLoadsChildrenOnlyWhenANodeIsExpanded()
+        Dim app = Seed(TreeType.Group)
+        Dim client = app.SelectedClient
+        Assert.Equal("Maschinen:1, Fahrzeuge:5", Names(client))
+        Dim maschinen = client.Nodes(0)
+        Assert.Equal(NodeType.Group, maschinen.NodeType)
+        Assert.Equal(2, maschinen.ChildernCount)
+        ' Collapsed: only the placeholder, until the node is expanded.
+        Assert.Equal(-1, maschinen.Nodes.Single().TvType)
+        maschinen.IsExpanded = True
+        Assert.Equal("Drehbänke:2, Fräse Y:4", Names(maschinen))
+        Dim dreh = maschinen.Nodes(0)
+        Assert.Equal(NodeType.SubGroup, dreh.NodeType)
+        dreh.IsExpanded = True
+        Assert.Equal(NodeType.Asset, dreh.Nodes.Single().NodeType)
+        Assert.Equal("INV-003", dreh.Nodes.Single().InventoryNumber)
+        ' The expanded state is stored with the group.
+        app.Groups.Requery()
+        Assert.True(app.Groups.FindByName("Maschinen").Expanded)
+        app.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub LocationAndOrgUnitTreesHangTheSameAssetsUnderTheirPlaces()
+        Dim app = Seed(TreeType.Location)
+        Dim client = app.SelectedClient
+        Assert.Equal("Halle A, Halle B", String.Join(", ", client.Nodes.Select(Function(n) n.DisplayName)))
+        Assert.Equal(NodeType.SubLocation, Node(client, "Raum 1").NodeType)
+        Assert.Equal("Drehbank X:3", Names(Node(client, "Raum 1")))
+        ' Loading the nodes corrects the location sort numbers into tree order.
+        Assert.Equal("Lieferwagen:6, O'Brien's Stapler:7, Anhänger:8", Names(Node(client, "Halle B")))
+        client.TreeType = TreeType.OrgUnit
+        Assert.Equal(NodeType.OrgUnit, client.Nodes(0).NodeType)
+        Assert.Equal("Drehbank X, Fräse Y", String.Join(", ", Node(client, "Produktion").Nodes.Select(Function(n) n.DisplayName)))
+        app.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub HidingRetiredAssetsReloadsTheTreeWithoutIconTwentyFive()
+        Dim app = Seed(TreeType.Group)
+        Dim client = app.SelectedClient
+        Assert.Equal(3, Node(client, "Fahrzeuge").ChildernCount)
+        client.HideRetiredAssets = True
+        Dim fahrzeuge = Node(client, "Fahrzeuge")
+        Assert.Equal(2, fahrzeuge.ChildernCount)
+        Assert.Null(Node(fahrzeuge, "Lieferwagen"))
+        app.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub TheStoredTreeSortSetsSortValuesAndTheSearchOrder()
+        Dim app = Seed(TreeType.Group)
+        Dim refreshed = 0
+        AddHandler app.PropertyChanged, Sub(s, e) If e.PropertyName = "RefreshTree" Then refreshed += 1
+        Dim f = app.FilterHelper
+        For Each mode In {"Sorted", "Sorted nach Anlagenstatus", "Sorted-Inventar", ""}
+            app.AnlProperties.SetPropertyValue("GruppenTVSort", mode, app.ClientNumber, app.BusinessYearNr)
+            app.UpdateTreeSort()
+            Dim stapler = Node(app.SelectedClient, "O'Brien's Stapler")
+            f.SearchRequest = ""
+            f.SearchRequest = "e"
+            Dim hits = String.Join(", ", From i In Enumerable.Range(0, 5) Select f.FindNextAsset().DisplayName)
+            Select Case mode
+                Case "Sorted"
+                    Assert.Equal(TreeSortValue.Alphabetical, app.TreeSort)
+                    Assert.Equal("O'Brien's Stapler", stapler.SortValue)
+                    Assert.Equal("Anhänger, Lieferwagen, O'Brien's Stapler, Fräse Y, Drehbank X", hits)
+                Case "Sorted nach Anlagenstatus"
+                    Assert.Equal(TreeSortValue.AssetStatus, app.TreeSort)
+                    Assert.Equal(AssetStatus.DepreciationNotificationPlan, stapler.SortValue)
+                    Assert.Equal("Anhänger, O'Brien's Stapler, Lieferwagen, Fräse Y, Drehbank X", hits)
+                Case "Sorted-Inventar"
+                    Assert.Equal(TreeSortValue.InventoryNr, app.TreeSort)
+                    Assert.Equal("INV-004", stapler.SortValue)
+                    Assert.Equal("Lieferwagen, O'Brien's Stapler, Anhänger, Fräse Y, Drehbank X", hits)
+                Case Else
+                    Assert.Equal(TreeSortValue.Manually, app.TreeSort)
+                    Assert.Equal(7, stapler.SortValue)
+                    Assert.Equal("Drehbank X, Fräse Y, Lieferwagen, O'Brien's Stapler, Anhänger", hits)
+            End Select
+        Next
+        Assert.Equal(4, refreshed)
+        app.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub AnAssetMovesUnderAnotherGroup()
+        Dim app = Seed(TreeType.Group)
+        Dim client = app.SelectedClient
+        Dim fraese = Node(client, "Fräse Y"), fahrzeuge = Node(client, "Fahrzeuge")
+        Assert.True(fraese.CanDragAndDrop(fahrzeuge))
+        Assert.False(fraese.SameParent(fahrzeuge))
+        fraese.UpdateParentKey(fahrzeuge.Key, TreeType.Group)
+        fraese.UpdateGrouping(fahrzeuge.Key, "", TreeType.Group)
+        client.NewCountForSortNbr()
+        client.LoadNodes(True)
+        Assert.Equal("Drehbänke:2", Names(Node(client, "Maschinen")))
+        Assert.Equal("Fräse Y:5, Lieferwagen:6, O'Brien's Stapler:7, Anhänger:8", Names(Node(client, "Fahrzeuge")))
+        app.Assets.Requery()
+        Dim asset = app.Assets.FindByName("Fräse Y")
+        Assert.Equal(fahrzeuge.Key, asset.GroupKey)
+        Assert.Equal(fahrzeuge.Key, asset.ParentGroupKey)
+        Assert.Equal("", asset.SubGroupKey)
+        app.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub AnAssetDroppedOnAnAssetElsewhereMovesToItsLocation()
+        Dim app = Seed(TreeType.Location)
+        Dim client = app.SelectedClient
+        Dim fraese = Node(client, "Fräse Y"), anhaenger = Node(client, "Anhänger")
+        Assert.True(fraese.CanDragAndDrop(anhaenger))
+        fraese.UpdateParentKey(anhaenger.ParentNode.Key, TreeType.Location)
+        fraese.UpdateGrouping(anhaenger, TreeType.Location)
+        fraese.InsertAtSpecificPosition(anhaenger, client)
+        client.LoadNodes(True)
+        Assert.Equal("Lieferwagen:5, O'Brien's Stapler:6, Anhänger:7, Fräse Y:8", Names(Node(client, "Halle B")))
+        app.Assets.Requery()
+        Assert.Equal(anhaenger.ParentNode.Key, app.Assets.FindByName("Fräse Y").PlaceKey)
+        app.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub CanDragAndDropRefusesTheOwnGroupAndOtherNodeTypes()
+        Dim app = Seed(TreeType.Group)
+        Dim client = app.SelectedClient
+        Dim fraese = Node(client, "Fräse Y")
+        Assert.False(fraese.CanDragAndDrop(Node(client, "Maschinen")))
+        Assert.False(Node(client, "Fahrzeuge").CanDragAndDrop(fraese))
+        Assert.False(fraese.CanDragAndDrop(Nothing))
+        ' A sibling is always a drop target: the node is re-sorted within its parent.
+        Assert.True(fraese.CanDragAndDrop(Node(client, "Drehbänke")))
+        client.TreeType = TreeType.Location
+        Assert.False(Node(client, "Fräse Y").CanDragAndDrop(Node(client, "Halle B")))
+        app.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub ReSortingWithinAParentRenumbersTheNodesBetween()
+        Dim app = Seed(TreeType.Group)
+        Dim client = app.SelectedClient
+        Dim fahrzeuge = Node(client, "Fahrzeuge")
+        Assert.Equal("Lieferwagen:6, O'Brien's Stapler:7, Anhänger:8", Names(fahrzeuge))
+        ' Up: Anhänger takes Lieferwagen's place, the nodes between move down one.
+        Dim anhaenger = Node(fahrzeuge, "Anhänger")
+        Assert.True(anhaenger.SameParent(Node(fahrzeuge, "Lieferwagen")))
+        anhaenger.InsertAtSpecificPosition(Node(fahrzeuge, "Lieferwagen"), client)
+        client.LoadNodes(True)
+        Assert.Equal("Anhänger:6, Lieferwagen:7, O'Brien's Stapler:8", Names(Node(client, "Fahrzeuge")))
+        ' Down: Anhänger takes the Stapler's place, the nodes between move up one.
+        fahrzeuge = Node(client, "Fahrzeuge")
+        Node(fahrzeuge, "Anhänger").InsertAtSpecificPosition(Node(fahrzeuge, "O'Brien's Stapler"), client)
+        client.LoadNodes(True)
+        Assert.Equal("Lieferwagen:6, O'Brien's Stapler:7, Anhänger:8", Names(Node(client, "Fahrzeuge")))
+        app.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub CheckSortNrRenumbersAGappedTreeInTreeOrder()
+        Dim app = Seed(TreeType.Group)
+        Dim client = app.SelectedClient
+        Ixtelix.Columna.Dal.AnlDataSet.GetInstance.ExecuteScalar($"UPDATE [anl_str] SET [astr_sort] = 40 WHERE [astr_key] = '{app.Assets.FindByName("Fräse Y").Key}'")
+        client.LoadNodes(True)
+        Assert.Equal("Drehbänke:2, Fräse Y:40", Names(Node(client, "Maschinen")))
+        client.CheckSortNr()
+        client.LoadNodes(True)
+        Assert.Equal("Drehbänke:2, Fräse Y:4", Names(Node(client, "Maschinen")))
+        Assert.Equal("Lieferwagen:6, O'Brien's Stapler:7, Anhänger:8", Names(Node(client, "Fahrzeuge")))
+        app.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub SearchStepsThroughTheHitsOfEachFieldForwardAndBack()
+        Dim app = Seed(TreeType.Group)
+        Dim f = app.FilterHelper
+        For Each c In {(SearchField.Name, "O'Brien"), (SearchField.PurchaseDate, "01.03.2022"), (SearchField.PurchasePrice, "7000"),
+                       (SearchField.MarketValue, "9100"), (SearchField.InsuranceValue, "16000"), (SearchField.PolicyNr, "POL-77"),
+                       (SearchField.InventoryNr, "INV-004"), (SearchField.SerialNr, "4711"), (SearchField.UserDefined, "Nord")}
+            f.SearchField = c.Item1
+            f.SearchRequest = c.Item2
+            Assert.Equal("O'Brien's Stapler", f.FindNextAsset()?.DisplayName)
+        Next
+        f.SearchField = SearchField.InventoryNr
+        f.SearchRequest = "INV-00"
+        Assert.Equal("Drehbank X", f.FindNextAsset().DisplayName)
+        Assert.Equal("Fräse Y", f.FindNextAsset().DisplayName)
+        Assert.Equal("Ergebnis 2 Von 5 wird angezeigt", f.SearchResultState)
+        Assert.Equal("Drehbank X", f.FindPreviousAsset().DisplayName)
+        Assert.Equal("Anhänger", f.FindPreviousAsset().DisplayName)
+        ' The found node's parents are expanded.
+        Assert.True(Node(app.SelectedClient, "Fahrzeuge").IsExpanded)
+        f.SearchRequest = "nothing like this"
+        Assert.Null(f.FindNextAsset())
+        Assert.Equal("Nichts gefunden", f.SearchResultState)
+        app.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub FiltersShowOnlyTheChosenGroupOrSubKey()
+        Dim app = Seed(TreeType.Group)
+        Dim client = app.SelectedClient
+        Dim f = app.FilterHelper
+        f.TreeTypeFilter = TreeType.Group
+        Assert.Equal("Maschinen, Fahrzeuge", String.Join(", ", f.GroupFilterItems.Select(Function(i) i.Name)))
+        f.SelGroupFilter = f.GroupFilterItems(0)
+        f.RunFilter()
+        Assert.Equal("Maschinen", client.Nodes.Single().DisplayName)
+        Assert.Equal("Drehbänke, Fräse Y", String.Join(", ", Node(client, "Maschinen").Nodes.Select(Function(n) n.DisplayName)))
+        ' A sub key keeps only that sub group and its assets.
+        f.SelSubGroupFilter = f.SubGroupFilterItems.Select(Function(c) c.Value).OfType(Of FilterItem)().Single()
+        f.RunFilter()
+        Assert.Equal("Maschinen / Drehbänke", f.GroupFilterState)
+        Assert.Equal("Drehbänke", Node(client, "Maschinen").Nodes.Single().DisplayName)
+        Assert.Equal("Drehbank X", Node(client, "Drehbänke").Nodes.Single().DisplayName)
+        f.ResetFilters(TreeType.Group)
+        Assert.False(f.IsFilterActive)
+        Assert.Equal(2, client.Nodes.Count)
+        ' Location filter on a sub location.
+        client.TreeType = TreeType.Location
+        f.TreeTypeFilter = TreeType.Location
+        f.SelLocationFilter = f.LocationFilterItems.First(Function(i) i.Name = "Halle A")
+        f.SelSubLocationFilter = f.SubLocationFilterItems.Select(Function(c) c.Value).OfType(Of FilterItem)().Single()
+        f.RunFilter()
+        Assert.Equal("Raum 1", Node(client, "Halle A").Nodes.Single().DisplayName)
+        Assert.Null(Node(client, "Fräse Y"))
+        app.Dispose()
+    End Sub
+
+End Class

@@ -21,9 +21,20 @@ Friend Module ActiveXControlHelpers
         Return ColorTranslator.ToOle(color)
     End Function
 
+    ''' <summary>
+    ''' An OLE colour with the high bit set is a Windows system colour by index (&amp;H8000000F the
+    ''' button face); it is found by name, because Mono's FromOle reads it as an RGB value.
+    ''' </summary>
     Public Function GetColorFromOleColor(oleColor As Integer) As Color
+        Dim index = oleColor And &HFFFFFF
+        If oleColor < 0 AndAlso index < SystemColorNames.Length Then Return Color.FromName(SystemColorNames(index))
         Return ColorTranslator.FromOle(oleColor)
     End Function
+
+    Private ReadOnly SystemColorNames As String() = {"ScrollBar", "Desktop", "ActiveCaption", "InactiveCaption", "Menu", "Window",
+        "WindowFrame", "MenuText", "WindowText", "ActiveCaptionText", "ActiveBorder", "InactiveBorder", "AppWorkspace", "Highlight",
+        "HighlightText", "Control", "ControlDark", "GrayText", "ControlText", "InactiveCaptionText", "ControlLightLight",
+        "ControlDarkDark", "ControlLight", "InfoText", "Info"}
 
     ''' <summary>
     ''' Focus that moves to the host leaves Windows Forms unaware, so the child that had it is

@@ -17,11 +17,15 @@ Module Program
             Console.WriteLine("          client new <name> | year new <from> <to> | list <collection> | setting get|set <name> [value] | copy-asset <key> | files export|import <dir> | deleteref <column> <value>")
             Console.WriteLine("          label settings | label print <assetKey>")
             Console.WriteLine("          fibu init|base|conn|manager|import | fibu export <date> <account> <contra> <text> <amount> [costcentre]")
+            Console.WriteLine("          wpf tree|locations|orgunits|clients|years|modules|licence|contacttypes")
             Console.WriteLine("          locations | orgunits | group new <groupKey> <level> | group edit <key> | account new | account edit|copy <key> [pool]")
             Console.WriteLine("          method new | method edit <id> [viewonly] | manual <methodId> <assetId> <planId> <col> | customfields <groupKey>")
+            Console.WriteLine("          assets | asset <key> | groupdetails <key> | history <assetKey> | plans <assetKey> [C|F|B|M]")
+            Console.WriteLine("          attach <assetId> | bookings <assetKey> | locations-panel")
             Console.WriteLine("          tree <group|location|orgunit> [parentKey] | sort <manual|alphabetical|status|inventory> | move <key> <newParentKey> [tree type] | find <field> <text> [tree type] | filter <group|location|orgunit> <key> [subKey]")
             Console.WriteLine("          topal profile|ranges <cesFile> | topal import <cesFile> [pool-only] | topal connect <server> <captureAccount...> | topal invoices")
             Console.WriteLine("          topal export <cesFile> <docNr|0> <date> <account> <contraAccount> <text> <amount> [costCentre] [compound]")
+            Console.WriteLine("          credi wizard <assetId|0> [groupKey [subGroupKey]] | credi invest|review <assetId> | credi list | credi accounts | credi options")
             Console.WriteLine("          (Topal server side: --topal=PROFILE (Topal) --topal-user=NAME --topal-password=PW --topal-client=N --topal-year=N --topal-range=NAME)")
             Return 2
         End If
@@ -207,6 +211,13 @@ Module Program
             Case "manual"
                 Dim mgr = CreateObject("Columna.ManualDepreciationManager")
                 Console.WriteLine("EditManualMethodValues: " & mgr.EditManualMethodValues(CInt(cmd(1)), CInt(cmd(2)), CInt(cmd(3)), CInt(cmd(4)), app))
+            Case "wpf"
+                ' Mono has no WPF: each window stops where WPF is first needed; the calls are the main program's.
+                Try
+                    If cmd(1) = "contacttypes" Then WpfContactTypes(app) Else Wpf(app, cmd(1))
+                Catch ex As Exception
+                    Console.WriteLine("WPF is not available here: " & ex.GetBaseException().Message)
+                End Try
             Case "customfields"
                 ' Nothing in the parts opens the custom input fields of a group: the main program does.
                 Using frm As New Ixtelix.Columna.Api.UI.FormСustomFields
@@ -215,6 +226,41 @@ Module Program
                     frm.ControlCustomFields1.DataSource = app.CustomFields
                     frm.ShowDialog()
                 End Using
+            Case "assets"
+                ' The asset tree: its buttons open the search and the legend, a double-click an asset or a group.
+                Using frm As New Ixtelix.Columna.Api.UI.FormAssetsTree
+                    frm.ControlAssetsTree1.App = app
+                    frm.ShowDialog()
+                End Using
+            Case "asset"
+                ' The asset window as the tree opens it; closing it asks to save the changes.
+                Using tree As New Ixtelix.Columna.Api.UI.ControlAssetsTree With {.App = app}
+                    tree.OpenAsset(app.Assets.FindByKey(cmd(1)))
+                    Windows.Forms.Application.Run(tree.FormAssetData)
+                End Using
+            Case "groupdetails"
+                Using frm As New Ixtelix.Columna.Api.UI.FormGroupDetails
+                    frm.ControlGroupDetails1.App = app
+                    frm.ControlGroupDetails1.Group = app.Groups.FindByKey(cmd(1))
+                    frm.ShowDialog()
+                End Using
+            Case "history"
+                ' The main program shows an asset's history bookings and saves them after.
+                Using frm As New Ixtelix.Columna.Api.UI.FormHistoryBooking
+                    frm.ControlHistoryBooking1.App = app
+                    frm.ControlHistoryBooking1.Asset = app.Assets.FindByKey(cmd(1))
+                    frm.ShowDialog()
+                End Using
+                Console.WriteLine("Save: " & app.Bookings.Save(False))
+            Case "plans"
+                ' The main program shows an asset's plans, of one ledger if given, and saves them after.
+                Using frm As New Ixtelix.Columna.Api.UI.FormDepreciationPlans
+                    Dim id As Integer = app.Assets.FindByKey(cmd(1)).Id
+                    frm.ControlDepreciationPlans1.DataSource = CType(app.DepreciationPlans, DepreciationPlans).Where(Function(p) p.AssetId = id).ToList()
+                    frm.ControlDepreciationPlans1.Type = If(cmd.Length > 2, cmd(2), Nothing)
+                    frm.ShowDialog()
+                End Using
+                Console.WriteLine("Save: " & app.DepreciationPlans.Save(False))
             Case "fibu"
                 ' The main program talks to the fibu interface through its COM interface.
                 Dim fibu As Ixtelix.Columna.Interface.IColumnaInterface = CreateObject("Columna.ColumnaFibuInterface")
@@ -235,8 +281,25 @@ Module Program
                         Console.WriteLine(app.PoolAccounts.Count & " pool account(s)")
                     Case "export" : Console.WriteLine("ExportBuchung: " & fibu.ExportBuchung(Date.Parse(cmd(2)), cmd(3), cmd(4), cmd(5), CSng(cmd(6)), If(cmd.Length > 7, cmd(7), "")))
                 End Select
+            Case "attach"
+                ' The attachments of an asset (by id); the main program saves them when its window closes.
+                ShowPanel(Function() New Ixtelix.Columna.FileViewer.WrapperCtl.FileViewerWrapperCtrl,
+                          Sub(ctl)
+                              ctl.Application = app
+                              ctl.AssetId = CInt(cmd(1))
+                          End Sub,
+                          Sub(ctl)
+                              Console.WriteLine("HasChanges: " & ctl.HasChanges)
+                              If ctl.HasChanges Then ctl.Save()
+                          End Sub)
+            Case "bookings"
+                ShowPanel(Function() New Ixtelix.Columna.FileViewer.WrapperCtl.BookingWrapperCtrl, Sub(ctl) ctl.InitBookingControl(app, cmd(1)))
+            Case "locations-panel"
+                ShowPanel(Function() New Ixtelix.Columna.FileViewer.WrapperCtl.LocationsWrapperCtrl, Sub(ctl) ctl.InitLocationsControl(app))
             Case "topal"
                 Topal(app, cmd)
+            Case "credi"
+                Credi(app, cmd)
             Case Else
                 Throw New ArgumentException("unknown command " & cmd(0))
         End Select
@@ -246,6 +309,25 @@ Module Program
     ''' The main program drives the Topal import and export over COM and loads open invoices through
     ''' TopalManager; "connect" stores what its Fibu connection and CrediCapture settings store.
     ''' </summary>
+    ''' <summary>The contact types, which the locations manager opens (not on its COM interface).</summary>
+    Private Sub WpfContactTypes(app As Application)
+        Call New Ixtelix.Columna.Api.UI.LocationsOrgUnitsDataManager(app).OpenContactTypesWindow(app)
+    End Sub
+
+    ''' <summary>The window manager's WPF windows, App set first.</summary>
+    Private Sub Wpf(app As Application, window As String)
+        Dim wm As New Ixtelix.Columna.Api.UI.WindowManager With {.App = app}
+        Select Case window
+            Case "tree" : wm.OpenAssetTreeWindow()
+            Case "locations" : wm.OpenLocationsWindow()
+            Case "orgunits" : wm.OpenOrgUnitsWindow()
+            Case "clients" : wm.OpenClientWindow()
+            Case "years" : wm.OpenBusinessYearsWindow()
+            Case "modules" : Console.WriteLine("OpenActivatedModulesWindow: " & wm.OpenActivatedModulesWindow())
+            Case "licence" : wm.OpenLicenseInformationWindow()
+        End Select
+    End Sub
+
     Private Sub Topal(app As Object, cmd As String())
         Select Case cmd(1)
             Case "connect"
@@ -294,6 +376,75 @@ Module Program
                 End Select
                 topal.Dispose()
         End Select
+    End Sub
+
+    ''' <summary>
+    ''' CrediCapture as the main program opens it: the COM form manager for the takeover wizard, the
+    ''' investments and the review of an asset (its events printed), the ActiveX list, accounts and
+    ''' options controls in a window of its own (the options are saved when it closes).
+    ''' </summary>
+    Private Sub Credi(app As Application, cmd As String())
+        Dim credi As Ixtelix.Columna.CrediCapture.UI.FormManager = CreateObject("Columna.CrediCapture")
+        credi.Application = app
+        credi.Manager = New Ixtelix.Columna.CrediCapture.Manager With {.Application = app}
+        AddHandler credi.CrediCaptureStartWizard, Sub() Console.WriteLine("CrediCaptureStartWizard")
+        AddHandler credi.CrediCaptureProgress, Sub(id As String, assetId As Integer, ByRef cancel As Boolean) Console.WriteLine($"CrediCaptureProgress: invoice {id}, new asset {assetId}")
+        AddHandler credi.CrediCaptureEndWizard, Sub(canceled) Console.WriteLine("CrediCaptureEndWizard: canceled " & canceled)
+        Select Case cmd(1)
+            Case "wizard"
+                Console.WriteLine("StartCrediCapture: " & credi.StartCrediCapture(CInt(cmd(2)), If(cmd.Length > 3, cmd(3), ""), If(cmd.Length > 4, cmd(4), ""), 0))
+            Case "invest"
+                Console.WriteLine("New bookings: " & String.Join(", ", If(credi.TakeInvestmentsFromOP(0, CInt(cmd(2))), {})))
+            Case "review"
+                credi.GetOpenInvoicesByAsset(CInt(cmd(2)))
+            Case Else
+                Dim ctl = CreateObject(If(cmd(1) = "list", "Columna.ControlOpenInvoices", If(cmd(1) = "accounts", "Columna.ControlCrediCaptureAccounts", "Taldadex.CtrlOverTakeOptWithGroups")))
+                Using frm As New Windows.Forms.Form With {.Text = "CrediCapture", .ClientSize = ctl.Size}
+                    ctl.Dock = Windows.Forms.DockStyle.Fill
+                    frm.Controls.Add(ctl)
+                    Select Case cmd(1)
+                        Case "list"
+                            ctl.OpenInvoices = app.OpenInvoices
+                            ctl.CrediCaptureAccounts = app.CrediCaptureAccounts
+                        Case "accounts"
+                            ctl.PoolAccounts = app.PoolAccounts
+                            ctl.CrediCaptureAccounts = app.CrediCaptureAccounts
+                        Case Else
+                            ctl.Application = app
+                            ctl.OverTakeOptions = credi.Manager.OverTakeOptions
+                            AddHandler frm.FormClosing, Sub() credi.Manager.SaveOverTakeOptions()
+                    End Select
+                    frm.ShowDialog()
+                End Using
+        End Select
+        For Each inv As OpenInvoice In app.OpenInvoices
+            Console.WriteLine($"{inv.Id}: {inv.CreditorName}, {inv.Text}, {inv.AmountExclVAT:0.00} (show {inv.Show}, taken over {inv.OverTaken} by asset {inv.AssetId} as {inv.AcceptedAccountingType})")
+        Next
+        For Each acc As CrediCaptureAccount In app.CrediCaptureAccounts
+            Console.WriteLine($"CrediCapture account {acc.Id} {acc.Name}")
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' The main program creates the ActiveX panels (004, Columna.FileViewerWrapperCtrl, .BookingWrapperCtrl,
+    ''' .LocationsWrapperCtrl) in a window of its own and sizes them with PBResize. They host WPF views
+    ''' through WindowsFormsIntegration, which Mono lacks: there the panel is not created, which is printed.
+    ''' </summary>
+    Private Sub ShowPanel(create As Func(Of Object), init As Action(Of Object), Optional closing As Action(Of Object) = Nothing)
+        Dim ctl As Object
+        Try
+            ctl = create()
+        Catch ex As TypeLoadException
+            Console.WriteLine("Panel not created: " & ex.Message)
+            Return
+        End Try
+        Using frm As New Windows.Forms.Form With {.Text = ctl.GetType().Name, .ClientSize = New Drawing.Size(800, 480)}
+            frm.Controls.Add(ctl)
+            init(ctl)
+            ctl.PBResize(frm.ClientSize.Width, frm.ClientSize.Height)
+            If closing IsNot Nothing Then AddHandler frm.FormClosing, Sub() closing(ctl)
+            frm.ShowDialog()
+        End Using
     End Sub
 
     ''' <summary>Opens the tree as the tree view does: shared filter helper, tree type, sort-number check.</summary>

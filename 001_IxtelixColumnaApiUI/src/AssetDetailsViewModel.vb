@@ -53,7 +53,7 @@ Public Class AssetDetailsViewModel
         Set(ByVal value As Asset)
             ' Assigning the same asset again raises no event and keeps the current selection
             ' indexes.
-            If Not (_asset = value) Then
+            If Not (_asset Is value) Then
                 _asset = value
                 OnPropertyChanged("Asset")
             End If
@@ -128,11 +128,11 @@ Public Class AssetDetailsViewModel
         Me.locationList.Clear()
         ' Only locations whose parent key equals the selected client's node key are listed, i.e.
         ' the client's top level.
-        For Each item In Me.App.Locations.Where(Function(itm) String.Equals(itm.ParentPlaceKey, Me.App.SelectedClient.ITreeNode_Key))
+        For Each item In Me.App.Locations.Where(Function(itm) String.Equals(itm.ParentPlaceKey, Me.App.SelectedClient.Key))
             Me.locationList.Add(item)
         Next
         Me.orgUnitList.Clear()
-        For Each item In Me.App.OrganizationalUnits.Where(Function(itm) String.Equals(itm.ParentOrgUnitKey, Me.App.SelectedClient.ITreeNode_Key))
+        For Each item In Me.App.OrganizationalUnits.Where(Function(itm) String.Equals(itm.ParentOrgUnitKey, Me.App.SelectedClient.Key))
             Me.orgUnitList.Add(item)
         Next
         ' Sub-lists depend on the asset's current location and unit, so they are rebuilt after the

@@ -16,12 +16,12 @@ Public Class AssetTreeTemplateSelector
         If node Is Nothing Then Return Nothing
 
         Select Case node.NodeType
-            Case NodeType.Anlage, NodeType.AnlageGruppen, NodeType.Gruppe, NodeType.Teilanlage, NodeType.Varianten
+            Case NodeType.Client, NodeType.Group, NodeType.SubGroup
                 ' FindResource throws if the key cannot be found from this element.
                 Return element.FindResource("TreeNodeTemplate")
-            Case NodeType.Location, NodeType.CostCenter
+            Case NodeType.Location, NodeType.SubLocation, NodeType.OrgUnit, NodeType.SubOrgUnit
                 Return element.FindResource("GroupTreeNodeTemplate")
-            Case NodeType.SearchResult, NodeType.SearchAsset
+            Case NodeType.Asset, NodeType.SubAsset
                 Return element.FindResource("AssetTreeNodeTemplate")
             Case Else
                 ' Nothing lets WPF fall back to its default template.

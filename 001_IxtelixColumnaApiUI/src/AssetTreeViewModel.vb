@@ -24,7 +24,7 @@ Public Class AssetTreeViewModel
     Private WithEvents _app As Application
     Private _treeItemsSource As ObservableCollection(Of ITreeNode)
     Private _selNode As ITreeNode
-    Private _treeType As TreeType = TreeType.Technical
+    Private _treeType As TreeType = TreeType.Group
     Private AssetDetWin As Window
     Private NodeDetWin As Window
     Private AdvancedSearchWin As Window
@@ -55,7 +55,7 @@ Public Class AssetTreeViewModel
         _app = app
         ' This matches the TreeType field's initial value, so the client and the view model
         ' start on the same tree type.
-        Client.TreeType = TreeType.Technical
+        Client.TreeType = TreeType.Group
         _AssetDetViewModel = New AssetDetailsViewModel(app)
         _NodeDetViewModel = New NodeDetailsViewModel(app)
         _SearchAndFilterHelper = New SearchAndFilterHelper(app)
@@ -191,12 +191,12 @@ Public Class AssetTreeViewModel
         If SelNode Is Nothing Then Return
         UIServices.SetBusyState()
         Select Case SelNode.NodeType
-            Case NodeType.Group, NodeType.SubGroup, NodeType.Location, NodeType.SubLocation, NodeType.Organization, NodeType.SubOrganization, NodeType.ProductNode
+            Case NodeType.Group, NodeType.SubGroup, NodeType.Location, NodeType.SubLocation, NodeType.OrgUnit, NodeType.SubOrgUnit, NodeType.Client
                 ' The host is told to close its own detail window before the node window
                 ' opens, whether or not noCallPB is set.
                 OnCloseDetWinClick()
                 OpenNodeDetails(SelNode)
-            Case NodeType.AssetDirect, NodeType.SubAssetDirect
+            Case NodeType.Asset, NodeType.SubAsset
                 ' When noCallPB is clear, the asset window is left to the host through
                 ' AssetClick, and any open node window is closed first.
                 If noCallPB Then
@@ -218,7 +218,7 @@ Public Class AssetTreeViewModel
             If AssetDetWin IsNot Nothing Then AssetDetWin.Close()
             OnBeforeOpenNodeDetails()
             NodeDetViewModel.SelNode = node
-            NodeDetWin = WindowManager.OpenWindow(Of NodeDetailsWindow)(NodeDetViewModel, False, "", Nothing, False)
+            NodeDetWin = Ixtelix.Common.UI.WindowManager.OpenWindow(Of NodeDetailsWindow)(NodeDetViewModel, False, "", Nothing, False)
             NodeDetWin.Topmost = True
             ' A WPF window shown modelessly from a Windows Forms host needs this call to
             ' receive keyboard input.
@@ -231,7 +231,7 @@ Public Class AssetTreeViewModel
         UIServices.SetBusyState()
         If NodeDetWin IsNot Nothing Then NodeDetWin.Close()
         AssetDetViewModel.Asset = selAsset
-        AssetDetWin = WindowManager.OpenWindow(Of AssetDetailsWindow)(AssetDetViewModel, False, "", Nothing, False)
+        AssetDetWin = Ixtelix.Common.UI.WindowManager.OpenWindow(Of AssetDetailsWindow)(AssetDetViewModel, False, "", Nothing, False)
         ' A WPF window shown modelessly from a Windows Forms host needs this call to receive
         ' keyboard input.
         ElementHost.EnableModelessKeyboardInterop(AssetDetWin)
@@ -294,7 +294,7 @@ Public Class AssetTreeViewModel
         SelNode?.ResetNodes()
         ' A renamed or added group changes the technical filter list, which is why it is
         ' refreshed after the save.
-        SearchAndFilterHelper.UpdateFilterItems(TreeType.Technical)
+        SearchAndFilterHelper.UpdateFilterItems(TreeType.Group)
         ' -1 recounts sort numbers with no pending value.
         Client.NewCountForSortNbr(-1, True)
         UIHelper.RemoveWaitCursor
@@ -501,7 +501,7 @@ Public Class AssetTreeViewModel
         ' Search fields are cleared before the window opens. The window uses this view model
         ' as its data context.
         SearchAndFilterHelper.ResetSearchFields()
-        AdvancedSearchWin = WindowManager.OpenWindow(Of AdvancedSearchWindow)(Me, False, "", Nothing, False)
+        AdvancedSearchWin = Ixtelix.Common.UI.WindowManager.OpenWindow(Of AdvancedSearchWindow)(Me, False, "", Nothing, False)
         ElementHost.EnableModelessKeyboardInterop(AdvancedSearchWin)
     End Sub
 
@@ -607,9 +607,9 @@ Public Class AssetTreeViewModel
         ' together. Any other value resets only that tree's filter. The command parameter must
         ' convert to a TreeType.
         If filterTreeType = TreeType.None Then
-            SearchAndFilterHelper.ResetFilters(TreeType.Technical)
-            SearchAndFilterHelper.ResetFilters(TreeType.Geographical)
-            SearchAndFilterHelper.ResetFilters(TreeType.Organizational)
+            SearchAndFilterHelper.ResetFilters(TreeType.Group)
+            SearchAndFilterHelper.ResetFilters(TreeType.Location)
+            SearchAndFilterHelper.ResetFilters(TreeType.OrgUnit)
         Else
             SearchAndFilterHelper.ResetFilters(filterTreeType)
         End If
@@ -634,7 +634,7 @@ Public Class AssetTreeViewModel
                                                   ' technical view. The geographical and
                                                   ' organisational views are read-only for these
                                                   ' commands.
-                                                  If TreeType <> TreeType.Technical Then Return False
+                                                  If TreeType <> TreeType.Group Then Return False
                                                   Return True
                                               End Function)
             Return _MenuCopy
@@ -690,7 +690,7 @@ Public Class AssetTreeViewModel
                                          MenuDelete()
                                      End Sub, Function()
                                                   If App.IsViewOnly Then Return False
-                                                  If TreeType <> TreeType.Technical Then Return False
+                                                  If TreeType <> TreeType.Group Then Return False
                                                   If SelNode Is Nothing Then Return False
                                                   ' Only leaf nodes can be deleted, so a group or
                                                   ' asset that still has visible children is refused.
@@ -709,7 +709,7 @@ Public Class AssetTreeViewModel
         CloseDetailsWindow()
         Dim deleted As Boolean
         Select Case SelNode.NodeType
-            Case NodeType.AssetDirect, NodeType.SubAssetDirect
+            Case NodeType.Asset, NodeType.SubAsset
                 Dim assetToDelete = App.Assets.ItemById(SelNode.Id)
                 If assetToDelete IsNot Nothing Then
                     assetToDelete.Delete()
@@ -726,7 +726,7 @@ Public Class AssetTreeViewModel
                     ' Groups, locations and organisational units appear as filter items of
                     ' their own tree type, so only that tree's list is refreshed. Asset
                     ' deletions need no refresh.
-                    SearchAndFilterHelper.UpdateFilterItems(TreeType.Technical)
+                    SearchAndFilterHelper.UpdateFilterItems(TreeType.Group)
                 End If
             Case NodeType.Location, NodeType.SubLocation
                 Dim locationToDelete = App.Locations.ItemById(SelNode.Id)
@@ -734,15 +734,15 @@ Public Class AssetTreeViewModel
                     locationToDelete.Delete()
                     App.Locations.Save(False)
                     deleted = True
-                    SearchAndFilterHelper.UpdateFilterItems(TreeType.Geographical)
+                    SearchAndFilterHelper.UpdateFilterItems(TreeType.Location)
                 End If
-            Case NodeType.Organization, NodeType.SubOrganization
+            Case NodeType.OrgUnit, NodeType.SubOrgUnit
                 Dim orgUnitToDelete = App.OrganizationalUnits.ItemById(SelNode.Id)
                 If orgUnitToDelete IsNot Nothing Then
                     orgUnitToDelete.Delete()
                     App.OrganizationalUnits.Save(False)
                     deleted = True
-                    SearchAndFilterHelper.UpdateFilterItems(TreeType.Organizational)
+                    SearchAndFilterHelper.UpdateFilterItems(TreeType.OrgUnit)
                 End If
         End Select
         If deleted Then
@@ -765,7 +765,7 @@ Public Class AssetTreeViewModel
                                          MenuAddGroup()
                                      End Sub, Function()
                                                   If App.IsViewOnly Then Return False
-                                                  If TreeType <> TreeType.Technical Then Return False
+                                                  If TreeType <> TreeType.Group Then Return False
                                                   Return True
                                               End Function)
             Return _MenuAddGroup
@@ -790,7 +790,7 @@ Public Class AssetTreeViewModel
                 If parentNode IsNot Nothing Then AddGroupNode(parentNode)
             Case NodeType.SubGroup
                 AddGroupNode(SelNode.ParentNode)
-            Case NodeType.ProductNode
+            Case NodeType.Client
                 AddGroupNode(SelNode)
         End Select
         UIHelper.RemoveWaitCursor
@@ -805,7 +805,7 @@ Public Class AssetTreeViewModel
                                          MenuAddAsset()
                                      End Sub, Function()
                                                   If App.IsViewOnly Then Return False
-                                                  If TreeType <> TreeType.Technical Then Return False
+                                                  If TreeType <> TreeType.Group Then Return False
                                                   Return True
                                               End Function)
             Return _MenuAddAsset
@@ -819,7 +819,7 @@ Public Class AssetTreeViewModel
             Dim newAsset As Asset = App.Assets.AddNew()
             Dim parentNode As ITreeNode = Nothing
             Select Case SelNode.NodeType
-                Case NodeType.AssetDirect
+                Case NodeType.Asset
                     newAsset.GroupKey = SelNode.GroupKey
                     newAsset.SubGroupKey = SelNode.SubGroupKey
                     parentNode = SelNode.ParentNode
@@ -853,7 +853,7 @@ Public Class AssetTreeViewModel
             UIHelper.RemoveWaitCursor
         Else
             Select Case SelNode.NodeType
-                Case NodeType.AssetDirect
+                Case NodeType.Asset
                     OnMenuNewAssetClick(SelNode.ParentGroupKey, SelNode.GroupKey, SelNode.SubGroupKey)
                     SelNode.ParentNode.ChildernCount += 1
                     ' This adds SelNode's own ChildernCount plus one, although the increment
@@ -883,7 +883,7 @@ Public Class AssetTreeViewModel
                                          MenuAddSubAsset()
                                      End Sub, Function()
                                                   If App.IsViewOnly Then Return False
-                                                  If TreeType <> TreeType.Technical Then Return False
+                                                  If TreeType <> TreeType.Group Then Return False
                                                   Return True
                                               End Function)
             Return _MenuAddSubAsset
@@ -905,10 +905,10 @@ Public Class AssetTreeViewModel
             ' For example, GrpOrder1 300 with ChildernCount going from 2 to 3 gives Order1
             ' 303.
             newSubAsset.Order1 = SelNode.GrpOrder1 + SelNode.ChildernCount
-            If SelNode.NodeType = NodeType.AssetDirect Then
+            If SelNode.NodeType = NodeType.Asset Then
                 newSubAsset.ParentAssetKey = SelNode.Key
                 parentNode = SelNode
-            ElseIf SelNode.NodeType = NodeType.SubAssetDirect Then
+            ElseIf SelNode.NodeType = NodeType.SubAsset Then
                 newSubAsset.ParentAssetKey = SelNode.ParentNode.Key
                 parentNode = SelNode.ParentNode
             End If
@@ -932,9 +932,9 @@ Public Class AssetTreeViewModel
         Else
             newPbAssetSortNr = SelNode.GetSortNr(True)
             Select Case SelNode.NodeType
-                Case NodeType.AssetDirect
+                Case NodeType.Asset
                     OnMenuNewSubAssetClick(SelNode.Key, SelNode.GroupKey, SelNode.SubGroupKey)
-                Case NodeType.SubAssetDirect
+                Case NodeType.SubAsset
                     OnMenuNewSubAssetClick(SelNode.ParentGroupKey, SelNode.GroupKey, SelNode.SubGroupKey)
             End Select
         End If
@@ -949,7 +949,7 @@ Public Class AssetTreeViewModel
                                          MenuTakeFromAccounting()
                                      End Sub, Function()
                                                   If App.IsViewOnly Then Return False
-                                                  If TreeType <> TreeType.Technical Then Return False
+                                                  If TreeType <> TreeType.Group Then Return False
                                                   Return True
                                               End Function)
             Return _MenuTakeFromAccounting
@@ -969,7 +969,7 @@ Public Class AssetTreeViewModel
                                          MenuInventorySchema()
                                      End Sub, Function()
                                                   If App.IsViewOnly Then Return False
-                                                  If TreeType <> TreeType.Technical Then Return False
+                                                  If TreeType <> TreeType.Group Then Return False
                                                   Return True
                                               End Function)
             Return _MenuInventorySchema
@@ -989,7 +989,7 @@ Public Class AssetTreeViewModel
                                          MenuManageInventory()
                                      End Sub, Function()
                                                   If App.IsViewOnly Then Return False
-                                                  If TreeType <> TreeType.Technical Then Return False
+                                                  If TreeType <> TreeType.Group Then Return False
                                                   Return True
                                               End Function)
             Return _MenuManageInventory
@@ -1009,7 +1009,7 @@ Public Class AssetTreeViewModel
                                          MenuDeprctSchedules()
                                      End Sub, Function()
                                                   If App.IsViewOnly Then Return False
-                                                  If TreeType <> TreeType.Technical Then Return False
+                                                  If TreeType <> TreeType.Group Then Return False
                                                   Return True
                                               End Function)
             Return _MenuDeprctSchedules
@@ -1029,7 +1029,7 @@ Public Class AssetTreeViewModel
                                          MenuNotifictnPlans()
                                      End Sub, Function()
                                                   If App.IsViewOnly Then Return False
-                                                  If TreeType <> TreeType.Technical Then Return False
+                                                  If TreeType <> TreeType.Group Then Return False
                                                   Return True
                                               End Function)
             Return _MenuNotifictnPlans
@@ -1049,7 +1049,7 @@ Public Class AssetTreeViewModel
                                          MenuCheckInOut()
                                      End Sub, Function()
                                                   If App.IsViewOnly Then Return False
-                                                  If TreeType <> TreeType.Technical Then Return False
+                                                  If TreeType <> TreeType.Group Then Return False
                                                   Return True
                                               End Function)
             Return _MenuCheckInOut

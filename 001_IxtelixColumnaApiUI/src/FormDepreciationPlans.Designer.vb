@@ -32,7 +32,7 @@ Partial Class FormDepreciationPlans
         '
         'ControlDepreciationPlans1
         '
-        Me.ControlDepreciationPlans1.DataSource = GetType(Global.Ixtelix.Columna.Dal.DepreciationPlans)
+        Me.ControlDepreciationPlans1.DataSource = GetType(Global.Ixtelix.Columna.Api.DepreciationPlans)
         Me.ControlDepreciationPlans1.Location = New System.Drawing.Point(0, -1)
         Me.ControlDepreciationPlans1.Name = "ControlDepreciationPlans1"
         Me.ControlDepreciationPlans1.Size = New System.Drawing.Size(720, 536)
@@ -72,7 +72,7 @@ Partial Class FormDepreciationPlans
         Me.ResumeLayout(False)
 
     End Sub
-    Friend WithEvents ControlDepreciationPlans1 As ControlDepreciationPlans
+    Public WithEvents ControlDepreciationPlans1 As ControlDepreciationPlans
     Private WithEvents FormStateSaver1 As Ixtelix.Utilities.PositionSaver.FormStateSaver
     Friend WithEvents cmdClose As System.Windows.Forms.Button
     Friend WithEvents TxtLabelProvider1 As Ixtelix.TextTranslation.Component.TxtLabelProvider

@@ -53,6 +53,6 @@ Partial Class FormGroupDetails
         Me.ResumeLayout(False)
 
     End Sub
-    Friend WithEvents ControlGroupDetails1 As ControlGroupDetails
+    Public WithEvents ControlGroupDetails1 As ControlGroupDetails
     Private WithEvents FormStateSaver1 As FormStateSaver
 End Class

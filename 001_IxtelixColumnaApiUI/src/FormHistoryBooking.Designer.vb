@@ -66,7 +66,7 @@ Partial Class FormHistoryBooking
         Me.ResumeLayout(False)
 
     End Sub
-    Friend WithEvents ControlHistoryBooking1 As ControlHistoryBooking
+    Public WithEvents ControlHistoryBooking1 As ControlHistoryBooking
     Friend WithEvents cmdClose As System.Windows.Forms.Button
     Friend WithEvents FormStateSaver1 As Ixtelix.Utilities.PositionSaver.FormStateSaver
 End Class

@@ -210,9 +210,10 @@ Public Class InventarItem
                             End If
                     End Select
                     ' This is reached only when the input passed its check, so a rejected value is
-                    ' never added. The new value is not assigned to this item's CustomFieldValue.
+                    ' never added.
                     fv.AttachmentId = AssetId
                     App.CustomFieldValues.Add(fv)
+                    CustomFieldValue = fv
                 End If
 
             Catch ex As Exception

@@ -27,6 +27,22 @@ End Interface
 Public Class LocationsOrgUnitsDataManager
     Implements Ixtelix.Columna.Api.UI.ILocationsOrgUnitsDataManager
 
+    Private _app As Application
+
+#Region " Constructor "
+
+    ''' <summary>
+    ''' COM creates the manager through its ProgId, without an application.
+    ''' </summary>
+    Public Sub New()
+    End Sub
+
+    Public Sub New(app As Application)
+        _app = app
+    End Sub
+
+#End Region
+
 #Region " Menu Properties "
 
     Public Sub OpenFormLocations(ByVal app As Application) Implements ILocationsOrgUnitsDataManager.OpenFormLocations
@@ -94,5 +110,17 @@ Public Class LocationsOrgUnitsDataManager
 
 #End Region
 
+    ''' <summary>
+    ''' Not on the COM interface. Every call opens another window with no reuse check. The view
+    ''' model and Tag come from _app, while the owner is the main window of a WPF host, if any.
+    ''' </summary>
+    Public Sub OpenContactTypesWindow(app As Application)
+        Dim win = New ContactTypesWindow With {
+            .DataContext = New ContactTypesViewModel(_app),
+            .Owner = System.Windows.Application.Current?.MainWindow,
+            .Tag = _app
+            }
+        win.Show()
+    End Sub
 
 End Class

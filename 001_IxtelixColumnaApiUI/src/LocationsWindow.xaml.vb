@@ -25,8 +25,8 @@ Partial Public Class LocationsWindow
         ' The top-level list is saved first, then each top location's sub-location list. Only
         ' lists reporting changes are saved.
         If vm.Locations.HasChanges Then vm.Locations.Save(False)
-        For Each top In vm.Locations
-            If top.SubLocations.HasChanges Then top.SubLocations.Save(False)
+        For Each topLocation In vm.Locations
+            If topLocation.SubLocations.HasChanges Then topLocation.SubLocations.Save(False)
         Next
 
         WinStateSaver.Current.SetWindowSizeAndPosition(Me)

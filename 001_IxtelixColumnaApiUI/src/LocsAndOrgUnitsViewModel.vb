@@ -277,7 +277,7 @@ Public Class LocsAndOrgUnitsViewModel
         UIHelper.SetWaitCursor()
         Dim _newOrgUnit As OrganizationalUnit = App.RootOrgUnits.AddNew()
         ' New top-level units are placed under the selected client's node key.
-        _newOrgUnit.ParentOrgUnitKey = App.SelectedClient.ITreeNode_Key
+        _newOrgUnit.ParentOrgUnitKey = App.SelectedClient.Key
         _newOrgUnit.IconIndex = 15
         _newOrgUnit.Order3 = _newOrgUnit.GetSortNr()
         SelOrgUnit = _newOrgUnit
@@ -347,7 +347,7 @@ Public Class LocsAndOrgUnitsViewModel
         UIHelper.SetWaitCursor()
         Dim _newLocation As Location = App.RootLocations.AddNew()
         ' New top-level locations are placed under the selected client's node key.
-        _newLocation.ParentPlaceKey = App.SelectedClient.ITreeNode_Key
+        _newLocation.ParentPlaceKey = App.SelectedClient.Key
         _newLocation.IconIndex = 13
         _newLocation.Order2 = _newLocation.GetSortNr()
         SelLocation = _newLocation

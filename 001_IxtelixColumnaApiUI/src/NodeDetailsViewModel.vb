@@ -247,15 +247,15 @@ Public Class NodeDetailsViewModel
     ''' </summary>
     Private Sub DefineColumnNames()
         Select Case Me.Client.TreeType
-            Case TreeType.Locations
+            Case TreeType.Group
                 ParentKey = "[astr_vat_1]"
                 GrpKey = "[astr_gnr]"
                 SubGrpKey = "[astr_gnr2]"
-            Case TreeType.Groups
+            Case TreeType.Location
                 ParentKey = "[astr_vat_2]"
                 GrpKey = "[astr_sta]"
                 SubGrpKey = "[astr_substa]"
-            Case TreeType.OrgUnits
+            Case TreeType.OrgUnit
                 ParentKey = "[astr_vat_3]"
                 GrpKey = "[astr_org]"
                 SubGrpKey = "[astr_suborg]"

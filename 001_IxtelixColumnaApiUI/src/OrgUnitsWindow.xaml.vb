@@ -25,8 +25,8 @@ Partial Public Class OrgUnitsWindow
         ' The top-level list is saved first, then each top unit's sub-unit list. Only lists
         ' reporting changes are saved.
         If vm.OrganizationalUnits.HasChanges Then vm.OrganizationalUnits.Save(False)
-        For Each top In vm.OrganizationalUnits
-            If top.SubOrganizationalUnits.HasChanges Then top.SubOrganizationalUnits.Save(False)
+        For Each topUnit In vm.OrganizationalUnits
+            If topUnit.SubOrganizationalUnits.HasChanges Then topUnit.SubOrganizationalUnits.Save(False)
         Next
 
         WinStateSaver.Current.SetWindowSizeAndPosition(Me)

@@ -14,9 +14,9 @@ Imports Ixtelix.Windows.Tools
 <System.Runtime.InteropServices.Guid("EE889B56-3C3C-4EBE-8E49-E4FD0074782F")>
 <System.Runtime.InteropServices.ClassInterface(System.Runtime.InteropServices.ClassInterfaceType.None)>
 <System.Runtime.InteropServices.ComVisible(True)>
-<System.Runtime.InteropServices.ComDefaultInterface(GetType(Api.IWindowManager))>
+<System.Runtime.InteropServices.ComDefaultInterface(GetType(IWindowManager))>
 Public Class WindowManager
-    Implements Api.IWindowManager
+    Implements IWindowManager
     Implements IDisposable
 
     Dim assetTreeWin As System.Windows.Window

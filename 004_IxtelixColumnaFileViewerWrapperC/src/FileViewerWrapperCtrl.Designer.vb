@@ -22,7 +22,7 @@ Partial Class FileViewerWrapperCtrl
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
         Me.ElementHost1 = New System.Windows.Forms.Integration.ElementHost()
-        Me.FileViewerControl1 = New Global.Ixtelix.Columna.FileViewer.FileViewerControl()
+        Me.FileViewerControl1 = New Global.Ixtelix.Columna.FileViewer.FileViewerPanel()
         Me.SuspendLayout()
         '
         'ElementHost1
@@ -46,6 +46,6 @@ Partial Class FileViewerWrapperCtrl
     End Sub
 
     Friend WithEvents ElementHost1 As System.Windows.Forms.Integration.ElementHost
-    Friend FileViewerControl1 As Global.Ixtelix.Columna.FileViewer.FileViewerControl
+    Friend FileViewerControl1 As Global.Ixtelix.Columna.FileViewer.FileViewerPanel
 
 End Class

@@ -77,9 +77,9 @@ Public Class FileViewerWrapperCtrl
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
     Public ReadOnly Property HasChanges As Boolean
         Get
-            ' This depends on ElementHost1.Child remaining a FileViewerControl. Any other type
+            ' This depends on ElementHost1.Child remaining a FileViewerPanel. Any other type
             ' throws InvalidCastException, and Nothing throws NullReferenceException.
-            Return CType(ElementHost1.Child, FileViewerControl).HasChanges
+            Return CType(ElementHost1.Child, FileViewerPanel).HasChanges
         End Get
     End Property
 
@@ -106,7 +106,7 @@ Public Class FileViewerWrapperCtrl
     End Sub
 
     Public Sub Save()
-        CType(ElementHost1.Child, FileViewerControl).Save()
+        CType(ElementHost1.Child, FileViewerPanel).Save()
     End Sub
 
     Public Sub MinSize(newWidth As Long, newHeight As Long)
@@ -243,7 +243,7 @@ Public Class FileViewerWrapperCtrl
         ActiveXControlHelpers.HandleFocus(Me)
     End Sub
 
-    <Security.Permissions.SecurityPermission(Security.Permissions.SecurityAction.LinkDemand, Flags:=Security.Permissions.SecurityPermissionFlag.UnmanagedCode)>
+    <System.Security.Permissions.SecurityPermission(System.Security.Permissions.SecurityAction.LinkDemand, Flags:=System.Security.Permissions.SecurityPermissionFlag.UnmanagedCode)>
     Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
         ' 7 = WM_SETFOCUS, 528 = WM_PARENTNOTIFY, 513 = WM_LBUTTONDOWN, 516 = WM_RBUTTONDOWN, 2 = WM_DESTROY
         If m.Msg = 7 Then

@@ -22,7 +22,7 @@ Public Class LocationsWrapperCtrl
     ''' <summary>
     ''' An instance of the usercontrol to host
     ''' </summary>
-    Private LocsControl As LocationsControl
+    Private LocsControl As LocsAndOrgUnitsControl
 
     ''' <summary>
     ''' The view model bound to the hosted control
@@ -46,7 +46,7 @@ Public Class LocationsWrapperCtrl
             Exit Sub
         End If
 
-        LocsControl = New LocationsControl
+        LocsControl = New LocsAndOrgUnitsControl
         Me.SuspendLayout()
         ' Attaching the child between SuspendLayout and ResumeLayout keeps layout from running
         ' part way through.

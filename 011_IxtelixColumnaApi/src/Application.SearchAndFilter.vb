@@ -697,7 +697,7 @@ Public Class SearchAndFilterHelper
     ''' Setting the cache to Nothing and raising the change makes bound controls read the property
     ''' again, which reloads the items from the database.
     ''' </summary>
-    Friend Sub UpdateFilterItems(filtertype As TreeType)
+    Public Sub UpdateFilterItems(filtertype As TreeType)
         Select Case filtertype
             Case TreeType.Group
                 _groupFilterItems = Nothing
@@ -825,7 +825,7 @@ Public Class SearchAndFilterHelper
     ''' explicit ClearResults covers the case where the field already was PurchaseDate and no change
     ''' was raised.
     ''' </summary>
-    Friend Sub ResetSearchFields()
+    Public Sub ResetSearchFields()
         SearchRequest = String.Empty
         SearchField = SearchField.PurchaseDate
         ClearResults()

@@ -1621,12 +1621,12 @@ Public Class Application
         RefreshTree = True
     End Sub
 
-    Friend Function GetLanguageCode() As String
+    Public Function GetLanguageCode() As String
         Dim lang As String = Registry.GetValue("HKEY_CURRENT_USER\SOFTWARE\IXTELIX\ANLAGE\Projekt", "Sprache", Nothing)
         Return lang
     End Function
 
-    Friend Sub ResetContactTypesCollection()
+    Public Sub ResetContactTypesCollection()
         RemoveCollection("ContactTypesCollection", True)
     End Sub
 

@@ -154,7 +154,7 @@ Public Class Asset
     ''' is raised only on an actual change, so assigning the same value does not reset
     ''' ParentGroupKey again.
     ''' </summary>
-    Friend Property ParentAssetKey As String
+    Public Property ParentAssetKey As String
         Get
             Return _parentAssetKey
         End Get

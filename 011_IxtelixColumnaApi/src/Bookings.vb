@@ -21,7 +21,7 @@ Public Class Bookings
 
 #Region "Table-Konstruktor muss Implementiert werden"
 
-  Friend Sub New(ByVal application As Application, ByVal list As IEnumerable(Of Booking))
+  Public Sub New(ByVal application As Application, ByVal list As IEnumerable(Of Booking))
     MyBase.New(application, list)
   End Sub
 

@@ -131,7 +131,7 @@ Public Class Client
 	''' Groups and assets are requeried first so that nodes rebuilt after the reset read current
 	''' data. Walking Me.Nodes builds the cache for the current tree type if it is still empty.
 	''' </summary>
-	Friend Sub ResetNodes()
+	Public Sub ResetNodes()
 		Manager.Groups.Requery(True)
 		Manager.Assets.Requery(True)
 

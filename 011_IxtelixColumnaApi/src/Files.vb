@@ -196,7 +196,7 @@ Public Class FileAttachment : Inherits DataRowObject(Of Application) : Implement
         Return String.Compare(CStr(a.Id), CStr(b.Id))
     End Function
 
-    Friend Shared Function GetFileTypeBitmap(filePath As String) As System.Drawing.Bitmap
+    Public Shared Function GetFileTypeBitmap(filePath As String) As System.Drawing.Bitmap
         ' Returns Nothing when no executable is found for the file or no icon can be taken
         ' from it.
         Dim appPath = Ixtelix.Utilities.APICalls.FindExecutable(filePath)
@@ -547,7 +547,7 @@ End Class
 <EntityClassMetadata(TableName:="FileStorage", DataTableName:="FileStorage", ConflictOption:=ConflictOption.OverwriteChanges, FilteringOnServer:=False)>
 Public Class FileStorage : Inherits Table(Of FileAttachment, Application) : Implements IFileStorage
 
-    Friend Sub New(ByVal app As Application, ByVal list As IEnumerable(Of FileAttachment))
+    Public Sub New(ByVal app As Application, ByVal list As IEnumerable(Of FileAttachment))
         MyBase.New(app, list)
     End Sub
 

@@ -22,7 +22,7 @@ Public Class OpenInvoices
     Implements IOpenInvoices
 
 #Region "--- Constructors ------------------------------"
-    Friend Sub New(ByVal parent As Application, ByVal collection As IEnumerable(Of OpenInvoice))
+    Public Sub New(ByVal parent As Application, ByVal collection As IEnumerable(Of OpenInvoice))
         MyBase.New(parent, collection)
     End Sub
 

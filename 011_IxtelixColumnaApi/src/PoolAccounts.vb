@@ -118,7 +118,7 @@ Public Class PoolAccounts
 
     Private _filterList As [PoolAccounts]
 
-    Friend Sub New(application As Application, list As IEnumerable(Of PoolAccount))
+    Public Sub New(application As Application, list As IEnumerable(Of PoolAccount))
         MyBase.New(application, list)
     End Sub
 

@@ -1,5 +1,6 @@
 ''' <summary>
-''' Values are implicit from Name = 0 to UserDefined = 8, so order matters.
+''' Values are implicit from Name = 0 to UserDefined = 8, so order matters. None (-1) is no
+''' search field, set when the advanced search closes.
 ''' </summary>
 Public Enum SearchField
     Name
@@ -11,4 +12,5 @@ Public Enum SearchField
     InventoryNr
     SerialNr
     UserDefined
+    None = -1
 End Enum

@@ -78,7 +78,8 @@ Public Module TreeNodeExtension
         InsertAfterNode(item, afterNode)
     End Sub
 
-    Friend Function GetSortNr(item As ITreeNode, lastGrp As Boolean) As Integer
+    <Runtime.CompilerServices.Extension>
+    Public Function GetSortNr(item As ITreeNode, lastGrp As Boolean) As Integer
         If item Is Nothing Then Return 0
         Dim nodes = GetNodeList(item, lastGrp)
         'if collection is nothing return item sortnr
@@ -129,7 +130,8 @@ Public Module TreeNodeExtension
     End Function
 
 
-    Friend Function GetSortNr(item As Location) As Integer
+    <Runtime.CompilerServices.Extension>
+    Public Function GetSortNr(item As Location) As Integer
         If item Is Nothing Then Return 0
         ' Only the last root location by Order2 is examined. Of it, only the last sublocation is
         ' used, or the root's own assets when it has none. For example, a last root at 40 whose
@@ -150,7 +152,8 @@ Public Module TreeNodeExtension
         End If
     End Function
 
-    Friend Function GetSortNr(item As OrganizationalUnit) As Integer
+    <Runtime.CompilerServices.Extension>
+    Public Function GetSortNr(item As OrganizationalUnit) As Integer
         If item Is Nothing Then Return 0
         ' Same rule as for locations, using Order3 and organisational units.
         Dim lstGrp = item.Manager.RootOrgUnits.OrderBy(Function(itm) itm.Order3).LastOrDefault

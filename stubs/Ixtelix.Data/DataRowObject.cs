@@ -189,7 +189,8 @@ namespace Ixtelix.Data
 
         public bool HasChanges => _row is null
             ? _values.Count > 0
-            : (_row.RowState & (DataRowState.Added | DataRowState.Modified | DataRowState.Deleted)) != 0 || _row.HasVersion(DataRowVersion.Proposed);
+            : (_row.RowState & (DataRowState.Added | DataRowState.Modified | DataRowState.Deleted)) != 0 || (_row.HasVersion(DataRowVersion.Proposed)
+                && (_row.RowState == DataRowState.Detached || _row.Table.Columns.Cast<DataColumn>().Any(c => !Equals(_row[c, DataRowVersion.Proposed], _row[c, DataRowVersion.Current]))));
 
         /// <summary>Saves this row only; an unchanged row saves nothing and reports success.</summary>
         public bool Save(bool flag = false)

@@ -42,7 +42,8 @@ Public Class ControlCrediCaptureAccounts
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)> _
     Public Property PoolAccounts As PoolAccounts
         Get
-            Return PoolAccountsBindingSource.DataSource
+            ' After Nothing the binding source holds the type itself, which is reported as Nothing.
+            Return TryCast(PoolAccountsBindingSource.DataSource, PoolAccounts)
 
         End Get
         Set(ByVal Value As PoolAccounts)
@@ -55,7 +56,7 @@ Public Class ControlCrediCaptureAccounts
             ' are offered. The grid is bound to a new PoolAccounts built from that subset and
             ' sharing Value.Manager, so the getter returns the filtered collection, not the value
             ' that was passed in.
-            Dim ChargeAccountsTaxes As List(Of PoolAccount) = (From pa As PoolAccount In Value Where pa.AccountingType = Api.AccountingType.General And (pa.Type = AccountTypes.Payables Or pa.Type = AccountTypes.Receivables) And pa.SubType = AccountSubTypes.Taxes).ToList
+            Dim ChargeAccountsTaxes As List(Of PoolAccount) = (From pa As PoolAccount In Value Where pa.AccountingType = Api.AccountingType.Fibu And (pa.Type = AccountTypes.Supplier Or pa.Type = AccountTypes.Customer) And pa.SubType = AccountSubTypes.WithholdingTaxHoldingAccount).ToList
             PoolAccountsBindingSource.DataSource = New PoolAccounts(Value.Manager, ChargeAccountsTaxes)
         End Set
     End Property
@@ -66,7 +67,7 @@ Public Class ControlCrediCaptureAccounts
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)> _
     Public Property CrediCaptureAccounts As CrediCaptureAccounts
         Get
-            Return CrediCapureAccountsBindingSource.DataSource
+            Return TryCast(CrediCapureAccountsBindingSource.DataSource, CrediCaptureAccounts)
         End Get
         Set(ByVal Value As CrediCaptureAccounts)
             If Value Is Nothing Then
@@ -87,7 +88,7 @@ Public Class ControlCrediCaptureAccounts
                 Dim id As String = CType(row.Cells(0).Value, String)
                 ' The lookup goes through the filtered PoolAccounts, so only accounts shown in the
                 ' left grid are expected here.
-                Dim pa As Api.PoolAccount = PoolAccounts.ItemById(id, Api.AccountingType.General)
+                Dim pa As Api.PoolAccount = PoolAccounts.ItemById(id, Api.AccountingType.Fibu)
                 Dim cca As CrediCaptureAccount = CrediCaptureAccounts.ItemById(id)
                 ' Ids already in the captured list are skipped, so adding the same account twice
                 ' does not duplicate it.

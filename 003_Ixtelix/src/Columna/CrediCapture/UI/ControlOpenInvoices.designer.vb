@@ -302,28 +302,28 @@ Partial Class ControlOpenInvoices
         Me.ResumeLayout(False)
 
     End Sub
-    Private WithEvents lblRecordCount As Windows.Forms.Label
-    Private WithEvents lblLastAcceptedDate As Windows.Forms.Label
+    Private WithEvents lblRecordCount As System.Windows.Forms.Label
+    Private WithEvents lblLastAcceptedDate As System.Windows.Forms.Label
     Private WithEvents ControlOpenInvoicesFilterNew1 As ControlOpenInvoicesFilterNew
     Private WithEvents ControlOpenInvoicesFilterExists1 As ControlOpenInvoicesFilterExists
-    Private WithEvents OpenInvoicesBindingSource As Windows.Forms.BindingSource
-    Private WithEvents dgvData As Windows.Forms.DataGridView
-    Private WithEvents dgvTxtAccountNr As Windows.Forms.DataGridViewTextBoxColumn
-    Private WithEvents dgvTxtDocId As Windows.Forms.DataGridViewTextBoxColumn
-    Private WithEvents dgvTxtId As Windows.Forms.DataGridViewTextBoxColumn
-    Private WithEvents dgvTxtText As Windows.Forms.DataGridViewTextBoxColumn
-    Private WithEvents dgvTxtPersonAccountNr As Windows.Forms.DataGridViewTextBoxColumn
-    Private WithEvents dgvTxtCreditorName As Windows.Forms.DataGridViewTextBoxColumn
-    Private WithEvents dgvTxtInvoiceDate As Windows.Forms.DataGridViewTextBoxColumn
-    Private WithEvents dgvTxtPostingDate As Windows.Forms.DataGridViewTextBoxColumn
-    Private WithEvents dgvTxtAmountExclVAT As Windows.Forms.DataGridViewTextBoxColumn
-    Private WithEvents dgvTxtInvoiceAmount As Windows.Forms.DataGridViewTextBoxColumn
-    Private WithEvents dgvChkOverTaken As Windows.Forms.DataGridViewCheckBoxColumn
-    Private WithEvents dgvChkShow As Windows.Forms.DataGridViewCheckBoxColumn
-    Private WithEvents dgvTxtOverTakenDate As Windows.Forms.DataGridViewTextBoxColumn
-    Private WithEvents dgvTxtAcceptedAccountingType As Windows.Forms.DataGridViewTextBoxColumn
-    Private WithEvents dgvTxtSource As Windows.Forms.DataGridViewTextBoxColumn
-    Private WithEvents dgvTxtCreationDate As Windows.Forms.DataGridViewTextBoxColumn
-    Private WithEvents dgvTxtAssetId As Windows.Forms.DataGridViewTextBoxColumn
+    Private WithEvents OpenInvoicesBindingSource As System.Windows.Forms.BindingSource
+    Private WithEvents dgvData As System.Windows.Forms.DataGridView
+    Private WithEvents dgvTxtAccountNr As System.Windows.Forms.DataGridViewTextBoxColumn
+    Private WithEvents dgvTxtDocId As System.Windows.Forms.DataGridViewTextBoxColumn
+    Private WithEvents dgvTxtId As System.Windows.Forms.DataGridViewTextBoxColumn
+    Private WithEvents dgvTxtText As System.Windows.Forms.DataGridViewTextBoxColumn
+    Private WithEvents dgvTxtPersonAccountNr As System.Windows.Forms.DataGridViewTextBoxColumn
+    Private WithEvents dgvTxtCreditorName As System.Windows.Forms.DataGridViewTextBoxColumn
+    Private WithEvents dgvTxtInvoiceDate As System.Windows.Forms.DataGridViewTextBoxColumn
+    Private WithEvents dgvTxtPostingDate As System.Windows.Forms.DataGridViewTextBoxColumn
+    Private WithEvents dgvTxtAmountExclVAT As System.Windows.Forms.DataGridViewTextBoxColumn
+    Private WithEvents dgvTxtInvoiceAmount As System.Windows.Forms.DataGridViewTextBoxColumn
+    Private WithEvents dgvChkOverTaken As System.Windows.Forms.DataGridViewCheckBoxColumn
+    Private WithEvents dgvChkShow As System.Windows.Forms.DataGridViewCheckBoxColumn
+    Private WithEvents dgvTxtOverTakenDate As System.Windows.Forms.DataGridViewTextBoxColumn
+    Private WithEvents dgvTxtAcceptedAccountingType As System.Windows.Forms.DataGridViewTextBoxColumn
+    Private WithEvents dgvTxtSource As System.Windows.Forms.DataGridViewTextBoxColumn
+    Private WithEvents dgvTxtCreationDate As System.Windows.Forms.DataGridViewTextBoxColumn
+    Private WithEvents dgvTxtAssetId As System.Windows.Forms.DataGridViewTextBoxColumn
 End Class
 End Namespace

@@ -4,7 +4,7 @@ Imports System.Runtime.InteropServices
 Imports System.Security.Permissions
 Imports Ixtelix.Utilities
 Imports Ixtelix.Columna.Api
-Imports Ixtelix.Columna.CrediCapture.UI.ActiveXControlHelpers
+Imports Ixtelix.ActiveXControlHelpers
 
 Namespace Columna.CrediCapture.UI
 ''' <summary>
@@ -171,6 +171,9 @@ Public Class ControlOpenInvoices
     End Sub
 
     Private Sub ControlOpenInvoicesFilterExists1_FilterChanged(sender As Object, e As EventArgs) Handles ControlOpenInvoicesFilterExists1.FilterChanged
+        ' Both panels filter every list assigned, but only the panel of the current view fills the
+        ' grid (the new-capture panel's handler runs first, so in the edit view this one wins).
+        If View = OpenInvoicesView.NewWizard Then Return
         If Not ControlOpenInvoicesFilterExists1.FilteredOpenInvoices Is Nothing AndAlso ControlOpenInvoicesFilterExists1.FilteredOpenInvoices.Count > 0 Then
             dgvData.DataSource = ControlOpenInvoicesFilterExists1.FilteredOpenInvoices
             lblRecordCount.Text = dgvData.Rows.Count.ToString

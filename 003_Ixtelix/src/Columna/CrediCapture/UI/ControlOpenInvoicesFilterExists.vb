@@ -84,13 +84,13 @@ Friend Class ControlOpenInvoicesFilterExists
                 Dim accountAccount As AccountingType = Nothing
                 Dim costAccount As AccountingType = Nothing
                 If chkAssets.Checked = True Then
-                    assetAccount = AccountingType.Assets
+                    assetAccount = AccountingType.Anbu
                 End If
                 If chkAccounting.Checked = True Then
-                    accountAccount = AccountingType.Accounting
+                    accountAccount = AccountingType.Fibu
                 End If
                 If chkCostAccounting.Checked = True Then
-                    costAccount = AccountingType.CostAccounting
+                    costAccount = AccountingType.Kore
                 End If
 
 

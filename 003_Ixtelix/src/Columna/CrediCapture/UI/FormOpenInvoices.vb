@@ -82,7 +82,7 @@ Public Class FormOpenInvoices
     ''' Ruft ab oder legt fest ob alle Rechnungen veretckt, unterdrückt oder angezeigt werden.
     ''' </summary>
     ''' <returns></returns>
-    <Browsable(True), BindableAttribute(False), DefaultValueAttribute(OpenInvoicesView.Default)>
+    <Browsable(True), BindableAttribute(False), DefaultValueAttribute(OpenInvoicesView.NewWizard)>
     Public Property View As OpenInvoicesView
         Get
             Return ControlOpenInvoices1.View
@@ -132,7 +132,7 @@ Public Class FormOpenInvoices
     ''' Schaltet die Buttons in Abhängigkeit des Modes (Windows und Edit) um
     ''' </summary>
     Private Sub EnableDisableControls()
-        If Me.View = OpenInvoicesView.Default Then
+        If Me.View = OpenInvoicesView.NewWizard Then
             Me.cmdApply.Visible = True
             Me.cmdCancel.Text = CrediCaptureStrings.btnTxtCancel
             Me.cmdShow.Visible = True
@@ -197,10 +197,11 @@ Public Class FormOpenInvoices
 
     Private Sub cmdCancel_Click(sender As Object, e As EventArgs) Handles cmdCancel.Click
         UIHelper.SetWaitCursor()
-        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
-        ' The flag must be set before Close, because FormClosed reads it. Closing the form any
-        ' other way reports that the run was not canceled.
+        ' The flag must be set before DialogResult and Close, because FormClosed reads it (setting
+        ' DialogResult may already close a modal form). Closing the form any other way reports
+        ' that the run was not canceled.
         canceled = True
+        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.Close()
     End Sub
 
@@ -222,7 +223,7 @@ Public Class FormOpenInvoices
                 Next
                 For Each selectecRow As Api.OpenInvoice In ControlOpenInvoices1.SelectedOpenInvoices
                     Dim asset As Api.Asset = Application.Assets.ItemById(selectecRow.AssetId)
-                    If selectecRow.AcceptedAccountingType.HasFlag(Api.AcceptedAccountingTypes.Anbu) Then
+                    If selectecRow.ExistsAccountingType(Api.AccountingType.Anbu) Then
 
                         ' Each accounting type named in the invoice's flags loses the invoice's
                         ' net amount, and the residual value is reset to the new initial value.
@@ -231,11 +232,11 @@ Public Class FormOpenInvoices
                         asset.AnbuInitialValue -= selectecRow.AmountExclVAT
                         asset.AnbuResidualValue = asset.AnbuInitialValue
                     End If
-                    If selectecRow.AcceptedAccountingType.HasFlag(Api.AcceptedAccountingTypes.Fibu) Then
+                    If selectecRow.ExistsAccountingType(Api.AccountingType.Fibu) Then
                         asset.FibuInitialValue -= selectecRow.AmountExclVAT
                         asset.FibuResidualValue = asset.FibuInitialValue
                     End If
-                    If selectecRow.AcceptedAccountingType.HasFlag(Api.AcceptedAccountingTypes.Bebu) Then
+                    If selectecRow.ExistsAccountingType(Api.AccountingType.Kore) Then
                         asset.BebuInitialValue -= selectecRow.AmountExclVAT
                         asset.BebuResidualValue = asset.BebuInitialValue
                     End If
@@ -258,7 +259,7 @@ Public Class FormOpenInvoices
                 Me.OpenInvoices.Save()
                 Me.ControlOpenInvoices1.FilterRefresh()
             End If
-            If Me.ControlOpenInvoices1.View = OpenInvoicesView.Default Then
+            If Me.ControlOpenInvoices1.View = OpenInvoicesView.NewWizard Then
                 For Each selectecRow As Api.OpenInvoice In Me.ControlOpenInvoices1.SelectedOpenInvoices
                     ' If any selected invoice is hidden, the whole deletion is refused before the
                     ' confirmation is shown.
@@ -271,10 +272,9 @@ Public Class FormOpenInvoices
                 ' No is the default button, and any answer other than No goes ahead with the
                 ' deletion.
                 If MessageBox.Show(CrediCaptureStrings.msgDeleteOPs, CrediCaptureStrings.msgDeleteOPsTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) <> System.Windows.Forms.DialogResult.No Then
-                    ' The loop count is fixed at entry, and each pass removes the entry that is at
-                    ' position 0 of the selection at that moment.
-                    For i As Integer = Me.ControlOpenInvoices1.SelectedOpenInvoices.Count - 1 To 0 Step -1
-                        Me.OpenInvoices.Remove(Me.ControlOpenInvoices1.SelectedOpenInvoices(0))
+                    ' The selection is read once, before the first removal changes the grid.
+                    For Each selectedRow As Api.OpenInvoice In Me.ControlOpenInvoices1.SelectedOpenInvoices.ToList()
+                        Me.OpenInvoices.Remove(selectedRow)
                     Next
                     Me.OpenInvoices.Save()
                     Me.ControlOpenInvoices1.FilterRefresh()

@@ -20,6 +20,30 @@ Namespace Columna.CrediCapture.UI
             End If
         End Function
 
+        ''' <summary>
+        ''' Lays a dialog out around one control, with a button per result at the bottom right; a
+        ''' button sets its result and closes the dialog.
+        ''' </summary>
+        Public Shared Sub LayOut(dialog As Form, title As String, content As Control, ParamArray results As DialogResult())
+            Dim buttons As New FlowLayoutPanel With {.Dock = DockStyle.Bottom, .FlowDirection = FlowDirection.RightToLeft, .AutoSize = True}
+            For Each result In results.Reverse()
+                Dim button As New Button With {.Name = "cmd" & result.ToString(),
+                    .Text = If(result = DialogResult.OK, "OK", If(results.Length > 1, CrediCaptureStrings.btnTxtCancel, CrediCaptureStrings.btnTxtClose))}
+                AddHandler button.Click, Sub()
+                                             dialog.DialogResult = result
+                                             dialog.Close()
+                                         End Sub
+                If result = DialogResult.Cancel Then dialog.CancelButton = button
+                buttons.Controls.Add(button)
+            Next
+            dialog.Text = title
+            dialog.Icon = GetWindowIcon()
+            dialog.StartPosition = FormStartPosition.CenterParent
+            dialog.ClientSize = New Size(content.Width, content.Height + buttons.PreferredSize.Height)
+            dialog.Controls.Add(content)
+            dialog.Controls.Add(buttons)
+        End Sub
+
     End Class
 
 End Namespace

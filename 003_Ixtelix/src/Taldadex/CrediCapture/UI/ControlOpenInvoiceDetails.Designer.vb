@@ -1,4 +1,4 @@
-Imports Ixtelix.Taldadex.Api
+Imports Ixtelix.Columna
 Imports System.ComponentModel
 Namespace Taldadex.CrediCapture.UI
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>

@@ -1,7 +1,7 @@
 Imports System.Runtime.InteropServices
 Imports System.Security.Permissions
 Imports Ixtelix.Utilities
-Imports Ixtelix.Taldadex.Api
+Imports Ixtelix.Columna
 Imports System.ComponentModel
 
 Namespace Taldadex.CrediCapture.UI

@@ -75,7 +75,7 @@ Partial Class ControlOverTakeOptWithGroups
         '
         'OverTakeOptionsBindingSource
         '
-        Me.OverTakeOptionsBindingSource.DataSource = GetType(Ixtelix.Taldadex.CrediCapture.UI.OverTakeOptions)
+        Me.OverTakeOptionsBindingSource.DataSource = GetType(Ixtelix.Columna.CrediCapture.OverTakeOptions)
         '
         'GroupsBindingSource
         '

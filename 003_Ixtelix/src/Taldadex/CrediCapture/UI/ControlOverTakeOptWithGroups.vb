@@ -1,6 +1,6 @@
 Imports System.ComponentModel
 Imports System.Runtime.InteropServices
-Imports Ixtelix.Taldadex.Api
+Imports Ixtelix.Columna.Api
 Imports Ixtelix.Core
 Imports Ixtelix.Utilities
 
@@ -12,9 +12,9 @@ Public Class ControlOverTakeOptWithGroups
     'You can add properties to this UserControl and they will be exposed to COM users (com visibility scoped at the assembly level with ComVisible).
 
 
-    Private anlApp As Taldadex.Api.Application
+    Private anlApp As Columna.Api.Application
     Private groupsCboItems As CboItems
-    Private _app As Taldadex.Api.Application
+    Private _app As Columna.Api.Application
     Private _selGroupKey As String
     Private _selSubGroupKey As String
 
@@ -45,7 +45,7 @@ Public Class ControlOverTakeOptWithGroups
 #Region " Properties "
 
     <Browsable(False), Bindable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public Property Application As Taldadex.Api.Application
+    Public Property Application As Columna.Api.Application
         Get
             Return _app
         End Get
@@ -110,15 +110,15 @@ Public Class ControlOverTakeOptWithGroups
 
 #Region " Private Properties "
 
-    Private ReadOnly Property Group() As Taldadex.Api.Group
+    Private ReadOnly Property Group() As Columna.Api.Group
         Get
-            Return TryCast(cboAssetGroup.SelectedValue, Taldadex.Api.Group)
+            Return TryCast(cboAssetGroup.SelectedValue, Columna.Api.Group)
         End Get
     End Property
 
-    Private ReadOnly Property SubGroup() As Taldadex.Api.Group
+    Private ReadOnly Property SubGroup() As Columna.Api.Group
         Get
-            Return TryCast(cboAssetSubGroup.SelectedValue, Taldadex.Api.Group)
+            Return TryCast(cboAssetSubGroup.SelectedValue, Columna.Api.Group)
         End Get
     End Property
 
@@ -260,7 +260,7 @@ Public Class ControlOverTakeOptWithGroups
         ActiveXControlHelpers.HandleFocus(Me)
     End Sub
 
-    <Security.Permissions.SecurityPermissionAttribute(Security.Permissions.SecurityAction.LinkDemand, Flags:=Security.Permissions.SecurityPermissionFlag.UnmanagedCode)> _
+    <System.Security.Permissions.SecurityPermissionAttribute(System.Security.Permissions.SecurityAction.LinkDemand, Flags:=System.Security.Permissions.SecurityPermissionFlag.UnmanagedCode)> _
     Protected Overrides Sub WndProc(ByRef m As Message)
         'Need to handle WM_SETFOCUS.  This will be sent to the container if the focus was set to the control using the Form.ActiveControl property.
         'WM_ACTIVATE with a low-word of either WA_ACTIVE or WA_CLICKACTIVE will be sent by another control in the container if that control is clicked.

@@ -23,18 +23,18 @@ Partial Class ControlOverTakeOptions
         components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(ControlOverTakeOptions))
         Dim TableLayoutPanel1 As System.Windows.Forms.TableLayoutPanel
-        chkApplySetBookingTextAsAssetName = New Windows.Forms.CheckBox()
-        OverTakeOptionsBindingSource = New Windows.Forms.BindingSource(components)
-        chkApplyFibuInitialValue = New Windows.Forms.CheckBox()
-        chkApplyBebuInitialValue = New Windows.Forms.CheckBox()
-        chkApplyMarketValue = New Windows.Forms.CheckBox()
-        chkApplyPurchasePrice = New Windows.Forms.CheckBox()
-        chkApplyInsuranceValue = New Windows.Forms.CheckBox()
-        chkApplyAnbuInitialValue = New Windows.Forms.CheckBox()
-        chkImportPersonalAccount = New Windows.Forms.CheckBox()
-        chkApplySetOPTextAsComment = New Windows.Forms.CheckBox()
-        grpAssumeValues = New Windows.Forms.GroupBox()
-        TableLayoutPanel1 = New Windows.Forms.TableLayoutPanel()
+        chkApplySetBookingTextAsAssetName = New System.Windows.Forms.CheckBox()
+        OverTakeOptionsBindingSource = New System.Windows.Forms.BindingSource(components)
+        chkApplyFibuInitialValue = New System.Windows.Forms.CheckBox()
+        chkApplyBebuInitialValue = New System.Windows.Forms.CheckBox()
+        chkApplyMarketValue = New System.Windows.Forms.CheckBox()
+        chkApplyPurchasePrice = New System.Windows.Forms.CheckBox()
+        chkApplyInsuranceValue = New System.Windows.Forms.CheckBox()
+        chkApplyAnbuInitialValue = New System.Windows.Forms.CheckBox()
+        chkImportPersonalAccount = New System.Windows.Forms.CheckBox()
+        chkApplySetOPTextAsComment = New System.Windows.Forms.CheckBox()
+        grpAssumeValues = New System.Windows.Forms.GroupBox()
+        TableLayoutPanel1 = New System.Windows.Forms.TableLayoutPanel()
         TableLayoutPanel1.SuspendLayout()
         CType(OverTakeOptionsBindingSource, System.ComponentModel.ISupportInitialize).BeginInit()
         grpAssumeValues.SuspendLayout()
@@ -57,67 +57,67 @@ Partial Class ControlOverTakeOptions
         'chkApplySetBookingTextAsAssetName
         '
         resources.ApplyResources(Me.chkApplySetBookingTextAsAssetName, "chkApplySetBookingTextAsAssetName")
-        Me.chkApplySetBookingTextAsAssetName.DataBindings.Add(New Windows.Forms.Binding("Checked", Me.OverTakeOptionsBindingSource, "ApplySetBookingTextAsAssetName", True))
+        Me.chkApplySetBookingTextAsAssetName.DataBindings.Add(New System.Windows.Forms.Binding("Checked", Me.OverTakeOptionsBindingSource, "ApplySetBookingTextAsAssetName", True))
         Me.chkApplySetBookingTextAsAssetName.Name = "chkApplySetBookingTextAsAssetName"
         Me.chkApplySetBookingTextAsAssetName.UseVisualStyleBackColor = True
         '
         'OverTakeOptionsBindingSource
         '
-        Me.OverTakeOptionsBindingSource.DataSource = GetType(Ixtelix.Taldadex.CrediCapture.OverTakeOptions)
+        Me.OverTakeOptionsBindingSource.DataSource = GetType(Ixtelix.Columna.CrediCapture.OverTakeOptions)
         '
         'chkApplyFibuInitialValue
         '
         resources.ApplyResources(Me.chkApplyFibuInitialValue, "chkApplyFibuInitialValue")
-        Me.chkApplyFibuInitialValue.DataBindings.Add(New Windows.Forms.Binding("Checked", Me.OverTakeOptionsBindingSource, "ApplyFibuInitialValue", True))
+        Me.chkApplyFibuInitialValue.DataBindings.Add(New System.Windows.Forms.Binding("Checked", Me.OverTakeOptionsBindingSource, "ApplyFibuInitialValue", True))
         Me.chkApplyFibuInitialValue.Name = "chkApplyFibuInitialValue"
         Me.chkApplyFibuInitialValue.UseVisualStyleBackColor = True
         '
         'chkApplyBebuInitialValue
         '
         resources.ApplyResources(Me.chkApplyBebuInitialValue, "chkApplyBebuInitialValue")
-        Me.chkApplyBebuInitialValue.DataBindings.Add(New Windows.Forms.Binding("Checked", Me.OverTakeOptionsBindingSource, "ApplyBebuInitialValue", True))
+        Me.chkApplyBebuInitialValue.DataBindings.Add(New System.Windows.Forms.Binding("Checked", Me.OverTakeOptionsBindingSource, "ApplyBebuInitialValue", True))
         Me.chkApplyBebuInitialValue.Name = "chkApplyBebuInitialValue"
         Me.chkApplyBebuInitialValue.UseVisualStyleBackColor = True
         '
         'chkApplyMarketValue
         '
         resources.ApplyResources(Me.chkApplyMarketValue, "chkApplyMarketValue")
-        Me.chkApplyMarketValue.DataBindings.Add(New Windows.Forms.Binding("Checked", Me.OverTakeOptionsBindingSource, "ApplyMarketValue", True))
+        Me.chkApplyMarketValue.DataBindings.Add(New System.Windows.Forms.Binding("Checked", Me.OverTakeOptionsBindingSource, "ApplyMarketValue", True))
         Me.chkApplyMarketValue.Name = "chkApplyMarketValue"
         Me.chkApplyMarketValue.UseVisualStyleBackColor = True
         '
         'chkApplyPurchasePrice
         '
         resources.ApplyResources(Me.chkApplyPurchasePrice, "chkApplyPurchasePrice")
-        Me.chkApplyPurchasePrice.DataBindings.Add(New Windows.Forms.Binding("Checked", Me.OverTakeOptionsBindingSource, "ApplyPurchasePrice", True))
+        Me.chkApplyPurchasePrice.DataBindings.Add(New System.Windows.Forms.Binding("Checked", Me.OverTakeOptionsBindingSource, "ApplyPurchasePrice", True))
         Me.chkApplyPurchasePrice.Name = "chkApplyPurchasePrice"
         Me.chkApplyPurchasePrice.UseVisualStyleBackColor = True
         '
         'chkApplyInsuranceValue
         '
         resources.ApplyResources(Me.chkApplyInsuranceValue, "chkApplyInsuranceValue")
-        Me.chkApplyInsuranceValue.DataBindings.Add(New Windows.Forms.Binding("Checked", Me.OverTakeOptionsBindingSource, "ApplyInsuranceValue", True))
+        Me.chkApplyInsuranceValue.DataBindings.Add(New System.Windows.Forms.Binding("Checked", Me.OverTakeOptionsBindingSource, "ApplyInsuranceValue", True))
         Me.chkApplyInsuranceValue.Name = "chkApplyInsuranceValue"
         Me.chkApplyInsuranceValue.UseVisualStyleBackColor = True
         '
         'chkApplyAnbuInitialValue
         '
         resources.ApplyResources(Me.chkApplyAnbuInitialValue, "chkApplyAnbuInitialValue")
-        Me.chkApplyAnbuInitialValue.DataBindings.Add(New Windows.Forms.Binding("Checked", Me.OverTakeOptionsBindingSource, "ApplyAnbuInitialValue", True))
+        Me.chkApplyAnbuInitialValue.DataBindings.Add(New System.Windows.Forms.Binding("Checked", Me.OverTakeOptionsBindingSource, "ApplyAnbuInitialValue", True))
         Me.chkApplyAnbuInitialValue.Name = "chkApplyAnbuInitialValue"
         Me.chkApplyAnbuInitialValue.UseVisualStyleBackColor = True
         '
         'chkImportPersonalAccount
         '
         resources.ApplyResources(Me.chkImportPersonalAccount, "chkImportPersonalAccount")
-        Me.chkImportPersonalAccount.DataBindings.Add(New Windows.Forms.Binding("Checked", Me.OverTakeOptionsBindingSource, "ImportPersonalAccount", True))
+        Me.chkImportPersonalAccount.DataBindings.Add(New System.Windows.Forms.Binding("Checked", Me.OverTakeOptionsBindingSource, "ImportPersonalAccount", True))
         Me.chkImportPersonalAccount.Name = "chkImportPersonalAccount"
         Me.chkImportPersonalAccount.UseVisualStyleBackColor = True
         '
         'chkApplySetOPTextAsComment
         '
         resources.ApplyResources(Me.chkApplySetOPTextAsComment, "chkApplySetOPTextAsComment")
-        Me.chkApplySetOPTextAsComment.DataBindings.Add(New Windows.Forms.Binding("Checked", Me.OverTakeOptionsBindingSource, "ApplySetOPTextAsComment", True))
+        Me.chkApplySetOPTextAsComment.DataBindings.Add(New System.Windows.Forms.Binding("Checked", Me.OverTakeOptionsBindingSource, "ApplySetOPTextAsComment", True))
         Me.chkApplySetOPTextAsComment.Name = "chkApplySetOPTextAsComment"
         Me.chkApplySetOPTextAsComment.UseVisualStyleBackColor = True
         '
@@ -153,6 +153,6 @@ Partial Class ControlOverTakeOptions
     Private WithEvents chkImportPersonalAccount As CheckBox
     Private WithEvents chkApplySetOPTextAsComment As CheckBox
     Private WithEvents OverTakeOptionsBindingSource As BindingSource
-    Private WithEvents chkApplySetBookingTextAsAssetName As Windows.Forms.CheckBox
+    Private WithEvents chkApplySetBookingTextAsAssetName As System.Windows.Forms.CheckBox
 End Class
 End Namespace

@@ -150,7 +150,7 @@ Namespace Taldadex.CrediCapture.UI
             ActiveXControlHelpers.HandleFocus(Me)
         End Sub
 
-        <Security.Permissions.SecurityPermissionAttribute(Security.Permissions.SecurityAction.LinkDemand, Flags:=Security.Permissions.SecurityPermissionFlag.UnmanagedCode)>
+        <System.Security.Permissions.SecurityPermissionAttribute(System.Security.Permissions.SecurityAction.LinkDemand, Flags:=System.Security.Permissions.SecurityPermissionFlag.UnmanagedCode)>
         Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
             ' Listen for operating system messages.
             Select Case m.Msg

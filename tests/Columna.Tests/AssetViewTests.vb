@@ -1,0 +1,294 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Ixtelix.Columna.Api
+Imports Ixtelix.Columna.Api.UI
+Imports Ixtelix.TextTranslation
+Imports Xunit
+
+''' <summary>
+''' The asset views of the UI part (001.19): the asset tree with its legend and search, an asset's
+''' data, a group's details, the history bookings and the plans of an asset, each through its
+''' control on rows made through the Api's collections. Numbered messages are answered Yes and
+''' noted.
+''' </summary>
+Public Class AssetViewTests
+    Implements IDisposable
+
+    Private ReadOnly _app As Ixtelix.Columna.Api.Application
+    Private ReadOnly _asked As New List(Of Integer)
+    Private ReadOnly _machines, _lathes As Group
+    Private ReadOnly _mill As Asset
+    Private ReadOnly _fields As New List(Of CustomField)
+
+    ''' <summary>
+    ''' Groups Maschinen (sub group Drehbänke, inventory fields Prüfdatum, Leistung kW and
+    ''' Hersteller) and Fahrzeuge; assets Drehbank X, Fräse Y (with depreciation plans, bookings and
+    ''' history bookings), Lieferwagen (retired) and Stapler (notification plan only).
+    ''' </summary>
+    Public Sub New()
+        _app = StartApi()
+        _app.Clients.AddNew().Name = "Muster AG"
+        _app.Clients.Save()
+        Dim y = _app.SelectedClient.BusinessYears.AddNew()
+        y.Beginning = #1/1/2024#
+        y.Ending = #12/31/2024#
+        _app.SelectedClient.BusinessYears.Save()
+        _machines = NewGroup("Maschinen", _app.SelectedClient.Key)
+        Dim vehicles = NewGroup("Fahrzeuge", _app.SelectedClient.Key)
+        _lathes = NewGroup("Drehbänke", _machines.Key)
+        For Each t In {4, 2, 1}
+            Dim f = _app.CustomFields.AddNew()
+            f.Name = {"", "Hersteller", "Leistung kW", "", "Prüfdatum"}(t)
+            f.Type = t
+            f.ParentKey = _machines.Key
+            f.OrderIndex = 100 * (_fields.Count + 1)
+            f.InputLength = 30
+            f.InputUpperLimit = 1000
+            _fields.Add(f)
+        Next
+        Assert.True(_app.CustomFields.Save())
+        NewAsset("Drehbank X", _lathes.Key, "INV-003", 3000, 3)
+        _mill = NewAsset("Fräse Y", "", "INV-001", 7000, 7)
+        NewAsset("Lieferwagen", "", "INV-002", 25000, 25).GroupKey = vehicles.Key
+        NewAsset("Stapler", "", "INV-004", 21000, 21).GroupKey = vehicles.Key
+        Dim maker = _app.CustomFieldValues.AddNew()
+        maker.AttachmentId = _mill.Id
+        maker.CustomFieldId = _fields(2).Id
+        maker.InputValueString = "Maho"
+        Assert.True(_app.CustomFieldValues.Save())
+        NewBooking(BookingEventType.Fibu, 0, 1400, "Abschreibung 2023")
+        NewBooking(BookingEventType.Fibu, 3, 500, "Aufwertung")
+        NewBooking(BookingEventType.Kore, 0, 900, "Kalk. Abschreibung")
+        _mill.AnbuHistKey = NewBooking(BookingEventType.Anbu, 1, 700, "Vor Übernahme Anbu").Key
+        _mill.FibuHistKey = NewBooking(BookingEventType.Fibu, 1, 650, "Vor Übernahme Fibu").Key
+        Assert.True(_app.Assets.Save())
+        For Each t In {BookingEventType.Fibu, BookingEventType.Anbu, BookingEventType.Message}
+            Dim p = _app.DepreciationPlans.AddNew()
+            p.AssetId = _mill.Id
+            p.Type = t
+            p.Text = "Plan " & t.ToString()
+            p.State = 1
+            p.DepreciationValue = 1000
+        Next
+        Assert.True(_app.DepreciationPlans.Save())
+        GetLabelsMessages.MessageHandler = Function(nr, args)
+                                               _asked.Add(nr)
+                                               Return DialogResult.Yes
+                                           End Function
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        GetLabelsMessages.MessageHandler = Nothing
+        _app.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub TheTreeShowsGroupsAndAssetsAndClosesTheWindowsItOpened()
+        Using frm As New FormAssetsTree
+            frm.ControlAssetsTree1.App = _app
+            frm.Show()
+            Dim tree = frm.ControlAssetsTree1, view = Find(Of System.Windows.Forms.TreeView)(frm, "TreeView1")
+            Dim text = Function(nodes As TreeNodeCollection) String.Join(", ", nodes.Cast(Of System.Windows.Forms.TreeNode).Select(Function(n) n.Text))
+            Assert.Equal("Maschinen, Fahrzeuge", text(view.Nodes))
+            Dim machines = view.Nodes(0)
+            Assert.Equal("Drehbänke, Fräse Y", text(machines.Nodes))
+            Assert.Equal("Drehbank X", text(machines.Nodes(0).Nodes))
+            Assert.True(machines.NodeFont.Bold)
+            ' Assets are coloured by their status: Fräse Y has a depreciation plan, Lieferwagen is retired.
+            Assert.Equal({Drawing.Color.Green, Drawing.Color.Red, Drawing.Color.Blue}, {machines.Nodes(1).ForeColor, view.Nodes(1).Nodes(0).ForeColor, view.Nodes(1).Nodes(1).ForeColor})
+            DoubleClick(view, machines.Nodes(1))
+            DoubleClick(view, machines)
+            Assert.Equal("Fräse Y", Find(Of ControlAssetData)(tree.FormAssetData, "ControlAssetData1").Asset.Name)
+            Dim details = tree.FormGroupDetails
+            Assert.True(details.Visible)
+            frm.Close()
+            Assert.Null(tree.FormAssetData)
+            Assert.False(details.Visible)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheLegendShowsTheTreeColours()
+        Using frm As New FormAssetsTree
+            frm.ControlAssetsTree1.App = _app
+            frm.Show()
+            WhileShown(Of FormAssetsTreeLegend)(Sub() Find(Of Button)(frm, "cmdLegend").PerformClick(),
+                                               Sub(legend)
+                                                   Dim labels = Find(Of ControlAssetsTreeLegend)(legend, "ControlAssetsTreeLegend1").Controls.Cast(Of Control)().ToList()
+                                                   Assert.Equal("Anlage mit Abschreibungsplanung", labels.Single(Function(l) l.ForeColor = Drawing.Color.Green).Text)
+                                                   Assert.Equal("Ausgeschiedene Anlage", labels.Single(Function(l) l.ForeColor = Drawing.Color.Red).Text)
+                                                   Find(Of Button)(legend, "cmdOk").PerformClick()
+                                               End Sub)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheSearchListsMatchingNodesAndSelectsThePickedOne()
+        Using frm As New FormAssetsTree
+            frm.ControlAssetsTree1.App = _app
+            frm.Show()
+            Find(Of Button)(frm, "cmdSearch").PerformClick()
+            Dim search = frm.OwnedForms.OfType(Of FormAssetsTreeSearch)().Single()
+            Find(Of TextBox)(search, "txtSearch").Text = "dreh"
+            Find(Of Button)(search, "cmdSearch").PerformClick()
+            Dim hits = Find(Of ListBox)(search, "lstResults")
+            Assert.Equal({"Maschinen\Drehbänke", "Maschinen\Drehbänke\Drehbank X"}, hits.Items.Cast(Of String))
+            hits.SelectedIndex = 1
+            Assert.Equal("Drehbank X", Find(Of System.Windows.Forms.TreeView)(frm, "TreeView1").SelectedNode.Text)
+            frm.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AnAssetsDataInventoryFieldsAndBookingsAreShownAndSavedOnClose()
+        Using tree As New ControlAssetsTree With {.App = _app}
+            tree.OpenAsset(_mill)
+            Dim frm = tree.FormAssetData
+            Dim name = Find(Of TextBox)(frm, "txtName")
+            Assert.Equal("Fräse Y", name.Text)
+            name.Text = "Fräse Z"
+            name.DataBindings(0).WriteValue()
+            ' The inventory fields of the group with the asset's values; a new value is added.
+            Dim grid = Find(Of DataGridView)(frm, "DataGridView4")
+            Assert.Equal({"Prüfdatum:", "Leistung kW:", "Hersteller:Maho"}, From r In grid.Rows.Cast(Of DataGridViewRow)() Select $"{r.Cells(0).Value}:{r.Cells(1).Value}")
+            Find(Of TabControl)(frm, "TabControl1").SelectedIndex = 1
+            grid.Rows(1).Cells(1).Value = "42"
+            Assert.Equal("42", grid.Rows(1).Cells(1).Value)
+            ' The Fibu depreciation bookings (types 0, 1, 3 and 4) and the current value 7000 - 1400 - 650 + 500.
+            Assert.Equal(3, Find(Of DataGridView)(frm, "DataGridView1").Rows.Cast(Of DataGridViewRow)().Count(Function(r) Not r.IsNewRow))
+            Assert.Equal(5450.0, CDbl(Find(Of TextBox)(frm, "TextBox23").Text))
+            frm.Close()
+            Assert.Equal({44}, _asked)
+            Assert.Null(tree.FormAssetData)
+        End Using
+        _app.Assets.Requery()
+        _app.CustomFieldValues.Requery()
+        Assert.Equal("Fräse Z", _app.Assets.FindByKey(_mill.Key).Name)
+        Assert.Equal(42, _app.CustomFieldValues.ItemByUk(_mill.Id, _fields(1).Id).InputValueInteger)
+    End Sub
+
+    <Fact>
+    Public Sub GroupDetailsShowTheGroupsAssetsTotalAndFields()
+        Using frm As New FormGroupDetails
+            frm.ControlGroupDetails1.App = _app
+            frm.ControlGroupDetails1.Group = _machines
+            frm.Show()
+            Dim label = Function(name As String) Find(Of Label)(frm, name).Text
+            Dim assets = Find(Of DataGridView)(frm, "dgvAssets")
+            Assert.Equal({"Maschinen", "", "Drehbänke"}, {label("lblName"), label("lblParent"), label("lblSubGroups")})
+            Assert.Equal({"Fräse Y", "Drehbank X"}, assets.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(1).Value)))
+            Assert.Equal(10000.0.ToString("#,##0.00"), label("lblTotal"))
+            Assert.Equal({"Prüfdatum", "Leistung kW", "Hersteller"}, Find(Of ListBox)(frm, "lstFields").Items.Cast(Of String))
+            frm.ControlGroupDetails1.Group = _lathes
+            Assert.Equal({"Drehbänke", "Maschinen", "1"}, {label("lblName"), label("lblParent"), CStr(assets.Rows.Count)})
+            frm.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub HistoryBookingsAreShownPerLedgerAndEdited()
+        Using frm As New FormHistoryBooking
+            frm.ControlHistoryBooking1.App = _app
+            frm.ControlHistoryBooking1.Asset = _mill
+            frm.Show()
+            ' Anbu and Fibu have a history booking, Bebu none.
+            Assert.Equal({True, True, False}, {Find(Of GroupBox)(frm, "grpAnbu").Enabled, Find(Of GroupBox)(frm, "grpFibu").Enabled, Find(Of GroupBox)(frm, "grpBebu").Enabled})
+            Assert.Equal("Vor Übernahme Fibu", Find(Of TextBox)(frm, "txtFibuDescription").Text)
+            Dim amount = Find(Of TextBox)(frm, "txtFibuAmount")
+            Assert.Equal(650.0, CDbl(amount.Text))
+            amount.Text = "600"
+            amount.DataBindings(0).WriteValue()
+            Find(Of Button)(frm, "cmdClose").PerformClick()
+            Assert.False(frm.Visible)
+        End Using
+        Assert.True(_app.Bookings.Save(False))
+        _app.Bookings.Requery()
+        Assert.Equal(600.0, _app.Bookings.ItemByKey(_mill.FibuHistKey).Amount)
+    End Sub
+
+    <Fact>
+    Public Sub PlansOfOneLedgerOrAllAreShownAndEdited()
+        Using frm As New FormDepreciationPlans
+            Dim plans = frm.ControlDepreciationPlans1
+            plans.DataSource = _app.DepreciationPlans.Where(Function(p) p.AssetId = _mill.Id).ToList()
+            plans.Type = "F"
+            frm.Show()
+            Dim grid = Find(Of DataGridView)(frm, "DataGridView1")
+            Assert.Equal({"Plan Fibu"}, grid.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells("colText").Value)))
+            grid.Rows(0).Cells("colDepreciationValue").Value = 1250.0
+            plans.Type = Nothing
+            Assert.Equal(3, grid.Rows.Count)
+            Find(Of Button)(frm, "cmdClose").PerformClick()
+        End Using
+        Assert.True(_app.DepreciationPlans.Save(False))
+        _app.DepreciationPlans.Requery()
+        Assert.Equal(1250.0, _app.DepreciationPlans.Single(Function(p) p.Type = BookingEventType.Fibu).DepreciationValue)
+    End Sub
+
+    Private Function NewGroup(name As String, parentKey As String) As Group
+        Dim g = _app.Groups.AddNew()
+        g.Name = name
+        g.ParentGroupKey = parentKey
+        Assert.True(_app.Groups.Save())
+        Return g
+    End Function
+
+    Private Function NewAsset(name As String, subGroup As String, inv As String, price As Double, icon As Integer) As Asset
+        Dim a = _app.Assets.AddNew()
+        a.Name = name
+        a.GroupKey = _machines.Key
+        a.SubGroupKey = subGroup
+        a.InventoryNumber = inv
+        a.PurchasePrice = price
+        a.IconIndex = icon
+        Assert.True(_app.Assets.Save())
+        Return a
+    End Function
+
+    Private Function NewBooking(type As BookingEventType, bookingType As Integer, amount As Double, text As String) As Booking
+        Dim b = _app.Bookings.AddNew()
+        b.AssetKey = _mill.Key
+        b.EventType = type
+        b.BookingType = bookingType
+        b.Amount = amount
+        b.Description = text
+        Assert.True(_app.Bookings.Save())
+        Return b
+    End Function
+
+    ''' <summary>Raises the tree view's double-click on a node, as the mouse does.</summary>
+    Private Shared Sub DoubleClick(view As System.Windows.Forms.TreeView, node As System.Windows.Forms.TreeNode)
+        GetType(System.Windows.Forms.TreeView).GetMethod("OnNodeMouseDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).
+            Invoke(view, {New TreeNodeMouseClickEventArgs(node, MouseButtons.Left, 2, 0, 0)})
+    End Sub
+
+    ''' <summary>
+    ''' Runs <paramref name="open"/>, which shows a modal form of type T; from inside its message
+    ''' loop the form is checked and, if still open, closed.
+    ''' </summary>
+    Private Shared Sub WhileShown(Of T As Form)(open As Action, check As Action(Of T))
+        Dim failure As Exception = Nothing
+        Using timer As New Timer With {.Interval = 50}
+            AddHandler timer.Tick,
+                Sub()
+                    Dim f = Windows.Forms.Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(x) x.Visible)
+                    If f Is Nothing Then Return
+                    timer.Stop()
+                    Try
+                        check(f)
+                    Catch ex As Exception
+                        failure = ex
+                    End Try
+                    f.Close()
+                End Sub
+            timer.Start()
+            open()
+        End Using
+        If failure IsNot Nothing Then Throw New Xunit.Sdk.XunitException("form check failed: " & failure.ToString())
+    End Sub
+
+    Private Shared Function Find(Of T As Control)(parent As Control, name As String) As T
+        Return CType(parent.Controls.Find(name, True).Single(), T)
+    End Function
+
+End Class

@@ -7,26 +7,6 @@ Imports Xunit
 ''' </summary>
 Public Class ApiDataTests
 
-    ''' <summary>Starts the Api with client 1 and its business year 2024 (ids 1 and 1).</summary>
-    Private Shared Function StartWithYear() As Application
-        Dim app = StartApi()
-        app.AddNewClient().ClientName = "Acme"
-        app.SaveClients()
-        Dim y = app.AddNewBusinessYear()
-        y.YearBeginning = #1/1/2024#
-        y.YearEnding = #12/31/2024#
-        app.SaveBusinessYears()
-        Return app
-    End Function
-
-    Private Shared Function NewGroup(app As Application, name As String) As Group
-        Dim grp = app.Groups.AddNew()
-        grp.Name = name
-        grp.ParentGroupKey = app.SelectedClient.Key
-        app.Groups.Save(False)
-        Return grp
-    End Function
-
     Private Shared Function NewAsset(app As Application, grp As Group, name As String) As Asset
         Dim asset = app.Assets.AddNew()
         asset.Name = name
@@ -37,7 +17,7 @@ Public Class ApiDataTests
 
     <Fact>
     Public Sub CollectionsSaveAddsEditsAndDeletes()
-        Dim app = StartWithYear()
+        Dim app = StartApiWithYear()
         Dim grp = NewGroup(app, "Machines")
         ' Id and Key come from the database; the root view follows its source list.
         Assert.Equal($"1_1_{grp.Id}", grp.Key)
@@ -74,7 +54,7 @@ Public Class ApiDataTests
 
     <Fact>
     Public Sub CancelRevertsAnAdd()
-        Dim app = StartWithYear()
+        Dim app = StartApiWithYear()
         app.Locations.AddNew().Name = "Hall"
         app.Locations.Cancel()
         Assert.Empty(app.Locations)
@@ -86,7 +66,7 @@ Public Class ApiDataTests
 
     <Fact>
     Public Sub AScopeChangeReloadsForTheNewClient()
-        Dim app = StartWithYear()
+        Dim app = StartApiWithYear()
         NewGroup(app, "Of client 1")
         app.AddNewClient().ClientName = "Second"
         app.SaveClients()
@@ -102,7 +82,7 @@ Public Class ApiDataTests
 
     <Fact>
     Public Sub SettingsAreKeptPerClientAndYear()
-        Dim app = StartWithYear()
+        Dim app = StartApiWithYear()
         app.AnlProperties.SetPropertyValue("Interval", 5, 1, 1)
         app.AnlProperties.SetPropertyValue("Interval", 7, 2, 1)
         Assert.True(app.AnlProperties.Save(False))
@@ -116,7 +96,7 @@ Public Class ApiDataTests
 
     <Fact>
     Public Sub CopyingAnAssetSavesTheCopyInTheSameGroup()
-        Dim app = StartWithYear()
+        Dim app = StartApiWithYear()
         Dim grp = NewGroup(app, "Machines")
         Dim asset = NewAsset(app, grp, "Pump")
         asset.SerialNumber = "S-1"
@@ -133,7 +113,7 @@ Public Class ApiDataTests
 
     <Fact>
     Public Sub EntityHelpersFindTheirRows()
-        Dim app = StartWithYear()
+        Dim app = StartApiWithYear()
         Dim asset = NewAsset(app, NewGroup(app, "Machines"), "Pump")
         Dim booking = app.Bookings.AddNew()
         booking.AssetKey = asset.Key
@@ -167,7 +147,7 @@ Public Class ApiDataTests
 
     <Fact>
     Public Sub ANewYearTakesItsBookingGroupsFromTheProfile()
-        Dim app = StartWithYear()
+        Dim app = StartApiWithYear()
         Dim grp = app.BookingGroups.AddNew()
         grp.Number = 10
         grp.Name = "Zugang"
@@ -187,7 +167,7 @@ Public Class ApiDataTests
 
     <Fact>
     Public Sub DeleteRefDataDeletesTheRowsOfOneClient()
-        Dim app = StartWithYear()
+        Dim app = StartApiWithYear()
         NewGroup(app, "Of client 1")
         app.AddNewClient().ClientName = "Second"
         app.SaveClients()
@@ -203,9 +183,8 @@ Public Class ApiDataTests
 
     <Fact>
     Public Sub TheFileStoreIsExportedAndImportedByKey()
-        Dim app = StartWithYear()
-        Dim dir = IO.Path.Combine(IO.Path.GetTempPath(), "columna-tests", Guid.NewGuid().ToString("N"))
-        IO.Directory.CreateDirectory(dir)
+        Dim app = StartApiWithYear()
+        Dim dir = NewTempDir()
         Dim src = IO.Path.Combine(dir, "plan.txt")
         IO.File.WriteAllText(src, "first")
         ' The attachment is filled before it joins the list: on Mono the list's change events
@@ -229,9 +208,8 @@ Public Class ApiDataTests
 
     <Fact>
     Public Sub TheFileStoreImportReadsBranchClientAndIdFromTheName()
-        Dim app = StartWithYear()
-        Dim dir = IO.Path.Combine(IO.Path.GetTempPath(), "columna-tests", Guid.NewGuid().ToString("N"))
-        IO.Directory.CreateDirectory(dir)
+        Dim app = StartApiWithYear()
+        Dim dir = NewTempDir()
         ' Names with fewer than three parts and ids that are not stored are skipped.
         IO.File.WriteAllText(IO.Path.Combine(dir, "notes.txt"), "x")
         IO.File.WriteAllText(IO.Path.Combine(dir, "1_1_99.txt"), "x")
@@ -243,7 +221,7 @@ Public Class ApiDataTests
 
     <Fact>
     Public Sub FibuTypeAndConnectionsAreRead()
-        Dim app = StartWithYear()
+        Dim app = StartApiWithYear()
         Assert.Equal(0, app.GetFibuType())
         Ixtelix.Columna.Dal.AnlDataSet.GetInstance.ExecuteNonQuery("INSERT INTO [def_ver] ([dver_key], [dver_num]) VALUES ('fibu_typ', 3)")
         Assert.Equal(3, app.GetFibuType())
@@ -256,7 +234,7 @@ Public Class ApiDataTests
 
     <Fact>
     Public Sub ClosingTheConnectionsLeavesTheDataReachable()
-        Dim app = StartWithYear()
+        Dim app = StartApiWithYear()
         Assert.True(app.CloseAnySQLApplication())
         Assert.True(app.DisconnectAllConnections(True))
         app.Clients.Requery()

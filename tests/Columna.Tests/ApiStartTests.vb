@@ -78,13 +78,7 @@ Public Class ApiStartTests
 
     <Fact>
     Public Sub PeriodDatesFollowTheSelectedBusinessYear()
-        Dim app = StartApi()
-        app.AddNewClient().ClientName = "Acme"
-        app.SaveClients()
-        Dim y = app.AddNewBusinessYear()
-        y.YearBeginning = #4/1/2023#
-        y.YearEnding = #3/31/2024#
-        app.SaveBusinessYears()
+        Dim app = StartApiWithYear(#4/1/2023#, #3/31/2024#)
         ' A year from April to March: halves start in April and October, quarters run into the
         ' next calendar year, and the step from the last quarter leaves the year.
         Assert.Equal(#4/1/2023#, app.GetPeriodDate(1, #2/10/2024#))
@@ -98,7 +92,7 @@ Public Class ApiStartTests
     <Fact>
     Public Sub ZipRoundTripKeepsTheFolderLayout()
         Dim app = StartApi()
-        Dim root = IO.Path.Combine(IO.Path.GetTempPath(), "columna-tests", Guid.NewGuid().ToString("N"))
+        Dim root = NewTempDir()
         IO.Directory.CreateDirectory(IO.Path.Combine(root, "src", "sub"))
         Dim a = IO.Path.Combine(root, "src", "a.txt"), b = IO.Path.Combine(root, "src", "sub", "b.txt")
         IO.File.WriteAllText(a, "alpha")

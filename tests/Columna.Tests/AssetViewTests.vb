@@ -2,7 +2,6 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports Ixtelix.Columna.Api
 Imports Ixtelix.Columna.Api.UI
-Imports Ixtelix.TextTranslation
 Imports Xunit
 
 ''' <summary>
@@ -12,10 +11,8 @@ Imports Xunit
 ''' noted.
 ''' </summary>
 Public Class AssetViewTests
-    Implements IDisposable
+    Inherits UiTestBase
 
-    Private ReadOnly _app As Ixtelix.Columna.Api.Application
-    Private ReadOnly _asked As New List(Of Integer)
     Private ReadOnly _machines, _lathes As Group
     Private ReadOnly _mill As Asset
     Private ReadOnly _fields As New List(Of CustomField)
@@ -26,16 +23,9 @@ Public Class AssetViewTests
     ''' history bookings), Lieferwagen (retired) and Stapler (notification plan only).
     ''' </summary>
     Public Sub New()
-        _app = StartApi()
-        _app.Clients.AddNew().Name = "Muster AG"
-        _app.Clients.Save()
-        Dim y = _app.SelectedClient.BusinessYears.AddNew()
-        y.Beginning = #1/1/2024#
-        y.Ending = #12/31/2024#
-        _app.SelectedClient.BusinessYears.Save()
-        _machines = NewGroup("Maschinen", _app.SelectedClient.Key)
-        Dim vehicles = NewGroup("Fahrzeuge", _app.SelectedClient.Key)
-        _lathes = NewGroup("Drehbänke", _machines.Key)
+        _machines = NewGroup(_app, "Maschinen")
+        Dim vehicles = NewGroup(_app, "Fahrzeuge")
+        _lathes = NewNode(_app.Groups, "Drehbänke", _machines.Key)
         For Each t In {4, 2, 1}
             Dim f = _app.CustomFields.AddNew()
             f.Name = {"", "Hersteller", "Leistung kW", "", "Prüfdatum"}(t)
@@ -71,15 +61,6 @@ Public Class AssetViewTests
             p.DepreciationValue = 1000
         Next
         Assert.True(_app.DepreciationPlans.Save())
-        GetLabelsMessages.MessageHandler = Function(nr, args)
-                                               _asked.Add(nr)
-                                               Return DialogResult.Yes
-                                           End Function
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        GetLabelsMessages.MessageHandler = Nothing
-        _app.Dispose()
     End Sub
 
     <Fact>
@@ -225,14 +206,6 @@ Public Class AssetViewTests
         Assert.Equal(1250.0, _app.DepreciationPlans.Single(Function(p) p.Type = BookingEventType.Fibu).DepreciationValue)
     End Sub
 
-    Private Function NewGroup(name As String, parentKey As String) As Group
-        Dim g = _app.Groups.AddNew()
-        g.Name = name
-        g.ParentGroupKey = parentKey
-        Assert.True(_app.Groups.Save())
-        Return g
-    End Function
-
     Private Function NewAsset(name As String, subGroup As String, inv As String, price As Double, icon As Integer) As Asset
         Dim a = _app.Assets.AddNew()
         a.Name = name
@@ -286,9 +259,5 @@ Public Class AssetViewTests
         End Using
         If failure IsNot Nothing Then Throw New Xunit.Sdk.XunitException("form check failed: " & failure.ToString())
     End Sub
-
-    Private Shared Function Find(Of T As Control)(parent As Control, name As String) As T
-        Return CType(parent.Controls.Find(name, True).Single(), T)
-    End Function
 
 End Class

@@ -9,13 +9,6 @@ Imports Xunit
 ''' </summary>
 Public Class AttachmentTests
 
-    Private Shared Function StartWithClient() As Application
-        Dim app = StartApi()
-        app.AddNewClient().ClientName = "Acme"
-        app.SaveClients()
-        Return app
-    End Function
-
     ''' <summary>The panel's Add: an entry of the asset with a blank type and both dates now.</summary>
     Private Shared Function AddEntry(app As Application, assetId As Integer, Optional fileType As String = "") As FileAttachment
         Dim added = Now
@@ -26,7 +19,7 @@ Public Class AttachmentTests
 
     <Fact>
     Public Sub AnAddedEntryIsSavedAndListedForItsAsset()
-        Dim app = StartWithClient()
+        Dim app = StartApiWithClient()
         Dim blank = AddEntry(app, 7), pdf = AddEntry(app, 7, ".pdf"), other = AddEntry(app, 8)
         Assert.True(app.FileStorage.HasChanges)
         Assert.True(app.FileStorage.Save(False))
@@ -43,7 +36,7 @@ Public Class AttachmentTests
 
     <Fact>
     Public Sub TitleDateAndDescriptionAreSavedAndReloaded()
-        Dim app = StartWithClient()
+        Dim app = StartApiWithClient()
         app.FileStorage.Add(New FileAttachment With {.AssetId = 7, .Title = "Invoice", .CustomDate = #3/15/2024#, .Description = "Bought in March"})
         Assert.True(app.FileStorage.Save(False))
         app.FileStorage.Requery()
@@ -56,7 +49,7 @@ Public Class AttachmentTests
 
     <Fact>
     Public Sub AnUnsavedEntryIsDiscardedWhenTheAssetChanges()
-        Dim app = StartWithClient()
+        Dim app = StartApiWithClient()
         Dim entry = AddEntry(app, 7)
         Assert.False(entry.HasBinData)
         ' The panel cancels the storage's changes when the asset changes without a save.
@@ -68,7 +61,7 @@ Public Class AttachmentTests
 
     <Fact>
     Public Sub AnAttachedFileIsStoredReadBackAndRemoved()
-        Dim app = StartWithClient()
+        Dim app = StartApiWithClient()
         Dim entry = AddEntry(app, 7)
         Dim data = Enumerable.Range(0, 70000).Select(Function(i) CByte(i Mod 251)).ToArray()
         ' A new entry has no row yet: the panel saves it before the file data is written.
@@ -89,7 +82,7 @@ Public Class AttachmentTests
 
     <Fact>
     Public Sub TheSizeLimitIsTheClientsAttachmentMaxSize()
-        Dim app = StartWithClient()
+        Dim app = StartApiWithClient()
         ' The panel refuses a file of the limit (MiB) or more before it writes anything. It reads the
         ' limit per client, 10 without a setting.
         Dim limit = Function(clientId As Integer) app.AnlProperties.GetPropertyValue(Of String)("AttachmentMaxSize", "10", clientId)
@@ -104,7 +97,7 @@ Public Class AttachmentTests
 
     <Fact>
     Public Sub ADeletedEntryIsGoneAfterTheSave()
-        Dim app = StartWithClient()
+        Dim app = StartApiWithClient()
         Dim keep = AddEntry(app, 7), gone = AddEntry(app, 7)
         app.FileStorage.Save(False)
         app.FileStorage.Remove(app.FileStorage.ItemById(gone.Id))

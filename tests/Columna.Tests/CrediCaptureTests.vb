@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports System.Windows.Forms
 Imports System.Xml.Linq
 Imports Ixtelix.Columna.Api
@@ -14,22 +13,13 @@ Imports Xunit
 Public Class CrediCaptureTests
     Implements IDisposable
 
-    Private ReadOnly _app As Ixtelix.Columna.Api.Application = StartApi()
+    Private ReadOnly _app As Ixtelix.Columna.Api.Application = StartApiWithYear()
     Private ReadOnly _credi As FormManager = CreateObject("Columna.CrediCapture")
     Private ReadOnly _events As New List(Of String)
     Private ReadOnly _group As Group
 
     Public Sub New()
-        _app.AddNewClient().ClientName = "Acme"
-        _app.SaveClients()
-        Dim y = _app.AddNewBusinessYear()
-        y.YearBeginning = #1/1/2024#
-        y.YearEnding = #12/31/2024#
-        _app.SaveBusinessYears()
-        _group = _app.Groups.AddNew()
-        _group.Name = "Machines"
-        _group.ParentGroupKey = _app.SelectedClient.Key
-        _app.Groups.Save(False)
+        _group = NewGroup(_app, "Machines")
         NewInvoice("101", "1500", "Lathe", 1200)
         NewInvoice("102", "1510", "Bench", 3000)
         NewInvoice("103", "1510", "Chair", 500)
@@ -253,59 +243,6 @@ Public Class CrediCaptureTests
     End Sub
 
 #Region "Working the forms"
-
-    ''' <summary>
-    ''' Runs <paramref name="open"/>, which shows a modal form. A timer ticking in its message loop
-    ''' hands the newest visible form to the next step; a message box is noted and closed, and a
-    ''' form left when the steps run out is closed. Returns the texts of the message boxes met.
-    ''' </summary>
-    Private Shared Function Answer(open As Action, ParamArray steps() As Action(Of Form)) As List(Of String)
-        Dim todo As New Queue(Of Action(Of Form))(steps)
-        Dim messages As New List(Of String)
-        Dim failure As Exception = Nothing
-        Dim stepping = False
-        Using timer As New Timer With {.Interval = 20}
-            AddHandler timer.Tick,
-                Sub()
-                    Dim top = Windows.Forms.Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Visible)
-                    If top Is Nothing OrElse TypeOf top Is Ixtelix.Utilities.StatusInfo OrElse stepping Then Return
-                    Dim text = top.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-                    If text IsNot Nothing Then
-                        messages.Add(CStr(text.GetValue(top)))
-                        top.Close()
-                    ElseIf todo.Count = 0 Then
-                        top.Close()
-                    Else
-                        ' A step may open a nested form, so it runs from the form's message queue.
-                        stepping = True
-                        Dim [step] = todo.Dequeue()
-                        top.BeginInvoke(New MethodInvoker(
-                            Sub()
-                                stepping = False
-                                Try
-                                    [step](top)
-                                Catch ex As Exception
-                                    If failure Is Nothing Then failure = ex
-                                    top.Close()
-                                End Try
-                            End Sub))
-                    End If
-                End Sub
-            timer.Start()
-            open()
-        End Using
-        If failure IsNot Nothing Then Throw New Xunit.Sdk.XunitException("form step failed: " & failure.ToString())
-        Assert.Empty(todo)
-        Return messages
-    End Function
-
-    Private Shared Function Find(Of T As Control)(f As Form, name As String) As T
-        Return CType(f.Controls.Find(name, True).Single(), T)
-    End Function
-
-    Private Shared Function Click(button As String) As Action(Of Form)
-        Return Sub(f) Find(Of Button)(f, button).PerformClick()
-    End Function
 
     ''' <summary>Selects the rows of the invoices (none for Nothing), then clicks the button.</summary>
     Private Shared Function Pick(ids As Object, button As String) As Action(Of Form)

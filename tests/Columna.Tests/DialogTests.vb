@@ -1,7 +1,5 @@
-Imports System.Reflection
 Imports System.Windows.Forms
 Imports Ixtelix.Columna.Api
-Imports Ixtelix.TextTranslation
 Imports Xunit
 
 ''' <summary>
@@ -11,30 +9,7 @@ Imports Xunit
 ''' GetLabelsMessages.MessageHandler, and every message box met is noted and closed.
 ''' </summary>
 Public Class DialogTests
-    Implements IDisposable
-
-    Private ReadOnly _app As Ixtelix.Columna.Api.Application
-    ''' <summary>Numbers of the messages asked; each is answered Yes.</summary>
-    Private ReadOnly _asked As New List(Of Integer)
-
-    Public Sub New()
-        _app = StartApi()
-        _app.AddNewClient().ClientName = "Acme"
-        _app.SaveClients()
-        Dim y = _app.AddNewBusinessYear()
-        y.YearBeginning = #1/1/2024#
-        y.YearEnding = #12/31/2024#
-        _app.SaveBusinessYears()
-        GetLabelsMessages.MessageHandler = Function(nr, args)
-                                               _asked.Add(nr)
-                                               Return DialogResult.Yes
-                                           End Function
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        GetLabelsMessages.MessageHandler = Nothing
-        _app.Dispose()
-    End Sub
+    Inherits UiTestBase
 
 #Region "Locations, organisational units, groups"
 
@@ -63,7 +38,7 @@ Public Class DialogTests
         _app.Locations.Save(False)
         Dim asset = _app.Assets.AddNew()
         asset.Name = "Pump"
-        asset.GroupKey = NewGroup("Machines").Key
+        asset.GroupKey = NewGroup(_app, "Machines").Key
         asset.PlaceKey = hall.Key
         _app.Assets.Save(False)
 
@@ -114,7 +89,7 @@ Public Class DialogTests
 
     <Fact>
     Public Sub AGroupNeedsANameNotYetUsed()
-        NewGroup("Machines")
+        NewGroup(_app, "Machines")
         Dim key As String = Nothing
         Dim messages = Answer(Sub() key = Manager("LocationsOrgUnitsDataManager").NewGroup(_app, "", 1),
                               Click("cmdOk"), Fill("TextBox1", "Machines", "cmdOk"), Click("cmdClose"))
@@ -126,7 +101,7 @@ Public Class DialogTests
 
     <Fact>
     Public Sub EditGroupRenamesTheGroup()
-        Dim key = NewGroup("Machines").Key
+        Dim key = NewGroup(_app, "Machines").Key
         Answer(Sub() Manager("LocationsOrgUnitsDataManager").EditGroup(_app, key), Fill("TextBox1", "Machinery", "cmdOk"))
         _app.Groups.Requery()
         Assert.Equal("Machinery", _app.Groups.FindByKey(key).Name)
@@ -304,7 +279,7 @@ Public Class DialogTests
     Private Function NewAsset(initialValue As Double) As Asset
         Dim asset = _app.Assets.AddNew()
         asset.Name = "Press"
-        asset.GroupKey = NewGroup("Machines " & _app.Groups.Count).Key
+        asset.GroupKey = NewGroup(_app, "Machines " & _app.Groups.Count).Key
         asset.AnbuInitialValue = initialValue
         asset.AnbuResidualValue = initialValue
         _app.Assets.Save(False)
@@ -328,7 +303,7 @@ Public Class DialogTests
 
     <Fact>
     Public Sub CustomFieldsAreAddedAndRemoved()
-        Dim grp = NewGroup("Machines")
+        Dim grp = NewGroup(_app, "Machines")
         Using frm As New Ixtelix.Columna.Api.UI.FormСustomFields
             frm.ControlCustomFields1.App = _app
             frm.ControlCustomFields1.ParentKey = grp.Key
@@ -353,74 +328,11 @@ Public Class DialogTests
 
 #End Region
 
-    Private Function NewGroup(name As String) As Group
-        Dim grp = _app.Groups.AddNew()
-        grp.Name = name
-        grp.ParentGroupKey = _app.SelectedClient.Key
-        _app.Groups.Save(False)
-        Return grp
-    End Function
-
     Private Shared Function Manager(name As String) As Object
         Return CreateObject("Columna." & name)
     End Function
 
 #Region "The script that answers the dialogs"
-
-    ''' <summary>
-    ''' Runs <paramref name="open"/>, which shows a modal dialog. A timer ticking in the dialog's
-    ''' message loop hands the newest visible form to the next step; a message box is noted and
-    ''' closed, and a form left when the steps run out is closed, so nothing stays open. Returns
-    ''' the texts of the message boxes met.
-    ''' </summary>
-    Private Shared Function Answer(open As Action, ParamArray steps() As Action(Of Form)) As List(Of String)
-        Dim todo As New Queue(Of Action(Of Form))(steps)
-        Dim messages As New List(Of String)
-        Dim failure As Exception = Nothing
-        Dim stepping = False
-        Using timer As New Timer With {.Interval = 20}
-            AddHandler timer.Tick,
-                Sub()
-                    Dim top = Windows.Forms.Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Visible)
-                    If top Is Nothing Then Return
-                    Dim text = top.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-                    If text IsNot Nothing Then
-                        messages.Add(CStr(text.GetValue(top)))
-                        top.Close()
-                    ElseIf todo.Count = 0 Then
-                        top.Close()
-                    ElseIf Not stepping Then
-                        ' A step may open a nested dialog, and the timer does not tick while its
-                        ' handler runs, so the step runs from the form's message queue instead.
-                        stepping = True
-                        Dim [step] = todo.Dequeue()
-                        top.BeginInvoke(New MethodInvoker(
-                            Sub()
-                                stepping = False
-                                Try
-                                    [step](top)
-                                Catch ex As Exception
-                                    If failure Is Nothing Then failure = ex
-                                    top.Close()
-                                End Try
-                            End Sub))
-                    End If
-                End Sub
-            timer.Start()
-            open()
-        End Using
-        If failure IsNot Nothing Then Throw New Xunit.Sdk.XunitException("dialog step failed: " & failure.ToString())
-        Assert.Empty(todo)
-        Return messages
-    End Function
-
-    Private Shared Function Find(Of T As Control)(f As Form, name As String) As T
-        Return CType(f.Controls.Find(name, True).Single(), T)
-    End Function
-
-    Private Shared Function Click(button As String) As Action(Of Form)
-        Return Sub(f) Find(Of Button)(f, button).PerformClick()
-    End Function
 
     ''' <summary>
     ''' Types a text into a field (written to its record as when the field is left), then clicks

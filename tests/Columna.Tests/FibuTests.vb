@@ -13,7 +13,7 @@ Public Class FibuTests
     Implements IDisposable
 
     Private Shared ReadOnly RangeOid As Guid = Guid.NewGuid()
-    Private ReadOnly app As Application = StartApi()
+    Private ReadOnly app As Application = StartApiWithYear()
     Private ReadOnly storeFile As String = IO.Path.Combine(IO.Path.GetDirectoryName(Environment.GetEnvironmentVariable("COLUMNA_PROFILES")), "fibu-service.xml")
 
     Public Sub New()
@@ -29,12 +29,6 @@ Public Class FibuTests
                      </year>
                  </client>
              </fibuService>.Save(storeFile)
-        app.AddNewClient().ClientName = "Acme"
-        app.SaveClients()
-        Dim y = app.AddNewBusinessYear()
-        y.YearBeginning = #1/1/2024#
-        y.YearEnding = #12/31/2024#
-        app.SaveBusinessYears()
         ' Nothing in the parts stores the fibu type: the main program's setup does.
         Dim conn = CType(Ixtelix.Columna.Dal.AnlDataSet.GetInstance.Connection, DbConnection)
         If conn.State <> ConnectionState.Open Then conn.Open()

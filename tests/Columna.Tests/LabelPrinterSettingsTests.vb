@@ -19,10 +19,6 @@ Public Class LabelPrinterSettingsTests
         Return frm
     End Function
 
-    Private Shared Function Part(Of T As Control)(frm As Form, name As String) As T
-        Return CType(frm.Controls.Find(name, True)(0), T)
-    End Function
-
     Private Shared Function SettingsOf(frm As Form) As Settings
         Return CType(frm.Controls(0), Settings)
     End Function
@@ -33,15 +29,15 @@ Public Class LabelPrinterSettingsTests
         Dim sql = "SELECT anl_str.astr_inv, anl_str.astr_bez, anl_str.astr_ser FROM anl_str WHERE anl_str.astr_bez <> ''"
         Dim font As String
         Using frm = ShowSettings(app)
-            Part(Of CheckBox)(frm, "cbxPrintLabels").Checked = True
-            Part(Of ComboBox)(frm, "cboPrinters").SelectedItem = "PDF"
-            Part(Of RadioButton)(frm, "rbLandscape").Checked = True
-            Part(Of ComboBox)(frm, "cboFont").SelectedIndex = 0
-            font = Part(Of ComboBox)(frm, "cboFont").Text
-            Part(Of ComboBox)(frm, "cboFontSize").SelectedItem = "10"
-            Part(Of NumericUpDown)(frm, "nudDistanceFromLeftBorder").Value = 2.5D
-            Part(Of NumericUpDown)(frm, "nudNumberOfPrints").Value = 3
-            Part(Of TextBox)(frm, "txtSQLStatement").Text = sql
+            Find(Of CheckBox)(frm, "cbxPrintLabels").Checked = True
+            Find(Of ComboBox)(frm, "cboPrinters").SelectedItem = "PDF"
+            Find(Of RadioButton)(frm, "rbLandscape").Checked = True
+            Find(Of ComboBox)(frm, "cboFont").SelectedIndex = 0
+            font = Find(Of ComboBox)(frm, "cboFont").Text
+            Find(Of ComboBox)(frm, "cboFontSize").SelectedItem = "10"
+            Find(Of NumericUpDown)(frm, "nudDistanceFromLeftBorder").Value = 2.5D
+            Find(Of NumericUpDown)(frm, "nudNumberOfPrints").Value = 3
+            Find(Of TextBox)(frm, "txtSQLStatement").Text = sql
             Assert.Equal(0, SettingsOf(frm).SaveSettings())
         End Using
         Assert.True(app.AnlProperties.Save(False))
@@ -58,14 +54,14 @@ Public Class LabelPrinterSettingsTests
         reread.BusinessYearNr = 1
         Using frm = ShowSettings(reread)
             Assert.True(SettingsOf(frm).IsActivated)
-            Assert.Equal("PDF", Part(Of ComboBox)(frm, "cboPrinters").SelectedItem)
-            Assert.True(Part(Of RadioButton)(frm, "rbLandscape").Checked)
-            Assert.False(Part(Of RadioButton)(frm, "rbPortrait").Checked)
-            Assert.Equal(font, Part(Of ComboBox)(frm, "cboFont").Text)
-            Assert.Equal("10", Part(Of ComboBox)(frm, "cboFontSize").Text)
-            Assert.Equal(2.5D, Part(Of NumericUpDown)(frm, "nudDistanceFromLeftBorder").Value)
-            Assert.Equal(3D, Part(Of NumericUpDown)(frm, "nudNumberOfPrints").Value)
-            Assert.Equal(sql, Part(Of TextBox)(frm, "txtSQLStatement").Text)
+            Assert.Equal("PDF", Find(Of ComboBox)(frm, "cboPrinters").SelectedItem)
+            Assert.True(Find(Of RadioButton)(frm, "rbLandscape").Checked)
+            Assert.False(Find(Of RadioButton)(frm, "rbPortrait").Checked)
+            Assert.Equal(font, Find(Of ComboBox)(frm, "cboFont").Text)
+            Assert.Equal("10", Find(Of ComboBox)(frm, "cboFontSize").Text)
+            Assert.Equal(2.5D, Find(Of NumericUpDown)(frm, "nudDistanceFromLeftBorder").Value)
+            Assert.Equal(3D, Find(Of NumericUpDown)(frm, "nudNumberOfPrints").Value)
+            Assert.Equal(sql, Find(Of TextBox)(frm, "txtSQLStatement").Text)
             Assert.Equal(0, SettingsOf(frm).SaveSettings())
         End Using
         reread.Dispose()
@@ -77,18 +73,18 @@ Public Class LabelPrinterSettingsTests
         Using frm = ShowSettings(app)
             Dim settings = SettingsOf(frm)
             ' With label printing off only that flag is saved.
-            Part(Of ComboBox)(frm, "cboPrinters").SelectedIndex = -1
+            Find(Of ComboBox)(frm, "cboPrinters").SelectedIndex = -1
             Assert.Equal(0, settings.SaveSettings())
-            Part(Of CheckBox)(frm, "cbxPrintLabels").Checked = True
+            Find(Of CheckBox)(frm, "cbxPrintLabels").Checked = True
             Assert.Equal(-4, settings.SaveSettings())
-            Part(Of ComboBox)(frm, "cboPrinters").SelectedItem = "PDF"
-            Part(Of ComboBox)(frm, "cboFont").SelectedIndex = -1
+            Find(Of ComboBox)(frm, "cboPrinters").SelectedItem = "PDF"
+            Find(Of ComboBox)(frm, "cboFont").SelectedIndex = -1
             Assert.Equal(-1, settings.SaveSettings())
-            Part(Of ComboBox)(frm, "cboFont").SelectedIndex = 0
-            Part(Of ComboBox)(frm, "cboFontSize").SelectedIndex = -1
+            Find(Of ComboBox)(frm, "cboFont").SelectedIndex = 0
+            Find(Of ComboBox)(frm, "cboFontSize").SelectedIndex = -1
             Assert.Equal(-2, settings.SaveSettings())
-            Part(Of ComboBox)(frm, "cboFontSize").SelectedIndex = 0
-            Part(Of TextBox)(frm, "txtSQLStatement").Text = ""
+            Find(Of ComboBox)(frm, "cboFontSize").SelectedIndex = 0
+            Find(Of TextBox)(frm, "txtSQLStatement").Text = ""
             Assert.Equal(-3, settings.SaveSettings())
         End Using
         app.Dispose()
@@ -97,27 +93,23 @@ Public Class LabelPrinterSettingsTests
     <Fact>
     Public Sub TheSqlTestRefusesTextWithoutSelectAndPassesTheStandardSql()
         Dim app = StartApi()
-        Dim messages As New List(Of Integer)
-        GetLabelsMessages.MessageHandler = Function(nr, args)
-                                               messages.Add(nr)
-                                               Return DialogResult.OK
-                                           End Function
+        Dim messages = NoteMessages()
         Try
             Using frm = ShowSettings(app)
-                Part(Of CheckBox)(frm, "cbxPrintLabels").Checked = True
-                Part(Of TextBox)(frm, "txtSQLStatement").Text = "DELETE FROM anl_str"
-                Part(Of Button)(frm, "cmdTestSQL").PerformClick()
+                Find(Of CheckBox)(frm, "cbxPrintLabels").Checked = True
+                Find(Of TextBox)(frm, "txtSQLStatement").Text = "DELETE FROM anl_str"
+                Find(Of Button)(frm, "cmdTestSQL").PerformClick()
                 Assert.Equal({1}, messages)
 
                 messages.Clear()
-                Part(Of Button)(frm, "cmdGenerateStandardSQL").PerformClick()
-                Part(Of Button)(frm, "cmdTestSQL").PerformClick()
+                Find(Of Button)(frm, "cmdGenerateStandardSQL").PerformClick()
+                Find(Of Button)(frm, "cmdTestSQL").PerformClick()
                 Assert.Equal({3}, messages)
 
                 ' Without anl_str it only warns, then tests the statement.
                 messages.Clear()
-                Part(Of TextBox)(frm, "txtSQLStatement").Text = "SELECT aman_name FROM anl_man"
-                Part(Of Button)(frm, "cmdTestSQL").PerformClick()
+                Find(Of TextBox)(frm, "txtSQLStatement").Text = "SELECT aman_name FROM anl_man"
+                Find(Of Button)(frm, "cmdTestSQL").PerformClick()
                 Assert.Equal({2, 3}, messages)
             End Using
         Finally

@@ -1,17 +1,27 @@
+Imports System.Reflection
+Imports System.Windows.Forms
 Imports Ixtelix.Columna.Api
+Imports Ixtelix.TextTranslation
 Imports Xunit
+Imports Application = Ixtelix.Columna.Api.Application
 
 ' The Api shares one data set per process, so the tests run one after another.
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
-''' Starts the Api the way the host does, on a Demo database of its own.
+''' Starts the Api the way the host does, on a Demo database of its own, and the helpers the tests
+''' share to fill it and to work its forms.
 ''' </summary>
 Friend Module TestEnv
 
-    Function NewProfileDir() As String
+    Function NewTempDir() As String
         Dim dir = IO.Path.Combine(IO.Path.GetTempPath(), "columna-tests", Guid.NewGuid().ToString("N"))
         IO.Directory.CreateDirectory(dir)
+        Return dir
+    End Function
+
+    Function NewProfileDir() As String
+        Dim dir = NewTempDir()
         Environment.SetEnvironmentVariable("COLUMNA_PROFILES", IO.Path.Combine(dir, "profiles.xml"))
         Return dir
     End Function
@@ -28,4 +38,121 @@ Friend Module TestEnv
         Return app
     End Function
 
+    ''' <summary>Starts the Api with client 1 (Acme).</summary>
+    Function StartApiWithClient() As Application
+        Dim app = StartApi()
+        app.AddNewClient().ClientName = "Acme"
+        app.SaveClients()
+        Return app
+    End Function
+
+    ''' <summary>Starts the Api with client 1 and its business year 1, by default the year 2024.</summary>
+    Function StartApiWithYear(Optional beginning As Date = #1/1/2024#, Optional ending As Date = #12/31/2024#) As Application
+        Dim app = StartApiWithClient()
+        Dim y = app.AddNewBusinessYear()
+        y.YearBeginning = beginning
+        y.YearEnding = ending
+        app.SaveBusinessYears()
+        Return app
+    End Function
+
+    ''' <summary>Adds and saves a group, location or org unit under the parent.</summary>
+    Function NewNode(Of T As {Ixtelix.Data.DataRowObject, New})(list As Ixtelix.Data.DataTableObject(Of T), name As String, parentKey As String) As T
+        Dim n As Object = list.AddNew()
+        n.Name = name
+        CallByName(n, {"ParentGroupKey", "ParentPlaceKey", "ParentOrgUnitKey"}(n.Type - 1), CallType.Let, parentKey)
+        Assert.True(list.Save())
+        Return n
+    End Function
+
+    ''' <summary>A top group of the selected client.</summary>
+    Function NewGroup(app As Application, name As String) As Group
+        Return NewNode(app.Groups, name, app.SelectedClient.Key)
+    End Function
+
+    ''' <summary>
+    ''' Answers every numbered message (GetLabelsMessages.GetMsg) Yes without a box and returns the
+    ''' list their numbers are noted in. The test sets the handler back to Nothing when done.
+    ''' </summary>
+    Function NoteMessages() As List(Of Integer)
+        Dim asked As New List(Of Integer)
+        GetLabelsMessages.MessageHandler = Function(nr, args)
+                                               asked.Add(nr)
+                                               Return DialogResult.Yes
+                                           End Function
+        Return asked
+    End Function
+
+    ''' <summary>
+    ''' Runs <paramref name="open"/>, which shows a modal form. A timer ticking in its message loop
+    ''' hands the newest visible form (a status window aside) to the next step; a message box is
+    ''' noted and closed, and a form left when the steps run out is closed, so nothing stays open.
+    ''' Returns the texts of the message boxes met.
+    ''' </summary>
+    Function Answer(open As Action, ParamArray steps() As Action(Of Form)) As List(Of String)
+        Dim todo As New Queue(Of Action(Of Form))(steps)
+        Dim messages As New List(Of String)
+        Dim failure As Exception = Nothing
+        Dim stepping = False
+        Using timer As New Timer With {.Interval = 20}
+            AddHandler timer.Tick,
+                Sub()
+                    Dim top = Windows.Forms.Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Visible)
+                    If top Is Nothing OrElse TypeOf top Is Ixtelix.Utilities.StatusInfo OrElse stepping Then Return
+                    Dim text = top.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+                    If text IsNot Nothing Then
+                        messages.Add(CStr(text.GetValue(top)))
+                        top.Close()
+                    ElseIf todo.Count = 0 Then
+                        top.Close()
+                    Else
+                        ' A step may open a nested form, and the timer does not tick while its
+                        ' handler runs, so the step runs from the form's message queue instead.
+                        stepping = True
+                        Dim [step] = todo.Dequeue()
+                        top.BeginInvoke(New MethodInvoker(
+                            Sub()
+                                stepping = False
+                                Try
+                                    [step](top)
+                                Catch ex As Exception
+                                    If failure Is Nothing Then failure = ex
+                                    top.Close()
+                                End Try
+                            End Sub))
+                    End If
+                End Sub
+            timer.Start()
+            open()
+        End Using
+        If failure IsNot Nothing Then Throw New Xunit.Sdk.XunitException("form step failed: " & failure.ToString())
+        Assert.Empty(todo)
+        Return messages
+    End Function
+
+    Function Find(Of T As Control)(parent As Control, name As String) As T
+        Return CType(parent.Controls.Find(name, True).Single(), T)
+    End Function
+
+    Function Click(button As String) As Action(Of Form)
+        Return Sub(f) Find(Of Button)(f, button).PerformClick()
+    End Function
+
 End Module
+
+''' <summary>
+''' Base of the UI tests: the Api with client 1 and its year 2024, numbered messages answered Yes and
+''' noted in _asked; Dispose sets the message handler back and disposes the Api.
+''' </summary>
+Public MustInherit Class UiTestBase
+    Implements IDisposable
+
+    Protected ReadOnly _app As Application = StartApiWithYear()
+    Protected ReadOnly _asked As List(Of Integer) = NoteMessages()
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        GetLabelsMessages.MessageHandler = Nothing
+        _app.Dispose()
+    End Sub
+
+End Class

@@ -13,13 +13,7 @@ Public Class TreeTests
     ''' and five assets, Lieferwagen retired (icon 25). The tree is opened as the tree view does.
     ''' </summary>
     Private Shared Function Seed(treeType As TreeType) As Application
-        Dim app = StartApi()
-        app.Clients.AddNew().Name = "Muster AG"
-        app.Clients.Save()
-        Dim y = app.SelectedClient.BusinessYears.AddNew()
-        y.Beginning = #1/1/2024#
-        y.Ending = #12/31/2024#
-        app.SelectedClient.BusinessYears.Save()
+        Dim app = StartApiWithYear()
         Dim root = app.SelectedClient.Key
         Dim g1 = NewNode(app.Groups, "Maschinen", root), g2 = NewNode(app.Groups, "Fahrzeuge", root)
         Dim l1 = NewNode(app.Locations, "Halle A", root), l2 = NewNode(app.Locations, "Halle B", root)
@@ -40,14 +34,6 @@ Public Class TreeTests
         app.SelectedClient.TreeType = treeType
         app.SelectedClient.CheckSortNr()
         Return app
-    End Function
-
-    Private Shared Function NewNode(Of T As {Ixtelix.Data.DataRowObject, New})(list As Ixtelix.Data.DataTableObject(Of T), name As String, parentKey As String) As Object
-        Dim n As Object = list.AddNew()
-        n.Name = name
-        CallByName(n, {"ParentGroupKey", "ParentPlaceKey", "ParentOrgUnitKey"}(n.Type - 1), CallType.Let, parentKey)
-        Assert.True(list.Save())
-        Return n
     End Function
 
     Private Shared Function NewAsset(app As Application, name As String, grp As String, subGrp As String, loc As String, subLoc As String, org As String, inv As String, bought As Date, icon As Integer) As Asset

@@ -16,13 +16,7 @@ Public Class ViewModelTests
     ''' Maschinen, the retired Lieferwagen (icon 25) in Fahrzeuge.
     ''' </summary>
     Private Shared Function Seed() As Application
-        Dim app = StartApi()
-        app.Clients.AddNew().Name = "Muster AG"
-        app.Clients.Save()
-        Dim y = app.SelectedClient.BusinessYears.AddNew()
-        y.Beginning = #1/1/2024#
-        y.Ending = #12/31/2024#
-        app.SelectedClient.BusinessYears.Save()
+        Dim app = StartApiWithYear()
         Dim root = app.SelectedClient.Key
         Dim g1 = NewNode(app.Groups, "Maschinen", root), g2 = NewNode(app.Groups, "Fahrzeuge", root)
         Dim l1 = NewNode(app.Locations, "Halle A", root)
@@ -34,14 +28,6 @@ Public Class ViewModelTests
         NewAsset(app, "Fräse", g1.Key, 7, 500, 250)
         NewAsset(app, "Lieferwagen", g2.Key, 25, 0, 0)
         Return app
-    End Function
-
-    Private Shared Function NewNode(Of T As {Ixtelix.Data.DataRowObject, New})(list As Ixtelix.Data.DataTableObject(Of T), name As String, parentKey As String) As Object
-        Dim n As Object = list.AddNew()
-        n.Name = name
-        CallByName(n, {"ParentGroupKey", "ParentPlaceKey", "ParentOrgUnitKey"}(n.Type - 1), CallType.Let, parentKey)
-        Assert.True(list.Save())
-        Return n
     End Function
 
     ''' <summary>An asset with Fibu and Bebu values at 80 % and 60 % of the Anbu ones.</summary>

@@ -305,10 +305,6 @@ Module Program
         End Select
     End Sub
 
-    ''' <summary>
-    ''' The main program drives the Topal import and export over COM and loads open invoices through
-    ''' TopalManager; "connect" stores what its Fibu connection and CrediCapture settings store.
-    ''' </summary>
     ''' <summary>The contact types, which the locations manager opens (not on its COM interface).</summary>
     Private Sub WpfContactTypes(app As Application)
         Call New Ixtelix.Columna.Api.UI.LocationsOrgUnitsDataManager(app).OpenContactTypesWindow(app)
@@ -328,6 +324,10 @@ Module Program
         End Select
     End Sub
 
+    ''' <summary>
+    ''' The main program drives the Topal import and export over COM and loads open invoices through
+    ''' TopalManager; "connect" stores what its Fibu connection and CrediCapture settings store.
+    ''' </summary>
     Private Sub Topal(app As Object, cmd As String())
         Select Case cmd(1)
             Case "connect"

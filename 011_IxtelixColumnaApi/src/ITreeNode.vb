@@ -1,4 +1,3 @@
-Imports System.Collections.ObjectModel
 Imports System.ComponentModel
 
 Public Interface ITreeNode

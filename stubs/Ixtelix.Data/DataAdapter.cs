@@ -143,7 +143,7 @@ namespace Ixtelix.DataAdapter
         }
 
         /// <summary>
-        /// Writes the added, changed and deleted rows with parameters (DATA-CONTRACT §3): INSERT of the
+        /// Writes the added, changed and deleted rows with parameters: INSERT of the
         /// writable non-null columns followed by a re-read of the new row, UPDATE of the changed columns
         /// and DELETE, both by the original primary key. Accepts each written row.
         /// </summary>

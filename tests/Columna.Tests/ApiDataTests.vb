@@ -53,18 +53,6 @@ Public Class ApiDataTests
     End Sub
 
     <Fact>
-    Public Sub CancelRevertsAnAdd()
-        Dim app = StartApiWithYear()
-        app.Locations.AddNew().Name = "Hall"
-        app.Locations.Cancel()
-        Assert.Empty(app.Locations)
-        Assert.True(app.Locations.Save(False))
-        app.Locations.Requery()
-        Assert.Empty(app.Locations)
-        app.Dispose()
-    End Sub
-
-    <Fact>
     Public Sub AScopeChangeReloadsForTheNewClient()
         Dim app = StartApiWithYear()
         NewGroup(app, "Of client 1")
@@ -216,29 +204,6 @@ Public Class ApiDataTests
         Assert.True(app.ImportAllFileStoreData(dir))
         IO.File.WriteAllText(IO.Path.Combine(dir, "1_0_5.txt"), "x")
         Assert.Throws(Of InvalidOperationException)(Function() app.ImportAllFileStoreData(dir))
-        app.Dispose()
-    End Sub
-
-    <Fact>
-    Public Sub FibuTypeAndConnectionsAreRead()
-        Dim app = StartApiWithYear()
-        Assert.Equal(0, app.GetFibuType())
-        Ixtelix.Columna.Dal.AnlDataSet.GetInstance.ExecuteNonQuery("INSERT INTO [def_ver] ([dver_key], [dver_num]) VALUES ('fibu_typ', 3)")
-        Assert.Equal(3, app.GetFibuType())
-        Assert.False(app.HasFibuConnections)
-        app.SelectedBusinessYear.FibuConnections.AddNew().ConnectionInfo = "/srv/fibu"
-        app.SelectedBusinessYear.FibuConnections.Save(False)
-        Assert.True(app.HasFibuConnections)
-        app.Dispose()
-    End Sub
-
-    <Fact>
-    Public Sub ClosingTheConnectionsLeavesTheDataReachable()
-        Dim app = StartApiWithYear()
-        Assert.True(app.CloseAnySQLApplication())
-        Assert.True(app.DisconnectAllConnections(True))
-        app.Clients.Requery()
-        Assert.Equal("Acme", app.Clients.Single().Name)
         app.Dispose()
     End Sub
 

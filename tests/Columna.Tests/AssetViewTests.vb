@@ -5,7 +5,7 @@ Imports Ixtelix.Columna.Api.UI
 Imports Xunit
 
 ''' <summary>
-''' The asset views of the UI part (001.19): the asset tree with its legend and search, an asset's
+''' The asset views of the UI part: the asset tree with its legend and search, an asset's
 ''' data, a group's details, the history bookings and the plans of an asset, each through its
 ''' control on rows made through the Api's collections. Numbered messages are answered Yes and
 ''' noted.

@@ -2,7 +2,7 @@ Imports Ixtelix.Columna.Api
 Imports Xunit
 
 ''' <summary>
-''' The asset tree (011.12), node moves and re-sorting (011.13), search and filter (011.14), on
+''' The asset tree, node moves and re-sorting, search and filter, on
 ''' rows made through the Api's collections.
 ''' </summary>
 Public Class TreeTests

@@ -47,7 +47,7 @@ Public Class ViewModelTests
         Return parent.Nodes.Single(Function(n) n.DisplayName = name)
     End Function
 
-    ' 001.4: the node window's totals of a group, and of the client over all its groups.
+    ' The node window's totals of a group, and of the client over all its groups.
     <Fact>
     Public Sub NodeDetailsSumTheAssetsOfANode()
         Dim app = Seed()
@@ -68,7 +68,7 @@ Public Class ViewModelTests
         app.Dispose()
     End Sub
 
-    ' 001.6: the booking window's amounts: Anbu is copied to Fibu and Kore, the residual-value
+    ' The booking window's amounts: Anbu is copied to Fibu and Kore, the residual-value
     ' command books one ledger down to zero, and the date defaults into the business year.
     <Fact>
     Public Sub TheResidualValueCommandBooksOneLedgerDownToZero()
@@ -90,7 +90,7 @@ Public Class ViewModelTests
         app.Dispose()
     End Sub
 
-    ' 001.8: a renamed location or org unit is saved when the selection moves on; an emptied name
+    ' A renamed location or org unit is saved when the selection moves on; an emptied name
     ' is given up.
     <Fact>
     Public Sub LocationsAndOrgUnitsAreSavedWhenTheSelectionMoves()

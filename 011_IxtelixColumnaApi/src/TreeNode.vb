@@ -59,7 +59,7 @@ Public Class TreeNode
     ''' InitPicIndex then picks one and calls SaveNode, so this constructor can write to the
     ''' stored record.
     ''' </summary>
-    Public Sub New(client As Client, key As String, id As Integer, tvType As Integer, parent As ITreeNode, displayName As String, picIndex As Integer, isExpanded As Boolean, order1 As Integer, order2 As Integer, order3 As Integer, childernCount As Integer, parentGroupKey As String, parentPlaceKey As String, parentOrgUnitKey As String)
+    Public Sub New(client As Client, key As String, id As Integer, tvType As Integer, parent As ITreeNode, displayName As String, picIndex As Integer, isExpanded As Boolean, order1 As Integer, order2 As Integer, order3 As Integer, childernCount As Integer, parentGroupKey As String, parentPlaceKey As String, parentOrgUnitKey As String, inventoryNumber As String, attachmentsCount As Integer, groupKey As String, subGroupKey As String, placeKey As String, subPlaceKey As String, orgUnitKey As String, subOrgUnitKey As String)
         If client Is Nothing Then Throw New ArgumentNullException(NameOf(client))
         If parent Is Nothing Then Throw New ArgumentNullException(NameOf(parent))
         If key Is Nothing Then Throw New ArgumentNullException(NameOf(key))
@@ -79,6 +79,14 @@ Public Class TreeNode
         _parentGroupKey = parentGroupKey
         _parentPlaceKey = parentPlaceKey
         _parentOrgUnitKey = parentOrgUnitKey
+        _AttachmentsCount = attachmentsCount
+        _groupKey = groupKey
+        _subGroupKey = subGroupKey
+        _placeKey = placeKey
+        _subPlaceKey = subPlaceKey
+        _orgUnitKey = orgUnitKey
+        _subOrgUnitKey = subOrgUnitKey
+        _inventoryNumber = inventoryNumber
         ' Must follow the field assignments above because DefineNodeType reads TvType and
         ' ParentNode. InitPicIndex must follow this line because it reads NodeType.
         _NodeType = DefineNodeType()
@@ -94,16 +102,8 @@ Public Class TreeNode
         _HasInventoryField = inventoryFieldsCount > 0
     End Sub
 
-    Public Sub New(client As Client, key As String, id As Integer, tvType As Integer, parent As ITreeNode, displayName As String, picIndex As Integer, isExpanded As Boolean, order1 As Integer, order2 As Integer, order3 As Integer, childernCount As Integer, parentGroupKey As String, parentPlaceKey As String, parentOrgUnitKey As String, inventoryNumber As String, attachmentsCount As Integer, groupKey As String, subGroupKey As String, placeKey As String, subPlaceKey As String, orgUnitKey As String, subOrgUnitKey As String)
-        Me.New(client, key, id, tvType, parent, displayName, picIndex, isExpanded, order1, order2, order3, childernCount, parentGroupKey, parentPlaceKey, parentOrgUnitKey)
-        _AttachmentsCount = attachmentsCount
-        _groupKey = groupKey
-        _subGroupKey = subGroupKey
-        _placeKey = placeKey
-        _subPlaceKey = subPlaceKey
-        _orgUnitKey = orgUnitKey
-        _subOrgUnitKey = subOrgUnitKey
-        _inventoryNumber = inventoryNumber
+    Public Sub New(client As Client, key As String, id As Integer, tvType As Integer, parent As ITreeNode, displayName As String, picIndex As Integer, isExpanded As Boolean, order1 As Integer, order2 As Integer, order3 As Integer, childernCount As Integer, parentGroupKey As String, parentPlaceKey As String, parentOrgUnitKey As String)
+        Me.New(client, key, id, tvType, parent, displayName, picIndex, isExpanded, order1, order2, order3, childernCount, parentGroupKey, parentPlaceKey, parentOrgUnitKey, Nothing, 0, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing)
     End Sub
 
     Private ReadOnly Property Client As Client
@@ -667,8 +667,8 @@ Public Class TreeNode
             If Me.NodeType = NodeType.SubOrgUnit Then
                 _picIndex = 15
             End If
-            ' Saves the chosen default icon to the stored record. This runs while the node is
-            ' still being constructed.
+            ' Saves the chosen default icon to the stored record. The constructor calls this
+            ' after every field that SaveNode writes is set.
             Me.SaveNode()
         End If
 

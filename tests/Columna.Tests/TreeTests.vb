@@ -226,6 +226,17 @@ Public Class TreeTests
     End Sub
 
     <Fact>
+    Public Sub OpeningTheTreeKeepsTheInventoryNumberOfAnAssetWithoutIcon()
+        Dim app = Seed(TreeType.Group)
+        NewAsset(app, "Bohrer", app.Groups.FindByName("Fahrzeuge").Key, "", "", "", "", "INV-006", #2/1/2024#, 0)
+        app.SelectedClient.LoadNodes(True)
+        Assert.Equal(3, Node(app.SelectedClient, "Bohrer").PicIndex)
+        app.Assets.Requery()
+        Assert.Equal("INV-006", app.Assets.FindByName("Bohrer").InventoryNumber)
+        app.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub CheckSortNrRenumbersAGappedTreeInTreeOrder()
         Dim app = Seed(TreeType.Group)
         Dim client = app.SelectedClient

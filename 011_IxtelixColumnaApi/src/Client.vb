@@ -286,7 +286,8 @@ Public Class Client
 	''' <summary>
 	''' One collection is cached per tree type and filled by TreeNodeHelper.LoadNodes on first
 	''' read. Switching TreeType returns that type's cache without reloading it. Any other
-	''' TreeType value gives Nothing.
+	''' TreeType value gives Nothing. A location or org-unit tree's sort numbers are corrected
+	''' before it loads, as a node's reload notice does before its children load.
 	''' </summary>
 	Public ReadOnly Property Nodes As ObservableCollection(Of ITreeNode) Implements ITreeNode.Nodes
 		Get
@@ -300,12 +301,14 @@ Public Class Client
 				Case TreeType.Location
 					If _locationTreeItemsSource Is Nothing Then
 						_locationTreeItemsSource = New ObservableCollection(Of ITreeNode)
+						SrtNbrCorrector("[astr_sort2]", Me)
 						TreeNodeHelper.LoadNodes(_locationTreeItemsSource, Me, Me)
 					End If
 					Return _locationTreeItemsSource
 				Case TreeType.OrgUnit
 					If _orgUnitTreeItemsSource Is Nothing Then
 						_orgUnitTreeItemsSource = New ObservableCollection(Of ITreeNode)
+						SrtNbrCorrector("[astr_sort3]", Me)
 						TreeNodeHelper.LoadNodes(_orgUnitTreeItemsSource, Me, Me)
 					End If
 					Return _orgUnitTreeItemsSource

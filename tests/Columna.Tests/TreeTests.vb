@@ -226,6 +226,20 @@ Public Class TreeTests
     End Sub
 
     <Fact>
+    Public Sub TheLocationTreeOpensWithItsStoredSortNumbersAndASearchKeepsThem()
+        Dim app = Seed(TreeType.Location)
+        Dim client = app.SelectedClient
+        Assert.Equal("Halle A:1, Halle B:5", Names(client))
+        Dim f = app.FilterHelper
+        f.SearchField = SearchField.Name
+        f.SearchRequest = "Lieferwagen"
+        Assert.Equal("Lieferwagen", f.FindNextAsset().DisplayName)
+        client.LoadNodes(True)
+        Assert.Equal("Halle A:1, Halle B:5", Names(client))
+        app.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub OpeningTheTreeKeepsTheInventoryNumberOfAnAssetWithoutIcon()
         Dim app = Seed(TreeType.Group)
         NewAsset(app, "Bohrer", app.Groups.FindByName("Fahrzeuge").Key, "", "", "", "", "INV-006", #2/1/2024#, 0)

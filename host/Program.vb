@@ -145,24 +145,10 @@ Module Program
                 Console.WriteLine("TreeSort: " & app.TreeSort.ToString())
                 PrintTree(OpenTree(app, "group"), "")
             Case "move"
-                ' What the tree view's drop handler does with a node dropped onto another one.
+                ' The tree view's drop of one node onto another.
                 Dim client = OpenTree(app, If(cmd.Length > 3, cmd(3), "group"))
                 Dim src As TreeNode = FindNode(client, cmd(1)), dst As TreeNode = FindNode(client, cmd(2))
-                Console.WriteLine($"CanDragAndDrop: {src.CanDragAndDrop(dst)}, SameParent: {src.SameParent(dst)}")
-                If Not src.CanDragAndDrop(dst) Then Return
-                If src.SameParent(dst) Then
-                    src.InsertAtSpecificPosition(dst, client)
-                ElseIf src.NodeType = dst.NodeType Then
-                    src.UpdateParentKey(dst.ParentNode.Key, client.TreeType)
-                    If src.TvType = 0 Then src.UpdateGrouping(dst, client.TreeType)
-                    src.InsertAtSpecificPosition(dst, client)
-                Else
-                    Dim top = dst.ParentNode Is client
-                    src.UpdateParentKey(dst.Key, client.TreeType)
-                    src.UpdateGrouping(If(top, dst.Key, dst.ParentNode.Key), If(top, "", dst.Key), client.TreeType)
-                End If
-                client.NewCountForSortNbr()
-                client.LoadNodes(True)
+                Console.WriteLine("DropOnto: " & If(src.DropOnto(dst, client), "refused"))
                 PrintTree(client, "")
             Case "find"
                 OpenTree(app, If(cmd.Length > 3, cmd(3), "group"))

@@ -1,8 +1,14 @@
 Imports System.Windows
 Imports System.Windows.Controls
+Imports System.Windows.Documents
 Imports System.Windows.Input
+Imports System.Windows.Media
 
 Partial Public Class AssetTreeControl
+
+    Private _tree As TreeView
+    Private _dragStart As Point?
+    Private _dragAdorner As DragAdorner
 
     Private ReadOnly Property AssetTreeViewModel As AssetTreeViewModel
         Get
@@ -26,6 +32,49 @@ Partial Public Class AssetTreeControl
         Dim win = Window.GetWindow(Me)
         If win IsNot Nothing Then AssetTreeViewModel.SetNodeDetailsWinPosition(win.Top, win.Left + win.ActualWidth)
         AssetTreeViewModel.OpenAssetDetails()
+        e.Handled = True
+    End Sub
+
+    Private Sub Tree_Loaded(sender As Object, e As RoutedEventArgs)
+        _tree = CType(sender, TreeView)
+    End Sub
+
+    Private Sub Tree_PreviewMouseLeftButtonDown(sender As Object, e As MouseButtonEventArgs)
+        _dragStart = e.GetPosition(_tree)
+    End Sub
+
+    ''' <summary>
+    ''' Dragging a node with the left button starts a move; the DragAdorner shows its name beside
+    ''' the mouse until it is dropped.
+    ''' </summary>
+    Private Sub Tree_MouseMove(sender As Object, e As MouseEventArgs)
+        If e.LeftButton <> MouseButtonState.Pressed OrElse Not _dragStart.HasValue OrElse AssetTreeViewModel Is Nothing OrElse AssetTreeViewModel.App.IsViewOnly Then Return
+        Dim moved = e.GetPosition(_tree) - _dragStart.Value
+        If Math.Abs(moved.X) < SystemParameters.MinimumHorizontalDragDistance AndAlso Math.Abs(moved.Y) < SystemParameters.MinimumVerticalDragDistance Then Return
+        Dim node = TryCast(TryCast(e.OriginalSource, FrameworkElement)?.DataContext, TreeNode)
+        _dragStart = Nothing
+        If node Is Nothing Then Return
+        Dim layer = AdornerLayer.GetAdornerLayer(_tree)
+        _dragAdorner = New DragAdorner(_tree, New TextBlock With {.Text = node.DisplayName, .Opacity = 0.7})
+        layer?.Add(_dragAdorner)
+        DragDrop.DoDragDrop(_tree, node, DragDropEffects.Move)
+        layer?.Remove(_dragAdorner)
+        _dragAdorner = Nothing
+    End Sub
+
+    Private Sub Tree_DragOver(sender As Object, e As DragEventArgs)
+        If _dragAdorner IsNot Nothing Then _dragAdorner.Offset = e.GetPosition(_tree)
+    End Sub
+
+    ''' <summary>
+    ''' The node dropped onto another one is moved by the view model, which also reports a refused
+    ''' drop.
+    ''' </summary>
+    Private Sub Tree_Drop(sender As Object, e As DragEventArgs)
+        Dim source = TryCast(e.Data.GetData(GetType(TreeNode)), TreeNode)
+        Dim target = TryCast(TryCast(e.OriginalSource, FrameworkElement)?.DataContext, TreeNode)
+        If source Is Nothing OrElse AssetTreeViewModel Is Nothing OrElse source Is target Then Return
+        AssetTreeViewModel.DropNode(source, target)
         e.Handled = True
     End Sub
 

@@ -266,6 +266,30 @@ Public Class AssetTreeViewModel
         End If
     End Sub
 
+    ''' <summary>
+    ''' The tree's drop: the dragged node is moved onto the target (TreeNodeExtension.DropOnto) and
+    ''' selected again. An asset that changed its place in the group tree is handed to the host to
+    ''' check its inventory data and depreciation group. A drop that the tree does not allow is
+    ''' reported, and the host is told that the drag ended without a move.
+    ''' </summary>
+    Public Sub DropNode(source As TreeNode, target As TreeNode)
+        If source Is Nothing Then Return
+        UIHelper.SetWaitCursor
+        Dim oldParentKey = source.ParentNode.Key
+        Dim parentKey = source.DropOnto(target, Client)
+        UIHelper.RemoveWaitCursor
+        If parentKey Is Nothing Then
+            MessageBox.Show(UIStrings.msgCannotDragDrop, UIStrings.txtAssetTree, MessageBoxButton.OK, MessageBoxImage.Information)
+            OnCancelDragAndDrop()
+            Return
+        End If
+        If TreeType = TreeType.Group AndAlso source.TvType = 0 AndAlso parentKey <> oldParentKey Then
+            OnCheckAndDeleteInv(source.Key, target.Key)
+            OnUpdateDprctGrp(source.Key)
+        End If
+        SelectReloadedNode(parentKey, source.Key)
+    End Sub
+
     Private Function SearchInExpandedTree(node As ITreeNode, searchedNodeKey As String) As ITreeNode
         If node Is Nothing Then Return Nothing
         If (String.IsNullOrWhiteSpace(searchedNodeKey)) Then Return Nothing

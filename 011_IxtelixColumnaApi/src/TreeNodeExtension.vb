@@ -286,6 +286,53 @@ Public Module TreeNodeExtension
 
     End Sub
 
+    ''' <summary>
+    ''' The tree view's drop of a node onto another. An asset dropped onto a group or subgroup moves
+    ''' into it; any other node dropped onto a sibling takes its place; dropped onto a node of its
+    ''' type elsewhere it moves to that node's parent and takes its place. The assets below a moved
+    ''' node take its grouping along. Returns the key of the node's parent after the drop, or
+    ''' Nothing for a drop that CanDragAndDrop refuses, which changes nothing.
+    ''' </summary>
+    <Runtime.CompilerServices.Extension>
+    Public Function DropOnto(sourceNode As TreeNode, destinationNode As TreeNode, Client As Client) As String
+        If Not sourceNode.CanDragAndDrop(destinationNode) Then Return Nothing
+        Dim intoGroup = destinationNode.TvType = 1 AndAlso sourceNode.TvType = 0
+        Dim parentKey = sourceNode.ParentNode.Key
+        If sourceNode.SameParent(destinationNode) AndAlso Not intoGroup Then
+            sourceNode.InsertAtSpecificPosition(destinationNode, Client)
+        Else
+            parentKey = If(intoGroup, destinationNode.Key, destinationNode.ParentNode.Key)
+            Dim grouping, subGrouping As String
+            If intoGroup Then
+                Dim top = destinationNode.ParentNode Is Client
+                grouping = If(top, parentKey, destinationNode.ParentNode.Key)
+                subGrouping = If(top, "", parentKey)
+            ElseIf sourceNode.TvType = 0 Then
+                grouping = {destinationNode.GroupKey, destinationNode.PlaceKey, destinationNode.OrgUnitKey}(Client.TreeType - 1)
+                subGrouping = {destinationNode.SubGroupKey, destinationNode.SubPlaceKey, destinationNode.SubOrgUnitKey}(Client.TreeType - 1)
+            Else
+                ' A subgroup, sublocation or sub org unit: its assets' main grouping is its new parent.
+                grouping = parentKey
+                subGrouping = sourceNode.Key
+            End If
+            sourceNode.UpdateParentKey(parentKey, Client.TreeType)
+            If sourceNode.TvType = 0 Then sourceNode.UpdateGrouping(grouping, subGrouping, Client.TreeType)
+            If Not intoGroup Then sourceNode.InsertAtSpecificPosition(destinationNode, Client)
+            UpdateChildrenGrouping(sourceNode, grouping, subGrouping, Client.TreeType)
+        End If
+        Client.NewCountForSortNbr()
+        Client.LoadNodes(True)
+        Return parentKey
+    End Function
+
+    Private Sub UpdateChildrenGrouping(node As ITreeNode, Grouping As String, SubGrouping As String, TreeType As TreeType)
+        node.LoadNodes(False)
+        For Each child As TreeNode In node.Nodes
+            If child.TvType = 0 Then child.UpdateGrouping(Grouping, SubGrouping, TreeType)
+            UpdateChildrenGrouping(child, Grouping, SubGrouping, TreeType)
+        Next
+    End Sub
+
     Private Sub UpdateNodesSortNr(newPos As Integer, oldPos As Integer, Client As Client, replacedKey As String)
         Dim sortNrColName As String = ""
         'Determine current sort nr column name

@@ -226,6 +226,35 @@ Public Class TreeTests
     End Sub
 
     <Fact>
+    Public Sub ADroppedNodeTakesItsAssetsAlongAndARefusedDropChangesNothing()
+        Dim app = Seed(TreeType.Group)
+        Dim client = app.SelectedClient
+        Dim maschinen = app.Groups.FindByName("Maschinen"), fahrzeuge = app.Groups.FindByName("Fahrzeuge")
+        Dim dreh = app.Groups.FindByName("Drehbänke")
+        NewNode(app.Groups, "Ersatzteile", fahrzeuge.Key)
+        Dim motor = app.Assets.AddNew()
+        motor.Name = "Motor"
+        motor.GroupKey = maschinen.Key
+        motor.ParentAssetKey = app.Assets.FindByName("Fräse Y").Key
+        Assert.True(app.Assets.Save())
+        client.LoadNodes(True)
+        ' Onto a subgroup of its own group: into the subgroup, its sub-asset along.
+        Assert.Equal(dreh.Key, Node(client, "Fräse Y").DropOnto(Node(client, "Drehbänke"), client))
+        Assert.Equal("Drehbank X, Fräse Y", String.Join(", ", Node(client, "Drehbänke").Nodes.Select(Function(n) n.DisplayName)))
+        ' A subgroup onto a subgroup elsewhere: under that group, with its assets and their sub-assets.
+        Assert.Equal(fahrzeuge.Key, Node(client, "Drehbänke").DropOnto(Node(client, "Ersatzteile"), client))
+        app.Assets.Requery()
+        For Each name In {"Drehbank X", "Fräse Y", "Motor"}
+            Assert.Equal((fahrzeuge.Key, dreh.Key), (app.Assets.FindByName(name).GroupKey, app.Assets.FindByName(name).SubGroupKey))
+        Next
+        Assert.Equal("Ersatzteile, Drehbänke", String.Join(", ", Node(client, "Fahrzeuge").Nodes.Where(Function(n) n.TvType = 1).Select(Function(n) n.DisplayName)))
+        ' Onto its own parent: refused.
+        Assert.Null(Node(client, "Fräse Y").DropOnto(Node(client, "Drehbänke"), client))
+        Assert.Equal("Drehbank X, Fräse Y", String.Join(", ", Node(client, "Drehbänke").Nodes.Select(Function(n) n.DisplayName)))
+        app.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub TheLocationTreeOpensWithItsStoredSortNumbersAndASearchKeepsThem()
         Dim app = Seed(TreeType.Location)
         Dim client = app.SelectedClient

@@ -1,3 +1,4 @@
+Imports System.ComponentModel
 Imports System.Windows
 Imports System.Windows.Controls
 Imports System.Windows.Documents
@@ -37,6 +38,38 @@ Partial Public Class AssetTreeControl
 
     Private Sub Tree_Loaded(sender As Object, e As RoutedEventArgs)
         _tree = CType(sender, TreeView)
+    End Sub
+
+    Private Sub AssetTreeControl_DataContextChanged(sender As Object, e As DependencyPropertyChangedEventArgs) Handles Me.DataContextChanged
+        If TypeOf e.OldValue Is AssetTreeViewModel Then RemoveHandler CType(e.OldValue, AssetTreeViewModel).PropertyChanged, AddressOf ViewModel_PropertyChanged
+        If TypeOf e.NewValue Is AssetTreeViewModel Then AddHandler CType(e.NewValue, AssetTreeViewModel).PropertyChanged, AddressOf ViewModel_PropertyChanged
+    End Sub
+
+    ''' <summary>
+    ''' A node the view model selects (find, add, copy, delete, drop) is selected in the tree and
+    ''' brought into view; the branches on its way are expanded.
+    ''' </summary>
+    Private Sub ViewModel_PropertyChanged(sender As Object, e As PropertyChangedEventArgs)
+        If e.PropertyName <> "SelNode" OrElse _tree Is Nothing OrElse AssetTreeViewModel.SelNode Is Nothing Then Return
+        Dim path As New Stack(Of ITreeNode)
+        Dim node = AssetTreeViewModel.SelNode
+        While node IsNot Nothing
+            path.Push(node)
+            node = node.ParentNode
+        End While
+        Dim parent As ItemsControl = _tree
+        For Each n In path
+            Dim item = TryCast(parent.ItemContainerGenerator.ContainerFromItem(n), TreeViewItem)
+            If item Is Nothing Then Return
+            If n Is AssetTreeViewModel.SelNode Then
+                item.IsSelected = True
+                item.BringIntoView()
+            Else
+                item.IsExpanded = True
+                item.UpdateLayout()
+            End If
+            parent = item
+        Next
     End Sub
 
     Private Sub Tree_PreviewMouseLeftButtonDown(sender As Object, e As MouseButtonEventArgs)

@@ -28,10 +28,11 @@ Public Class ControlAssetData
             ControlAssetOverview1.Asset = value
             ControlAssetDescription1.Asset = value
             ControlAssetInventar1.AssetKey = value.Key
-            ControlAssetInventar1.DataGridView4.DataSource = (From f In _app.CustomFields
+            ' A binding list, since a grid bound to a plain list is read-only on Mono.
+            ControlAssetInventar1.DataGridView4.DataSource = New System.ComponentModel.BindingList(Of InventarItem)((From f In _app.CustomFields
                                                               Where f.ParentKey = value.GroupKey OrElse f.ParentKey = value.SubGroupKey
                                                               Order By f.OrderIndex
-                                                              Select New InventarItem(f, _app.CustomFieldValues.ItemByUk(value.Id, f.Id)) With {.App = _app, .AssetId = value.Id}).ToList()
+                                                              Select New InventarItem(f, _app.CustomFieldValues.ItemByUk(value.Id, f.Id)) With {.App = _app, .AssetId = value.Id}).ToList())
             ControlBookingsOverview1.Asset = value
             ControlBookingsOverview1.ComboBox5.SelectedIndex = 0
         End Set

@@ -133,7 +133,10 @@ Public Class AssetViewTests
             Dim grid = Find(Of DataGridView)(frm, "DataGridView4")
             Assert.Equal({"Prüfdatum:", "Leistung kW:", "Hersteller:Maho"}, From r In grid.Rows.Cast(Of DataGridViewRow)() Select $"{r.Cells(0).Value}:{r.Cells(1).Value}")
             Find(Of TabControl)(frm, "TabControl1").SelectedIndex = 1
-            grid.Rows(1).Cells(1).Value = "42"
+            ' Typed into the cell as the grid takes it: a value over the field's upper limit 1000 is refused.
+            Assert.Equal({"Value is out of Custom Field range"}, Answer(Sub() TypeIntoCell(grid.Rows(1).Cells(1), "5000")))
+            Assert.Equal("", grid.Rows(1).Cells(1).Value)
+            TypeIntoCell(grid.Rows(1).Cells(1), "42")
             Assert.Equal("42", grid.Rows(1).Cells(1).Value)
             ' The Fibu depreciation bookings (types 0, 1, 3 and 4) and the current value 7000 - 1400 - 650 + 500.
             Assert.Equal(3, Find(Of DataGridView)(frm, "DataGridView1").Rows.Cast(Of DataGridViewRow)().Count(Function(r) Not r.IsNewRow))
@@ -228,6 +231,15 @@ Public Class AssetViewTests
         Assert.True(_app.Bookings.Save())
         Return b
     End Function
+
+    ''' <summary>Edits the cell through the grid's editing control, as typing into it does.</summary>
+    Private Shared Sub TypeIntoCell(cell As DataGridViewCell, text As String)
+        Dim grid = cell.DataGridView
+        grid.CurrentCell = cell
+        Assert.True(grid.BeginEdit(True))
+        grid.EditingControl.Text = text
+        Assert.True(grid.EndEdit())
+    End Sub
 
     ''' <summary>Raises the tree view's double-click on a node, as the mouse does.</summary>
     Private Shared Sub DoubleClick(view As System.Windows.Forms.TreeView, node As System.Windows.Forms.TreeNode)

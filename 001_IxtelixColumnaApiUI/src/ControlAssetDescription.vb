@@ -25,5 +25,12 @@ Public Class ControlAssetDescription
         End Set
     End Property
 
+    ''' <summary>
+    ''' Runs before the binding validates the text: it is written back only once the user has typed
+    ''' into it, so an empty description stays empty.
+    ''' </summary>
+    Private Sub TextBox1_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles TextBox1.Validating
+        TextBox1.DataBindings(0).DataSourceUpdateMode = If(TextBox1.Modified, DataSourceUpdateMode.OnValidation, DataSourceUpdateMode.Never)
+    End Sub
 
 End Class

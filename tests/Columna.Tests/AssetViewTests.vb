@@ -128,7 +128,7 @@ Public Class AssetViewTests
             Dim name = Find(Of TextBox)(frm, "txtName")
             Assert.Equal("Fräse Y", name.Text)
             name.Text = "Fräse Z"
-            name.DataBindings(0).WriteValue()
+            name.Modified = True
             ' The inventory fields of the group with the asset's values; a new value is added.
             Dim grid = Find(Of DataGridView)(frm, "DataGridView4")
             Assert.Equal({"Prüfdatum:", "Leistung kW:", "Hersteller:Maho"}, From r In grid.Rows.Cast(Of DataGridViewRow)() Select $"{r.Cells(0).Value}:{r.Cells(1).Value}")
@@ -149,6 +149,34 @@ Public Class AssetViewTests
         _app.CustomFieldValues.Requery()
         Assert.Equal("Fräse Z", _app.Assets.FindByKey(_mill.Key).Name)
         Assert.Equal(42, _app.CustomFieldValues.ItemByUk(_mill.Id, _fields(1).Id).InputValueInteger)
+    End Sub
+
+    <Fact>
+    Public Sub AnAssetWindowWritesBackOnlyTypedFields()
+        Using tree As New ControlAssetsTree With {.App = _app}
+            tree.OpenAsset(_mill)
+            Dim frm = tree.FormAssetData
+            ' The empty description is looked at, not typed into.
+            Find(Of TabControl)(frm, "TabControl1").SelectedIndex = 2
+            frm.Close()
+            Assert.Empty(_asked)
+            Assert.Null(tree.FormAssetData)
+            ' A typed value that does not parse keeps the window open.
+            tree.OpenAsset(_mill)
+            frm = tree.FormAssetData
+            Dim price = Find(Of TextBox)(frm, "txtPurchasePrice")
+            price.Text = "viel"
+            price.Modified = True
+            frm.Close()
+            Assert.True(frm.Visible)
+            Assert.Empty(_asked)
+            price.Text = "7500"
+            price.Modified = True
+            frm.Close()
+            Assert.Equal({44}, _asked)
+        End Using
+        _app.Assets.Requery()
+        Assert.Equal(7500.0, _app.Assets.FindByKey(_mill.Key).PurchasePrice)
     End Sub
 
     <Fact>

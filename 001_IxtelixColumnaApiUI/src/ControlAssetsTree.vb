@@ -64,11 +64,26 @@ Public Class ControlAssetsTree
         If FormAssetData IsNot Nothing AndAlso FormAssetData.ControlAssetData1.Asset IsNot asset Then FormAssetData.Close()
         If FormAssetData Is Nothing Then
             FormAssetData = New FormAssetData With {.ControlAssetsTree = Me}
+            AddHandler FormAssetData.FormClosed, Sub() ReloadNode(asset.Key)
             FormAssetData.ControlAssetData1.App = _app
             FormAssetData.ControlAssetData1.Asset = asset
         End If
         FormAssetData.Show()
         FormAssetData.Activate()
+    End Sub
+
+    ''' <summary>
+    ''' Loads the node with its siblings again as saved, so a name or status changed in the asset
+    ''' window shows.
+    ''' </summary>
+    Private Sub ReloadNode(key As String)
+        Dim item = TreeView1.Nodes.Find(key, True).FirstOrDefault()
+        If item Is Nothing Then Return
+        Dim parent = CType(item.Tag, ITreeNode).ParentNode
+        Dim items = If(item.Parent Is Nothing, TreeView1.Nodes, item.Parent.Nodes)
+        parent.LoadNodes(True)
+        items.Clear()
+        AddNodes(items, parent)
     End Sub
 
     Public Sub OpenGroup(group As Group)

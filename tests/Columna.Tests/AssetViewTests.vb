@@ -144,6 +144,7 @@ Public Class AssetViewTests
             frm.Close()
             Assert.Equal({44}, _asked)
             Assert.Null(tree.FormAssetData)
+            Assert.Equal("Fräse Z", Find(Of System.Windows.Forms.TreeView)(tree, "TreeView1").Nodes.Find(_mill.Key, True).Single().Text)
         End Using
         _app.Assets.Requery()
         _app.CustomFieldValues.Requery()

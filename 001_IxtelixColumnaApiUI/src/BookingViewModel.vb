@@ -173,7 +173,7 @@ Public Class BookingViewModel
         ' With no matching booking, FirstOrDefault yields DateTime.MinValue, so only the
         ' year-end rule applies.
         Dim lastDate = (From itm In App.Bookings
-                        Where String.Equals(itm.AssetKey, Asset.Key) AndAlso Object.Equals(itm.EventType, Booking.AccountingTypeStrConverter(accType)) AndAlso
+                        Where String.Equals(itm.AssetKey, Asset.Key) AndAlso Object.Equals(itm.EventType, Booking.AccountingTypeEventTypeConverter(accType)) AndAlso
                             itm.BookingType <> BookingType.Wertveränderung AndAlso itm.BookingType <> BookingType.Löschung
                         Order By itm.DocumentDate Descending Select itm.DocumentDate).FirstOrDefault
 

@@ -91,6 +91,15 @@ Public Class LocationsWrapperCtrl
     ''' Close Button has been clicked
     ''' </summary>
     Private Sub LocationsViewModel_CloseWindowClick() Handles LocationsViewModel.CloseWindowClick
+        ' The lists are saved as the locations and org-units windows save them when closing.
+        If LocationsViewModel.Locations.HasChanges Then LocationsViewModel.Locations.Save(False)
+        For Each topLocation In LocationsViewModel.Locations
+            If topLocation.SubLocations.HasChanges Then topLocation.SubLocations.Save(False)
+        Next
+        If LocationsViewModel.OrganizationalUnits.HasChanges Then LocationsViewModel.OrganizationalUnits.Save(False)
+        For Each topUnit In LocationsViewModel.OrganizationalUnits
+            If topUnit.SubOrganizationalUnits.HasChanges Then topUnit.SubOrganizationalUnits.Save(False)
+        Next
         Me.OnCloseWindowClick()
     End Sub
 

@@ -128,12 +128,15 @@ Public Class AssetViewTests
             Dim name = Find(Of TextBox)(frm, "txtName")
             Assert.Equal("Fräse Y", name.Text)
             name.Text = "Fräse Z"
-            name.DataBindings(0).WriteValue()
+            name.Modified = True
             ' The inventory fields of the group with the asset's values; a new value is added.
             Dim grid = Find(Of DataGridView)(frm, "DataGridView4")
             Assert.Equal({"Prüfdatum:", "Leistung kW:", "Hersteller:Maho"}, From r In grid.Rows.Cast(Of DataGridViewRow)() Select $"{r.Cells(0).Value}:{r.Cells(1).Value}")
             Find(Of TabControl)(frm, "TabControl1").SelectedIndex = 1
-            grid.Rows(1).Cells(1).Value = "42"
+            ' Typed into the cell as the grid takes it: a value over the field's upper limit 1000 is refused.
+            Assert.Equal({"Value is out of Custom Field range"}, Answer(Sub() TypeIntoCell(grid.Rows(1).Cells(1), "5000")))
+            Assert.Equal("", grid.Rows(1).Cells(1).Value)
+            TypeIntoCell(grid.Rows(1).Cells(1), "42")
             Assert.Equal("42", grid.Rows(1).Cells(1).Value)
             ' The Fibu depreciation bookings (types 0, 1, 3 and 4) and the current value 7000 - 1400 - 650 + 500.
             Assert.Equal(3, Find(Of DataGridView)(frm, "DataGridView1").Rows.Cast(Of DataGridViewRow)().Count(Function(r) Not r.IsNewRow))
@@ -141,11 +144,40 @@ Public Class AssetViewTests
             frm.Close()
             Assert.Equal({44}, _asked)
             Assert.Null(tree.FormAssetData)
+            Assert.Equal("Fräse Z", Find(Of System.Windows.Forms.TreeView)(tree, "TreeView1").Nodes.Find(_mill.Key, True).Single().Text)
         End Using
         _app.Assets.Requery()
         _app.CustomFieldValues.Requery()
         Assert.Equal("Fräse Z", _app.Assets.FindByKey(_mill.Key).Name)
         Assert.Equal(42, _app.CustomFieldValues.ItemByUk(_mill.Id, _fields(1).Id).InputValueInteger)
+    End Sub
+
+    <Fact>
+    Public Sub AnAssetWindowWritesBackOnlyTypedFields()
+        Using tree As New ControlAssetsTree With {.App = _app}
+            tree.OpenAsset(_mill)
+            Dim frm = tree.FormAssetData
+            ' The empty description is looked at, not typed into.
+            Find(Of TabControl)(frm, "TabControl1").SelectedIndex = 2
+            frm.Close()
+            Assert.Empty(_asked)
+            Assert.Null(tree.FormAssetData)
+            ' A typed value that does not parse keeps the window open.
+            tree.OpenAsset(_mill)
+            frm = tree.FormAssetData
+            Dim price = Find(Of TextBox)(frm, "txtPurchasePrice")
+            price.Text = "viel"
+            price.Modified = True
+            frm.Close()
+            Assert.True(frm.Visible)
+            Assert.Empty(_asked)
+            price.Text = "7500"
+            price.Modified = True
+            frm.Close()
+            Assert.Equal({44}, _asked)
+        End Using
+        _app.Assets.Requery()
+        Assert.Equal(7500.0, _app.Assets.FindByKey(_mill.Key).PurchasePrice)
     End Sub
 
     <Fact>
@@ -228,6 +260,15 @@ Public Class AssetViewTests
         Assert.True(_app.Bookings.Save())
         Return b
     End Function
+
+    ''' <summary>Edits the cell through the grid's editing control, as typing into it does.</summary>
+    Private Shared Sub TypeIntoCell(cell As DataGridViewCell, text As String)
+        Dim grid = cell.DataGridView
+        grid.CurrentCell = cell
+        Assert.True(grid.BeginEdit(True))
+        grid.EditingControl.Text = text
+        Assert.True(grid.EndEdit())
+    End Sub
 
     ''' <summary>Raises the tree view's double-click on a node, as the mouse does.</summary>
     Private Shared Sub DoubleClick(view As System.Windows.Forms.TreeView, node As System.Windows.Forms.TreeNode)

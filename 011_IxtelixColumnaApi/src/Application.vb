@@ -1360,16 +1360,15 @@ Public Class Application
                 Dim p As Integer
                 tm = SelectedBusinessYear.Beginning.Month
                 ' p is the month's position in the business year, from 1 to 12, and addYear
-                ' marks months that fall in the following calendar year. Example: a year
+                ' marks quarters that start in the following calendar year. Example: a year
                 ' starting April 2023 gives p = 2 - 4 + 13 = 11 for February 2024, so that
                 ' date maps to 1 January 2024.
                 If curDate.Month >= tm Then
                     p = curDate.Month - tm + 1
-                    addYear = 0
                 Else
                     p = curDate.Month - tm + 13
-                    addYear = 1
                 End If
+                addYear = If(tm + ((p - 1) \ 3) * 3 > 12, 1, 0)
                 ' Each block of three positions picks the quarter start month, wrapped past
                 ' December. Example: a year starting April 2023 gives p = 8 for November 2023,
                 ' and 4 + 6 = 10 yields 1 October 2023.

@@ -90,6 +90,19 @@ Public Class ApiStartTests
     End Sub
 
     <Fact>
+    Public Sub AQuarterTakesTheCalendarYearOfItsStartMonth()
+        Dim app = StartApiWithYear(#8/1/2023#, #7/31/2024#)
+        ' A year from August: January lies in the quarter from November 2023, July in the one
+        ' from May 2024.
+        Assert.Equal(#11/1/2023#, app.GetPeriodDate(3, #1/15/2024#))
+        Assert.Equal(#5/1/2024#, app.GetPeriodDate(3, #7/31/2024#))
+        app.Dispose()
+        app = StartApiWithYear()
+        Assert.Equal(#10/1/2024#, app.GetPeriodDate(3, #12/31/2024#))
+        app.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub ZipRoundTripKeepsTheFolderLayout()
         Dim app = StartApi()
         Dim root = NewTempDir()

@@ -115,7 +115,7 @@ Module Program
                 If cmd(1) = "export" Then
                     Console.WriteLine("Exported: " & app.ExportAllFileStoreData(cmd(2)))
                 Else
-                    Console.WriteLine("ImportAllFileStoreData: " & app.ImportAllFileStoreData(cmd(2)))
+                    Console.WriteLine("ImportAllFileStoreData: " & app.ImportAllFileStoreData(cmd(2)) & ", client " & app.ClientNumber)
                 End If
             Case "deleteref"
                 Console.WriteLine("DeleteRefData: " & app.DeleteRefData(cmd(1), cmd(2)))

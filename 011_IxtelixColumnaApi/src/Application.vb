@@ -1486,27 +1486,36 @@ Public Class Application
 
         Array.Sort(files, Function(a, b) String.CompareOrdinal(a.Name, b.Name))
 
-        For Each fi In files
-            ' File names are expected as branch_client_id. For example, "1_5_42.pdf" gives
-            ' branch 1, client 5 and id 42. Names with fewer than three parts are skipped.
-            ' Parts that are not numeric make CType throw.
-            Dim vals = IO.Path.GetFileNameWithoutExtension(fi.Name).Split({"_"c}, StringSplitOptions.RemoveEmptyEntries)
-            If vals.Length <= 2 Then Continue For
-            Dim branch As Integer = CType(vals(0), Integer)
-            Dim fileClient As Integer = CType(vals(1), Integer)
-            Dim id As Integer = CType(vals(2), Integer)
-            If branch < 1 Then Throw New InvalidOperationException("Keine Branchen-Nr in Dateiname gefunden.")
-            If fileClient < 1 Then Throw New InvalidOperationException("Keine Mandanten-Nr in Dateiname gefunden.")
-            If id < 1 Then Throw New InvalidOperationException("Keine ID in Dateiname gefunden.")
+        Dim oldBranch As Integer = Me.BranchNumber
+        Dim oldClient As Integer = Me.ClientNumber
+        Dim oldYear As Integer = Me.BusinessYearNr
+        Try
+            For Each fi In files
+                ' File names are expected as branch_client_id. For example, "1_5_42.pdf" gives
+                ' branch 1, client 5 and id 42. Names with fewer than three parts are skipped.
+                ' Parts that are not numeric make CType throw.
+                Dim vals = IO.Path.GetFileNameWithoutExtension(fi.Name).Split({"_"c}, StringSplitOptions.RemoveEmptyEntries)
+                If vals.Length <= 2 Then Continue For
+                Dim branch As Integer = CType(vals(0), Integer)
+                Dim fileClient As Integer = CType(vals(1), Integer)
+                Dim id As Integer = CType(vals(2), Integer)
+                If branch < 1 Then Throw New InvalidOperationException("Keine Branchen-Nr in Dateiname gefunden.")
+                If fileClient < 1 Then Throw New InvalidOperationException("Keine Mandanten-Nr in Dateiname gefunden.")
+                If id < 1 Then Throw New InvalidOperationException("Keine ID in Dateiname gefunden.")
 
-            Me.ClientNumber = fileClient
-            ' The attachment is looked up under the client taken from the file name. Files
-            ' whose id is not found there are skipped silently.
-            Dim fs = Me.FileStorage.ItemById(id)
-            If fs IsNot Nothing Then
-                fs.ImportFile(fi.FullName)
-            End If
-        Next
+                Me.ClientNumber = fileClient
+                ' The attachment is looked up under the client taken from the file name. Files
+                ' whose id is not found there are skipped silently.
+                Dim fs = Me.FileStorage.ItemById(id)
+                If fs IsNot Nothing Then
+                    fs.ImportFile(fi.FullName)
+                End If
+            Next
+        Finally
+            Me.BranchNumber = oldBranch
+            Me.ClientNumber = oldClient
+            Me.BusinessYearNr = oldYear
+        End Try
 
         Return True
     End Function

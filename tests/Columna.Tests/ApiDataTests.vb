@@ -210,12 +210,16 @@ Public Class ApiDataTests
     Public Sub TheFileStoreImportReadsBranchClientAndIdFromTheName()
         Dim app = StartApiWithYear()
         Dim dir = NewTempDir()
-        ' Names with fewer than three parts and ids that are not stored are skipped.
+        ' Names with fewer than three parts and ids that are not stored are skipped. The
+        ' selected client stays selected after files of other clients, and after a bad name.
         IO.File.WriteAllText(IO.Path.Combine(dir, "notes.txt"), "x")
         IO.File.WriteAllText(IO.Path.Combine(dir, "1_1_99.txt"), "x")
+        IO.File.WriteAllText(IO.Path.Combine(dir, "1_2_99.txt"), "x")
         Assert.True(app.ImportAllFileStoreData(dir))
-        IO.File.WriteAllText(IO.Path.Combine(dir, "1_0_5.txt"), "x")
+        Assert.Equal(1, app.ClientNumber)
+        IO.File.WriteAllText(IO.Path.Combine(dir, "2_0_5.txt"), "x")
         Assert.Throws(Of InvalidOperationException)(Function() app.ImportAllFileStoreData(dir))
+        Assert.Equal(1, app.ClientNumber)
         app.Dispose()
     End Sub
 

@@ -25,7 +25,7 @@ namespace Ixtelix.Columna.LabelPrinter
         private PrintDocument _pd;
         private string _assetKey;
         private bool _landScape;
-        private int _distanceFromLeftBorder;
+        private decimal _distanceFromLeftBorder;
         private int _numberOfPrints;
         private Font _font;
         private string _data;
@@ -52,7 +52,7 @@ namespace Ixtelix.Columna.LabelPrinter
                 throw new System.ArgumentException("Es wurden keine Daten zum Ausdrucken gefunden!");
             }
 
-            int num = _distanceFromLeftBorder;
+            double num = (double)_distanceFromLeftBorder;
             // The stored distance is divided by 0.0254 before drawing, e.g. 10 becomes 394;
             // checked makes an overflowing result throw instead of wrapping.
             e.Graphics.DrawString(_data, _font, Brushes.Black, new PointF(checked((int)Math.Round(num / 0.0254d)), 0));
@@ -89,7 +89,7 @@ namespace Ixtelix.Columna.LabelPrinter
                     _pd.PrinterSettings.PrinterName = LoadLongText("Printer"); // Printername
                     // Set on the document: a page's own settings only take effect from the next page.
                     _pd.DefaultPageSettings.Landscape = _landScape = GetSetting<bool>("Landscape");
-                    _distanceFromLeftBorder = GetSetting<int>("DistanceFromLeftBorder");
+                    _distanceFromLeftBorder = GetSetting<decimal>("DistanceFromLeftBorder");
                     _numberOfPrints = GetSetting<int>("NumberOfPrints");
 
                     // Font size is read as an int, so fractional point sizes cannot be stored.

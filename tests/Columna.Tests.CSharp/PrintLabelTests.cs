@@ -59,7 +59,7 @@ namespace Columna.Tests.CSharp
             return asset;
         }
 
-        private void SaveLabelSettings(string printer = "PDF", int fontSize = 12, int distance = 1)
+        private void SaveLabelSettings(string printer = "PDF", int fontSize = 12, decimal distance = 1)
         {
             if (printer != null) _label.SaveLongText("Printer", printer);
             _label.SetSetting("Font", FontFamily.GenericSansSerif.Name);
@@ -76,6 +76,10 @@ namespace Columna.Tests.CSharp
             p.WaitForExit();
             return output;
         }
+
+        /// <summary>Where the word starts on the PDF's page, in points from the left edge.</summary>
+        private static double WordLeft(string pdf, string word) =>
+            double.Parse(Regex.Match(Run("pdftotext", $"-bbox \"{pdf}\" -"), $"<word xMin=\"([\\d.]+)\"[^>]*>{word}<").Groups[1].Value, CultureInfo.InvariantCulture);
 
         /// <summary>The first PDF written by cups-pdf after since whose text contains text.</summary>
         private static string PrintedPdf(string text, DateTime since)
@@ -98,7 +102,7 @@ namespace Columna.Tests.CSharp
             var since = DateTime.Now.AddSeconds(-1);
             var inventoryNumber = "INV-" + Guid.NewGuid().ToString("N").Substring(0, 8);
             var asset = NewAsset(inventoryNumber);
-            SaveLabelSettings();
+            SaveLabelSettings(distance: 1.5m);
             _label.SetSetting("Landscape", true);
 
             Assert.Equal(0, _label.Print(asset.Key));
@@ -111,6 +115,15 @@ namespace Columna.Tests.CSharp
             Assert.Contains(new DateTime(2023, 3, 14).ToString("d"), text);
             var size = Regex.Match(Run("pdfinfo", $"\"{pdf}\""), @"Page size:\s+([\d.]+) x ([\d.]+)");
             Assert.True(double.Parse(size.Groups[1].Value, CultureInfo.InvariantCulture) > double.Parse(size.Groups[2].Value, CultureInfo.InvariantCulture), "landscape page");
+            var left = WordLeft(pdf, "Gabelstapler");
+            File.Delete(pdf);
+
+            // Half centimetres count: at 2.5 cm the label starts right of where it starts at 1.5 cm.
+            since = DateTime.Now.AddSeconds(-1);
+            SaveLabelSettings(distance: 2.5m);
+            Assert.Equal(0, _label.Print(asset.Key));
+            pdf = PrintedPdf(inventoryNumber, since);
+            Assert.True(WordLeft(pdf, "Gabelstapler") > left + 1, "2.5 cm prints right of 1.5 cm");
             File.Delete(pdf);
         }
 

@@ -204,7 +204,7 @@ Public Class FibuHandler
 
             ' An existing account only gets its balance and name refreshed; its types and
             ' SourceId stay as they are.
-            If columnaData.Contains(colAcc) Then
+            If columnaData.ItemById(colAcc.Id, colAcc.AccountingType) IsNot Nothing Then
                 Dim old As PoolAccount = columnaData.ItemById(colAcc.Id, colAcc.AccountingType)
                 old.Balance = colAcc.Balance
                 old.Name = colAcc.Name

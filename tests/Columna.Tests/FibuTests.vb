@@ -1,7 +1,9 @@
 Imports System.Data.Common
+Imports System.Reflection
 Imports System.Xml.Linq
 Imports Ixtelix.Columna.Api
 Imports Ixtelix.Columna.Interface
+Imports Ixtelix.ThirdParty.PreInterface
 Imports Xunit
 
 ''' <summary>
@@ -77,6 +79,20 @@ Public Class FibuTests
         app.AnlProperties.AddOrUpdateValue("mirus_password", 0, 0, "falsch")
         app.AnlProperties.Save(False)
         Assert.False(New FibuHandlerUI(app, app.GetFibuType()).FibuIsReady())
+    End Sub
+
+    <Fact>
+    Public Sub ASecondImportUpdatesThePoolAccountsOfTheFirst()
+        ' The import's fibu queries show WPF message boxes, which Mono cannot load, so the step
+        ' that adds or updates the converted accounts runs here on its own.
+        Dim import = GetType(FibuHandler).GetMethod("ImportPoolAccount", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Dim fromFibu = Function(balance As Double) BasicUtility.ConvertAll(Of NAccount, PoolAccount, KontoDenormalizer)(
+            {New NAccount With {.Id = "1500", .Name = "Maschinen", .Balance = balance, .SubType = NSubType.SollBestandskonto}})
+        Dim handler As New FibuHandler(app, app.GetFibuType())
+        Assert.Equal({1, 0}, import.Invoke(handler, {fromFibu(12000), app.PoolAccounts}))
+        Assert.Equal({0, 1}, import.Invoke(handler, {fromFibu(9000), app.PoolAccounts}))
+        app.PoolAccounts.Requery()
+        Assert.Equal(9000.0, app.PoolAccounts.Single().Balance)
     End Sub
 
     <Fact>

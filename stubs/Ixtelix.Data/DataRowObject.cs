@@ -54,10 +54,10 @@ namespace Ixtelix.Data
             _manager = manager;
         }
 
-        /// <summary>Once its deletion is written the entity is detached again and keeps its last values.</summary>
+        /// <summary>Once its deletion is written, or its addition cancelled, the entity is detached again and keeps its last values.</summary>
         internal void Unbind()
         {
-            foreach (DataColumn column in _row.Table.Columns) _values[column.ColumnName] = _row[column, DataRowVersion.Original];
+            foreach (DataColumn column in _row.Table.Columns) _values[column.ColumnName] = _row[column, _row.RowState == DataRowState.Deleted ? DataRowVersion.Original : DataRowVersion.Default];
             _row = null;
             _owner = null;
         }

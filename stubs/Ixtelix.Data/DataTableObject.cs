@@ -376,6 +376,7 @@ namespace Ixtelix.Data
             var row = item.Row;
             if (row is null || row.RowState == DataRowState.Detached) return;
             var state = row.RowState;
+            if (state == DataRowState.Added) item.Unbind();
             row.RejectChanges();
             AfterReject(item, state);
         }

@@ -163,6 +163,22 @@ Public Class DialogTests
         Assert.Equal(AccountingType.Anbu, pool.AccountingType)
     End Sub
 
+    <Fact>
+    Public Sub ADiscardedAccountCopyLeavesNoError()
+        Dim acc = NewAccount("1000", "Cash")
+        Ixtelix.TextTranslation.GetLabelsMessages.MessageHandler = Function(nr, args)
+                                                                      _asked.Add(nr)
+                                                                      Return DialogResult.No
+                                                                  End Function
+        Dim messages = Answer(Sub() Manager("AccountDataManager").CopyAccount(_app, acc.Key, False), Click("cmdClose"))
+        ' No to "save?" (563) discards the copy, and nothing fails after the dialog.
+        Assert.Equal({563}, _asked)
+        Assert.Empty(messages)
+        _app.Accounts.Requery()
+        _app.PoolAccounts.Requery()
+        Assert.Equal({"1000", "1000"}, {_app.Accounts.Single().Id, _app.PoolAccounts.Single().Id})
+    End Sub
+
     Private Function NewAccount(id As String, name As String) As Account
         Dim acc = _app.Accounts.AddNew()
         acc.Id = id

@@ -22,6 +22,7 @@ Public Class PoolAccount
     Inherits DataRowObject(Of Application)
     Implements IPoolAccount
     Implements IBaseAccount
+    Implements Core.IComboBoxSource
 
 #Region "Database values"
 
@@ -308,6 +309,25 @@ Public Class PoolAccount
     Public ReadOnly Property Myself As PoolAccount
         Get
             Return Me
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' The display text is "Id - Name", for example "410 - Werkstatt". An empty Id gives an
+    ''' empty string even when Name is set.
+    ''' </summary>
+    Public ReadOnly Property CboDisplayMember As String Implements Core.IComboBoxSource.CboDisplayMember
+        Get
+            Return If(Me.Id = "", "", Me.Id & " - " & Me.Name)
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' The combo value is the account number. Rows without a number yield an empty string.
+    ''' </summary>
+    Public ReadOnly Property CboValueMember As Object Implements Core.IComboBoxSource.CboValueMember
+        Get
+            Return If(Me.Id = "", "", Me.Id)
         End Get
     End Property
 

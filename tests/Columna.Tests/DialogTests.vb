@@ -62,9 +62,9 @@ Public Class DialogTests
         Answer(Sub() Manager("LocationsOrgUnitsDataManager").OpenFormOrgUnits(_app),
                Click("cmdNew"),
                Sub(f)
-                   ' The cost and profit centres of the pool are offered.
+                   ' The cost and profit centres of the pool are offered as "Id - Name".
                    Dim combo = Find(Of ComboBox)(f, "ComboBox1")
-                   Assert.Equal({1, "Workshop"}, {combo.Items.Count, CType(combo.Items(0), PoolAccount).Name})
+                   Assert.Equal({1, "410 - Workshop"}, {combo.Items.Count, combo.GetItemText(combo.Items(0))})
                    Pick(f, "ComboBox1", "410")
                    Fill("TextBox1", "Production", "cmdOk")(f)
                End Sub,

@@ -62,9 +62,9 @@ Public Class DialogTests
         Answer(Sub() Manager("LocationsOrgUnitsDataManager").OpenFormOrgUnits(_app),
                Click("cmdNew"),
                Sub(f)
-                   ' The cost and profit centres of the pool are offered.
+                   ' The cost and profit centres of the pool are offered as "Id - Name".
                    Dim combo = Find(Of ComboBox)(f, "ComboBox1")
-                   Assert.Equal({1, "Workshop"}, {combo.Items.Count, CType(combo.Items(0), PoolAccount).Name})
+                   Assert.Equal({1, "410 - Workshop"}, {combo.Items.Count, combo.GetItemText(combo.Items(0))})
                    Pick(f, "ComboBox1", "410")
                    Fill("TextBox1", "Production", "cmdOk")(f)
                End Sub,
@@ -161,6 +161,22 @@ Public Class DialogTests
         Dim pool = _app.PoolAccounts.Single(Function(a) a.Id = "1001")
         Assert.Equal({"Cash", "1"}, {pool.Name, CStr(pool.Status)})
         Assert.Equal(AccountingType.Anbu, pool.AccountingType)
+    End Sub
+
+    <Fact>
+    Public Sub ADiscardedAccountCopyLeavesNoError()
+        Dim acc = NewAccount("1000", "Cash")
+        Ixtelix.TextTranslation.GetLabelsMessages.MessageHandler = Function(nr, args)
+                                                                      _asked.Add(nr)
+                                                                      Return DialogResult.No
+                                                                  End Function
+        Dim messages = Answer(Sub() Manager("AccountDataManager").CopyAccount(_app, acc.Key, False), Click("cmdClose"))
+        ' No to "save?" (563) discards the copy, and nothing fails after the dialog.
+        Assert.Equal({563}, _asked)
+        Assert.Empty(messages)
+        _app.Accounts.Requery()
+        _app.PoolAccounts.Requery()
+        Assert.Equal({"1000", "1000"}, {_app.Accounts.Single().Id, _app.PoolAccounts.Single().Id})
     End Sub
 
     Private Function NewAccount(id As String, name As String) As Account

@@ -151,7 +151,7 @@ Public Class OpenInvoices
         MyBase.New(manager, getList, sort, sourceList)
     End Sub
 
-    Friend Sub New(ByVal manager As Application, ByVal getList As Func(Of IEnumerable(Of OpenInvoice)), sourceList As OpenInvoices)
+    Public Sub New(ByVal manager As Application, ByVal getList As Func(Of IEnumerable(Of OpenInvoice)), sourceList As OpenInvoices)
         MyBase.New(manager, getList, "", sourceList)
     End Sub
 

@@ -112,7 +112,9 @@ Public Class CrediCaptureTests
     <Fact>
     Public Sub TheReviewUndoesATakeover()
         Dim asset = TakeOver()
-        Answer(Sub() _credi.GetOpenInvoicesByAsset(asset.Id), Pick("101", "cmdDelete"))
+        ' Undone, the invoice leaves the list: a second Löschen finds nothing selected.
+        Dim messages = Answer(Sub() _credi.GetOpenInvoicesByAsset(asset.Id), Pick("101", "cmdDelete"), Pick("101", "cmdDelete"))
+        Assert.Equal({"Es ist kein offener Posten ausgewählt."}, messages)
         Assert.Equal({0.0, 0.0, ""}, {CObj(asset.AnbuInitialValue), asset.AnbuResidualValue, asset.Description})
         Dim invoice = _app.OpenInvoices.ItemById("101")
         Assert.Equal({False, True, 0}, {CObj(invoice.OverTaken), invoice.Show, invoice.AssetId})

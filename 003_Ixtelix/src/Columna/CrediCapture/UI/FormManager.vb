@@ -32,10 +32,13 @@ Public Class FormManager
         Return Not _canceled
     End Function
 
-    ''' <summary>The invoices taken over by the asset, in the view that undoes a takeover.</summary>
+    ''' <summary>
+    ''' The invoices taken over by the asset, in the view that undoes a takeover. The list is taken
+    ''' again whenever the view refreshes it, so an undone invoice leaves it.
+    ''' </summary>
     Public Sub GetOpenInvoicesByAsset(assetId As Integer) Implements IFormManager.GetOpenInvoicesByAsset
-        Dim invoices = Application.OpenInvoices.Where(Function(invoice) invoice.AssetId = assetId).ToList()
-        ShowForm(assetId, 0, OpenInvoicesView.EditMode, Functionality.Initial, New Api.OpenInvoices(Application, invoices))
+        Dim invoices = Function() Application.OpenInvoices.Where(Function(invoice) invoice.AssetId = assetId)
+        ShowForm(assetId, 0, OpenInvoicesView.EditMode, Functionality.Initial, New Api.OpenInvoices(Application, invoices, Nothing))
     End Sub
 
     ''' <summary>Returns the keys of the new bookings, Nothing when cancelled.</summary>

@@ -35,6 +35,9 @@ Public Class Manager
             If _overTakeOptions Is Nothing Then
                 Dim xml As String = Application.AnlProperties.GetPropertyValue(OptionsSetting, "")
                 _overTakeOptions = If(xml = "", New OverTakeOptions(), CType(New XmlSerializer(GetType(OverTakeOptions)).Deserialize(New StringReader(xml)), OverTakeOptions))
+                ' Only the keys are stored; the groups they name are what the options' controls bind.
+                _overTakeOptions.Group = Application.Groups.FindByKey(_overTakeOptions.GroupKey)
+                _overTakeOptions.SubGroup = Application.Groups.FindByKey(_overTakeOptions.SubGroupKey)
             End If
             Return _overTakeOptions
         End Get

@@ -71,6 +71,19 @@ Public Class CrediCaptureTests
     End Sub
 
     <Fact>
+    Public Sub AWizardWithoutAGroupShowsTheSavedTargetGroup()
+        TakeOver()
+        _credi.Manager = New Manager With {.Application = _app}
+        Dim shown As String = Nothing
+        Answer(Sub() _credi.StartCrediCapture(0, "", "", 0), Pick("102", "cmdApply"),
+               Sub(f)
+                   shown = Find(Of ComboBox)(f, "cboAssetGroup").Text
+                   Click("cmdOK")(f)
+               End Sub)
+        Assert.Equal({"Machines", _group.Key}, {shown, _app.Assets.ItemById(_app.OpenInvoices.ItemById("102").AssetId).GroupKey})
+    End Sub
+
+    <Fact>
     Public Sub CancellingTheWizardCreatesNothing()
         Assert.False(Answer(Sub() Assert.False(_credi.StartCrediCapture(0, _group.Key, "", 0)), Pick("101", "cmdCancel")).Any())
         Assert.Equal({"start", "end True"}, _events)

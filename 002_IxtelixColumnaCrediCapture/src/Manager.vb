@@ -134,7 +134,7 @@ Public Class Manager
         If options.ApplyPurchasePrice Then asset.PurchasePrice += amount
         If options.ApplyMarketValue Then asset.MarketValue += amount
         If options.ApplyInsuranceValue Then asset.InsuranceValue += amount
-        If options.ApplySetOPTextAsComment Then asset.Description &= invoice.Text.Replace(vbCrLf, "")
+        If options.ApplySetOPTextAsComment Then asset.Description &= If(String.IsNullOrEmpty(asset.Description), "", vbCrLf) & invoice.Text.Replace(vbCrLf, "")
         If Not asset.Save(False) Then Return False
         invoice.Show = False
         invoice.OverTaken = True

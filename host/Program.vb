@@ -412,7 +412,11 @@ Module Program
                         Case Else
                             ctl.Application = app
                             ctl.OverTakeOptions = credi.Manager.OverTakeOptions
-                            AddHandler frm.FormClosing, Sub() credi.Manager.SaveOverTakeOptions()
+                            ' Mono cancels the close while a bound box fails validation (a blank subgroup); this window closes anyway.
+                            AddHandler frm.FormClosing, Sub(s, e)
+                                                            credi.Manager.SaveOverTakeOptions()
+                                                            e.Cancel = False
+                                                        End Sub
                     End Select
                     frm.ShowDialog()
                 End Using

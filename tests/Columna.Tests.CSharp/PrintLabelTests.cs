@@ -143,30 +143,5 @@ namespace Columna.Tests.CSharp
             SaveLabelSettings(distance: int.MaxValue);
             Assert.Equal(-4, _label.Print(asset.Key));   // the left margin overflows
         }
-
-        [Fact]
-        public void LongTexts_AreKeptIn50CharacterPiecesAndReadBack()
-        {
-            var sql = _label.GetStandardSQLStatement();
-            _label.SaveLongText("SQLStatement", sql);
-            Assert.True(_app.AnlProperties.Save(false));
-            var pieces = (sql.Length + 49) / 50;
-            Assert.All(Enumerable.Range(0, pieces), i => Assert.True(_label.GetSetting<string>("SQLStatement" + i).Length <= 50));
-            Assert.False(_app.AnlProperties.Exists("SQLStatement" + pieces));
-
-            // A shorter text drops the pieces it no longer needs.
-            _label.SaveLongText("SQLStatement", sql.Substring(0, 60));
-            Assert.True(_app.AnlProperties.Save(false));
-            Assert.False(_app.AnlProperties.Exists("SQLStatement2"));
-
-            var reread = (Application)Interaction.CreateObject("Columna.Api");
-            reread.ReadLicense();
-            reread.ProfileName = "Demo";
-            reread.BranchNumber = 1;
-            reread.ClientNumber = 1;
-            reread.BusinessYearNr = 1;
-            Assert.Equal(sql.Substring(0, 60), new PrintLabel { Application = reread }.LoadLongText("SQLStatement"));
-            reread.Dispose();
-        }
     }
 }

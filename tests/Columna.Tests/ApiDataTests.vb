@@ -7,14 +7,6 @@ Imports Xunit
 ''' </summary>
 Public Class ApiDataTests
 
-    Private Shared Function NewAsset(app As Application, grp As Group, name As String) As Asset
-        Dim asset = app.Assets.AddNew()
-        asset.Name = name
-        asset.GroupKey = grp.Key
-        app.Assets.Save(False)
-        Return asset
-    End Function
-
     <Fact>
     Public Sub CollectionsSaveAddsEditsAndDeletes()
         Dim app = StartApiWithYear()
@@ -22,7 +14,7 @@ Public Class ApiDataTests
         ' Id and Key come from the database; the root view follows its source list.
         Assert.Equal($"1_1_{grp.Id}", grp.Key)
         Assert.Same(grp, app.RootGroups.Single())
-        Dim asset = NewAsset(app, grp, "Pump")
+        Dim asset = NewAsset(app, "Pump", grp.Key)
         Assert.True(grp.HasChildren)
         asset.Name = "Press"
         Assert.True(app.Assets.Save(False))
@@ -86,7 +78,7 @@ Public Class ApiDataTests
     Public Sub CopyingAnAssetSavesTheCopyInTheSameGroup()
         Dim app = StartApiWithYear()
         Dim grp = NewGroup(app, "Machines")
-        Dim asset = NewAsset(app, grp, "Pump")
+        Dim asset = NewAsset(app, "Pump", grp.Key)
         asset.SerialNumber = "S-1"
         app.Assets.Save(False)
         Dim copy = asset.Copy()
@@ -102,7 +94,7 @@ Public Class ApiDataTests
     <Fact>
     Public Sub EntityHelpersFindTheirRows()
         Dim app = StartApiWithYear()
-        Dim asset = NewAsset(app, NewGroup(app, "Machines"), "Pump")
+        Dim asset = NewAsset(app, "Pump", NewGroup(app, "Machines").Key)
         Dim booking = app.Bookings.AddNew()
         booking.AssetKey = asset.Key
         booking.EventType = BookingEventType.Fibu

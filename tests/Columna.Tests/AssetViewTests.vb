@@ -37,10 +37,16 @@ Public Class AssetViewTests
             _fields.Add(f)
         Next
         Assert.True(_app.CustomFields.Save())
-        NewAsset("Drehbank X", _lathes.Key, "INV-003", 3000, 3)
-        _mill = NewAsset("Fräse Y", "", "INV-001", 7000, 7)
-        NewAsset("Lieferwagen", "", "INV-002", 25000, 25).GroupKey = vehicles.Key
-        NewAsset("Stapler", "", "INV-004", 21000, 21).GroupKey = vehicles.Key
+        For Each v In {("Drehbank X", _machines.Key, _lathes.Key, "INV-003", 3), ("Fräse Y", _machines.Key, "", "INV-001", 7),
+                       ("Lieferwagen", vehicles.Key, "", "INV-002", 25), ("Stapler", vehicles.Key, "", "INV-004", 21)}
+            NewAsset(_app, v.Item1, v.Item2, Sub(a)
+                                                 a.SubGroupKey = v.Item3
+                                                 a.InventoryNumber = v.Item4
+                                                 a.PurchasePrice = 1000 * v.Item5
+                                                 a.IconIndex = v.Item5
+                                             End Sub)
+        Next
+        _mill = _app.Assets.FindByName("Fräse Y")
         Dim maker = _app.CustomFieldValues.AddNew()
         maker.AttachmentId = _mill.Id
         maker.CustomFieldId = _fields(2).Id
@@ -64,7 +70,7 @@ Public Class AssetViewTests
     End Sub
 
     <Fact>
-    Public Sub TheTreeShowsGroupsAndAssetsAndClosesTheWindowsItOpened()
+    Public Sub TheTreeShowsGroupsAssetsAndTheirLegendAndClosesTheWindowsItOpened()
         Using frm As New FormAssetsTree
             frm.ControlAssetsTree1.App = _app
             frm.Show()
@@ -77,6 +83,14 @@ Public Class AssetViewTests
             Assert.True(machines.NodeFont.Bold)
             ' Assets are coloured by their status: Fräse Y has a depreciation plan, Lieferwagen is retired.
             Assert.Equal({Drawing.Color.Green, Drawing.Color.Red, Drawing.Color.Blue}, {machines.Nodes(1).ForeColor, view.Nodes(1).Nodes(0).ForeColor, view.Nodes(1).Nodes(1).ForeColor})
+            ' The legend names the colours.
+            Answer(Sub() Find(Of Button)(frm, "cmdLegend").PerformClick(),
+                   Sub(legend)
+                       Dim labels = Find(Of ControlAssetsTreeLegend)(legend, "ControlAssetsTreeLegend1").Controls.Cast(Of Control)().ToList()
+                       Assert.Equal("Anlage mit Abschreibungsplanung", labels.Single(Function(l) l.ForeColor = Drawing.Color.Green).Text)
+                       Assert.Equal("Ausgeschiedene Anlage", labels.Single(Function(l) l.ForeColor = Drawing.Color.Red).Text)
+                       Click("cmdOk")(legend)
+                   End Sub)
             DoubleClick(view, machines.Nodes(1))
             DoubleClick(view, machines)
             Assert.Equal("Fräse Y", Find(Of ControlAssetData)(tree.FormAssetData, "ControlAssetData1").Asset.Name)
@@ -85,21 +99,6 @@ Public Class AssetViewTests
             frm.Close()
             Assert.Null(tree.FormAssetData)
             Assert.False(details.Visible)
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub TheLegendShowsTheTreeColours()
-        Using frm As New FormAssetsTree
-            frm.ControlAssetsTree1.App = _app
-            frm.Show()
-            WhileShown(Of FormAssetsTreeLegend)(Sub() Find(Of Button)(frm, "cmdLegend").PerformClick(),
-                                               Sub(legend)
-                                                   Dim labels = Find(Of ControlAssetsTreeLegend)(legend, "ControlAssetsTreeLegend1").Controls.Cast(Of Control)().ToList()
-                                                   Assert.Equal("Anlage mit Abschreibungsplanung", labels.Single(Function(l) l.ForeColor = Drawing.Color.Green).Text)
-                                                   Assert.Equal("Ausgeschiedene Anlage", labels.Single(Function(l) l.ForeColor = Drawing.Color.Red).Text)
-                                                   Find(Of Button)(legend, "cmdOk").PerformClick()
-                                               End Sub)
         End Using
     End Sub
 
@@ -238,18 +237,6 @@ Public Class AssetViewTests
         Assert.Equal(1250.0, _app.DepreciationPlans.Single(Function(p) p.Type = BookingEventType.Fibu).DepreciationValue)
     End Sub
 
-    Private Function NewAsset(name As String, subGroup As String, inv As String, price As Double, icon As Integer) As Asset
-        Dim a = _app.Assets.AddNew()
-        a.Name = name
-        a.GroupKey = _machines.Key
-        a.SubGroupKey = subGroup
-        a.InventoryNumber = inv
-        a.PurchasePrice = price
-        a.IconIndex = icon
-        Assert.True(_app.Assets.Save())
-        Return a
-    End Function
-
     Private Function NewBooking(type As BookingEventType, bookingType As Integer, amount As Double, text As String) As Booking
         Dim b = _app.Bookings.AddNew()
         b.AssetKey = _mill.Key
@@ -274,31 +261,6 @@ Public Class AssetViewTests
     Private Shared Sub DoubleClick(view As System.Windows.Forms.TreeView, node As System.Windows.Forms.TreeNode)
         GetType(System.Windows.Forms.TreeView).GetMethod("OnNodeMouseDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).
             Invoke(view, {New TreeNodeMouseClickEventArgs(node, MouseButtons.Left, 2, 0, 0)})
-    End Sub
-
-    ''' <summary>
-    ''' Runs <paramref name="open"/>, which shows a modal form of type T; from inside its message
-    ''' loop the form is checked and, if still open, closed.
-    ''' </summary>
-    Private Shared Sub WhileShown(Of T As Form)(open As Action, check As Action(Of T))
-        Dim failure As Exception = Nothing
-        Using timer As New Timer With {.Interval = 50}
-            AddHandler timer.Tick,
-                Sub()
-                    Dim f = Windows.Forms.Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(x) x.Visible)
-                    If f Is Nothing Then Return
-                    timer.Stop()
-                    Try
-                        check(f)
-                    Catch ex As Exception
-                        failure = ex
-                    End Try
-                    f.Close()
-                End Sub
-            timer.Start()
-            open()
-        End Using
-        If failure IsNot Nothing Then Throw New Xunit.Sdk.XunitException("form check failed: " & failure.ToString())
     End Sub
 
 End Class

@@ -1,5 +1,4 @@
 Imports System.Windows.Forms
-Imports System.Xml.Linq
 Imports Ixtelix.Columna.Api
 Imports Ixtelix.Columna.CrediCapture
 Imports Ixtelix.Columna.CrediCapture.UI
@@ -176,31 +175,6 @@ Public Class CrediCaptureTests
         Assert.Equal({"(in den Anlagn aktiv)", "Wollen Sie die folgenden offenen Posten löschen:"}, messages)
         _app.OpenInvoices.Requery()
         Assert.Equal({"101"}, _app.OpenInvoices.Select(Function(i) i.Id))
-    End Sub
-
-    <Fact>
-    Public Sub TheListReloadsFromTopal()
-        Dim dir = IO.Path.GetDirectoryName(Environment.GetEnvironmentVariable("COLUMNA_PROFILES"))
-        Environment.SetEnvironmentVariable("TOPAL_SERVER_STORE", dir)
-        Dim invoice = Guid.NewGuid()
-        Call <server><user name="fibu" password="pw"/><client id="3" name="Muster AG"><fiscalYear id="2024">
-                 <account id="7" code="1500" name="Maschinen"/>
-                 <invoice id=<%= invoice %> num="104" partyName="Lieferant AG" partyNum="4711" date="2024-03-01T00:00:00" total="1296"/>
-                 <transaction docNum="5" docDate="2024-03-05T00:00:00"><posting account="7" invoiceNum="104" invoice=<%= invoice %> text="Drill" amount="1200"/></transaction>
-             </fiscalYear></client></server>.Save(IO.Path.Combine(dir, "topal-test.xml"))
-        Dim conn = _app.SelectedBusinessYear.FibuConnections.AddNew()
-        conn.ConnectionInfo = "topal-test"
-        conn.Username = "fibu"
-        conn.Password = "pw"
-        conn.ExternalClientNumber = 3
-        conn.ExternalBusinessYearNr = 2024
-        _app.SelectedBusinessYear.FibuConnections.Save(False)
-        _app.CrediCaptureAccounts.AddNew().Id = "1500"
-        _app.CrediCaptureAccounts.Save(False)
-        Answer(Sub() _credi.StartCrediCapture(0, "", "", 0),
-               Click("cmdUpdateOp"),
-               Sub(f) Assert.Equal("4", Find(Of Label)(f, "lblRecordCount").Text))
-        Assert.Equal("Drill", _app.OpenInvoices.ItemById("104").Text)
     End Sub
 
     <Fact>

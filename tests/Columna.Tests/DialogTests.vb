@@ -224,7 +224,7 @@ Public Class DialogTests
     <Fact>
     Public Sub ManualValuesAreEnteredPerYearAndSaved()
         Dim method = NewManualMethod(PercentAmount.Amount)
-        Dim asset = NewAsset(9000)
+        Dim asset = NewPress()
         Dim result As Integer
         Answer(Sub() result = Manager("ManualDepreciationManager").EditManualMethodValues(method.Id, asset.Id, 7, 1, _app),
                Sub(f)
@@ -239,7 +239,7 @@ Public Class DialogTests
 
     <Fact>
     Public Sub ManualValuesMustNotBeNegativeNorExceedTheLimit()
-        Dim asset = NewAsset(9000)
+        Dim asset = NewPress()
         Dim messages = Answer(Sub() Manager("ManualDepreciationManager").EditManualMethodValues(NewManualMethod(PercentAmount.Percent).Id, asset.Id, 7, 1, _app),
                               Sub(f)
                                   EnterAmount(f, 0, "-5")
@@ -259,7 +259,7 @@ Public Class DialogTests
     Public Sub TemporaryManualValuesTakeThePlanOrAreDeleted()
         Dim mgr = Manager("ManualDepreciationManager")
         Dim method = NewManualMethod(PercentAmount.Amount)
-        Dim asset = NewAsset(9000)
+        Dim asset = NewPress()
         ' Without a plan yet (0) the values are kept as temporary ones (plan -1).
         Dim enter = Sub() Answer(Sub() mgr.EditManualMethodValues(method.Id, asset.Id, 0, 1, _app),
                                  Sub(f)
@@ -292,14 +292,12 @@ Public Class DialogTests
         Return method
     End Function
 
-    Private Function NewAsset(initialValue As Double) As Asset
-        Dim asset = _app.Assets.AddNew()
-        asset.Name = "Press"
-        asset.GroupKey = NewGroup(_app, "Machines " & _app.Groups.Count).Key
-        asset.AnbuInitialValue = initialValue
-        asset.AnbuResidualValue = initialValue
-        _app.Assets.Save(False)
-        Return asset
+    ''' <summary>An asset Press with the Anbu initial and residual value 9000, in a group of its own.</summary>
+    Private Function NewPress() As Asset
+        Return NewAsset(_app, "Press", NewGroup(_app, "Machines").Key, Sub(a)
+                                                                            a.AnbuInitialValue = 9000
+                                                                            a.AnbuResidualValue = 9000
+                                                                        End Sub)
     End Function
 
     ''' <summary>Types an amount into a year's cell and leaves it, as the user does.</summary>

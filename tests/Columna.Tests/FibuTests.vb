@@ -1,4 +1,3 @@
-Imports System.Data.Common
 Imports System.Reflection
 Imports System.Xml.Linq
 Imports Ixtelix.Columna.Api
@@ -32,15 +31,7 @@ Public Class FibuTests
                  </client>
              </fibuService>.Save(storeFile)
         ' Nothing in the parts stores the fibu type: the main program's setup does.
-        Dim conn = CType(Ixtelix.Columna.Dal.AnlDataSet.GetInstance.Connection, DbConnection)
-        If conn.State <> ConnectionState.Open Then conn.Open()
-        Using cmd = conn.CreateCommand()
-            cmd.CommandText = "INSERT INTO [def_ver] ([dver_key], [dver_num]) VALUES ('fibu_typ', ?)"
-            Dim p = cmd.CreateParameter()
-            p.Value = CInt(FibuTypes.Mirus)
-            cmd.Parameters.Add(p)
-            cmd.ExecuteNonQuery()
-        End Using
+        RunSql("INSERT INTO [def_ver] ([dver_key], [dver_num]) VALUES ('fibu_typ', ?)", CInt(FibuTypes.Mirus))
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

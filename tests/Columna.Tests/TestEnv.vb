@@ -70,6 +70,63 @@ Friend Module TestEnv
         Return NewNode(app.Groups, name, app.SelectedClient.Key)
     End Function
 
+    ''' <summary>Adds and saves an asset of the group; <paramref name="fill"/> sets its other values first.</summary>
+    Function NewAsset(app As Application, name As String, groupKey As String, Optional fill As Action(Of Asset) = Nothing) As Asset
+        Dim a = app.Assets.AddNew()
+        a.Name = name
+        a.GroupKey = groupKey
+        fill?.Invoke(a)
+        Assert.True(app.Assets.Save())
+        Return a
+    End Function
+
+    ''' <summary>
+    ''' Client 1 with its year 2024; groups Maschinen (sub group Drehbänke) and Fahrzeuge, locations
+    ''' Halle A (sub location Raum 1) and Halle B, org units Produktion and Verwaltung, and five
+    ''' assets: Drehbank X, Fräse Y, the retired Lieferwagen (icon 25), O'Brien's Stapler with a
+    ''' notification plan only (icon 7) and Anhänger. Each costs 1000 per icon number.
+    ''' </summary>
+    Function SeedTree() As Application
+        Dim app = StartApiWithYear()
+        Dim root = app.SelectedClient.Key
+        Dim g1 = NewNode(app.Groups, "Maschinen", root), g2 = NewNode(app.Groups, "Fahrzeuge", root)
+        Dim l1 = NewNode(app.Locations, "Halle A", root), l2 = NewNode(app.Locations, "Halle B", root)
+        Dim o1 = NewNode(app.OrganizationalUnits, "Produktion", root), o2 = NewNode(app.OrganizationalUnits, "Verwaltung", root)
+        Dim sg = NewNode(app.Groups, "Drehbänke", g1.Key), sl = NewNode(app.Locations, "Raum 1", l1.Key)
+        For Each v In {("Drehbank X", g1.Key, sg.Key, l1.Key, sl.Key, o1.Key, "INV-003", #3/15/2020#, 3),
+                       ("Fräse Y", g1.Key, "", l1.Key, "", o1.Key, "INV-001", #7/1/2021#, 3),
+                       ("Lieferwagen", g2.Key, "", l2.Key, "", o2.Key, "INV-002", #5/20/2019#, 25),
+                       ("O'Brien's Stapler", g2.Key, "", l2.Key, "", o2.Key, "INV-004", #3/1/2022#, 7),
+                       ("Anhänger", g2.Key, "", l2.Key, "", o2.Key, "INV-005", #1/10/2023#, 3)}
+            NewAsset(app, v.Item1, v.Item2, Sub(a)
+                                                a.SubGroupKey = v.Item3
+                                                a.PlaceKey = v.Item4
+                                                a.SubPlaceKey = v.Item5
+                                                a.OrgUnitKey = v.Item6
+                                                a.InventoryNumber = v.Item7
+                                                a.PurchaseDate = v.Item8
+                                                a.PurchasePrice = 1000 * v.Item9
+                                                a.IconIndex = v.Item9
+                                            End Sub)
+        Next
+        Return app
+    End Function
+
+    ''' <summary>Runs a statement on the Api's connection, its values as parameters.</summary>
+    Sub RunSql(sql As String, ParamArray values() As Object)
+        Dim conn = CType(Ixtelix.Columna.Dal.AnlDataSet.GetInstance.Connection, Data.Common.DbConnection)
+        If conn.State <> ConnectionState.Open Then conn.Open()
+        Using cmd = conn.CreateCommand()
+            cmd.CommandText = sql
+            For Each v In values
+                Dim p = cmd.CreateParameter()
+                p.Value = v
+                cmd.Parameters.Add(p)
+            Next
+            cmd.ExecuteNonQuery()
+        End Using
+    End Sub
+
     ''' <summary>
     ''' Answers every numbered message (GetLabelsMessages.GetMsg) Yes without a box and returns the
     ''' list their numbers are noted in. The test sets the handler back to Nothing when done.

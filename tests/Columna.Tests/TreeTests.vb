@@ -8,22 +8,12 @@ Imports Xunit
 Public Class TreeTests
 
     ''' <summary>
-    ''' Client 1 with one business year; groups Maschinen (sub group Drehbänke) and Fahrzeuge,
-    ''' locations Halle A (sub location Raum 1) and Halle B, org units Produktion and Verwaltung,
-    ''' and five assets, Lieferwagen retired (icon 25). The tree is opened as the tree view does.
+    ''' The shared tree of SeedTree, the Stapler with more searchable values, opened as the tree view
+    ''' does.
     ''' </summary>
     Private Shared Function Seed(treeType As TreeType) As Application
-        Dim app = StartApiWithYear()
-        Dim root = app.SelectedClient.Key
-        Dim g1 = NewNode(app.Groups, "Maschinen", root), g2 = NewNode(app.Groups, "Fahrzeuge", root)
-        Dim l1 = NewNode(app.Locations, "Halle A", root), l2 = NewNode(app.Locations, "Halle B", root)
-        Dim o1 = NewNode(app.OrganizationalUnits, "Produktion", root), o2 = NewNode(app.OrganizationalUnits, "Verwaltung", root)
-        Dim sg = NewNode(app.Groups, "Drehbänke", g1.Key), sl = NewNode(app.Locations, "Raum 1", l1.Key)
-        NewAsset(app, "Drehbank X", g1.Key, sg.Key, l1.Key, sl.Key, o1.Key, "INV-003", #3/15/2020#, 3)
-        NewAsset(app, "Fräse Y", g1.Key, "", l1.Key, "", o1.Key, "INV-001", #7/1/2021#, 3)
-        NewAsset(app, "Lieferwagen", g2.Key, "", l2.Key, "", o2.Key, "INV-002", #5/20/2019#, 25)
-        Dim a = NewAsset(app, "O'Brien's Stapler", g2.Key, "", l2.Key, "", o2.Key, "INV-004", #3/1/2022#, 7)
-        NewAsset(app, "Anhänger", g2.Key, "", l2.Key, "", o2.Key, "INV-005", #1/10/2023#, 3)
+        Dim app = SeedTree()
+        Dim a = app.Assets.FindByName("O'Brien's Stapler")
         a.MarketValue = 9100
         a.InsuranceValue = 16000
         a.PolicyNumber = "POL-77"
@@ -34,22 +24,6 @@ Public Class TreeTests
         app.SelectedClient.TreeType = treeType
         app.SelectedClient.CheckSortNr()
         Return app
-    End Function
-
-    Private Shared Function NewAsset(app As Application, name As String, grp As String, subGrp As String, loc As String, subLoc As String, org As String, inv As String, bought As Date, icon As Integer) As Asset
-        Dim a = app.Assets.AddNew()
-        a.Name = name
-        a.GroupKey = grp
-        a.SubGroupKey = subGrp
-        a.PlaceKey = loc
-        a.SubPlaceKey = subLoc
-        a.OrgUnitKey = org
-        a.InventoryNumber = inv
-        a.PurchaseDate = bought
-        a.PurchasePrice = 1000 * icon
-        a.IconIndex = icon
-        Assert.True(app.Assets.Save())
-        Return a
     End Function
 
     ''' <summary>The node with the given display name, loading collapsed nodes on the way.</summary>
@@ -154,16 +128,11 @@ Public Class TreeTests
     End Sub
 
     <Fact>
-    Public Sub AnAssetMovesUnderAnotherGroup()
+    Public Sub AnAssetDroppedOnAnotherGroupMovesUnderIt()
         Dim app = Seed(TreeType.Group)
         Dim client = app.SelectedClient
-        Dim fraese = Node(client, "Fräse Y"), fahrzeuge = Node(client, "Fahrzeuge")
-        Assert.True(fraese.CanDragAndDrop(fahrzeuge))
-        Assert.False(fraese.SameParent(fahrzeuge))
-        fraese.UpdateParentKey(fahrzeuge.Key, TreeType.Group)
-        fraese.UpdateGrouping(fahrzeuge.Key, "", TreeType.Group)
-        client.NewCountForSortNbr()
-        client.LoadNodes(True)
+        Dim fahrzeuge = Node(client, "Fahrzeuge")
+        Assert.Equal(fahrzeuge.Key, Node(client, "Fräse Y").DropOnto(fahrzeuge, client))
         Assert.Equal("Drehbänke:2", Names(Node(client, "Maschinen")))
         Assert.Equal("Fräse Y:5, Lieferwagen:6, O'Brien's Stapler:7, Anhänger:8", Names(Node(client, "Fahrzeuge")))
         app.Assets.Requery()
@@ -178,12 +147,8 @@ Public Class TreeTests
     Public Sub AnAssetDroppedOnAnAssetElsewhereMovesToItsLocation()
         Dim app = Seed(TreeType.Location)
         Dim client = app.SelectedClient
-        Dim fraese = Node(client, "Fräse Y"), anhaenger = Node(client, "Anhänger")
-        Assert.True(fraese.CanDragAndDrop(anhaenger))
-        fraese.UpdateParentKey(anhaenger.ParentNode.Key, TreeType.Location)
-        fraese.UpdateGrouping(anhaenger, TreeType.Location)
-        fraese.InsertAtSpecificPosition(anhaenger, client)
-        client.LoadNodes(True)
+        Dim anhaenger = Node(client, "Anhänger")
+        Assert.Equal(anhaenger.ParentNode.Key, Node(client, "Fräse Y").DropOnto(anhaenger, client))
         Assert.Equal("Lieferwagen:5, O'Brien's Stapler:6, Anhänger:7, Fräse Y:8", Names(Node(client, "Halle B")))
         app.Assets.Requery()
         Assert.Equal(anhaenger.ParentNode.Key, app.Assets.FindByName("Fräse Y").PlaceKey)
@@ -206,21 +171,17 @@ Public Class TreeTests
     End Sub
 
     <Fact>
-    Public Sub ReSortingWithinAParentRenumbersTheNodesBetween()
+    Public Sub ANodeDroppedOnASiblingTakesItsPlace()
         Dim app = Seed(TreeType.Group)
         Dim client = app.SelectedClient
         Dim fahrzeuge = Node(client, "Fahrzeuge")
         Assert.Equal("Lieferwagen:6, O'Brien's Stapler:7, Anhänger:8", Names(fahrzeuge))
         ' Up: Anhänger takes Lieferwagen's place, the nodes between move down one.
-        Dim anhaenger = Node(fahrzeuge, "Anhänger")
-        Assert.True(anhaenger.SameParent(Node(fahrzeuge, "Lieferwagen")))
-        anhaenger.InsertAtSpecificPosition(Node(fahrzeuge, "Lieferwagen"), client)
-        client.LoadNodes(True)
+        Assert.Equal(fahrzeuge.Key, Node(fahrzeuge, "Anhänger").DropOnto(Node(fahrzeuge, "Lieferwagen"), client))
         Assert.Equal("Anhänger:6, Lieferwagen:7, O'Brien's Stapler:8", Names(Node(client, "Fahrzeuge")))
         ' Down: Anhänger takes the Stapler's place, the nodes between move up one.
         fahrzeuge = Node(client, "Fahrzeuge")
-        Node(fahrzeuge, "Anhänger").InsertAtSpecificPosition(Node(fahrzeuge, "O'Brien's Stapler"), client)
-        client.LoadNodes(True)
+        Node(fahrzeuge, "Anhänger").DropOnto(Node(fahrzeuge, "O'Brien's Stapler"), client)
         Assert.Equal("Lieferwagen:6, O'Brien's Stapler:7, Anhänger:8", Names(Node(client, "Fahrzeuge")))
         app.Dispose()
     End Sub
@@ -271,7 +232,7 @@ Public Class TreeTests
     <Fact>
     Public Sub OpeningTheTreeKeepsTheInventoryNumberOfAnAssetWithoutIcon()
         Dim app = Seed(TreeType.Group)
-        NewAsset(app, "Bohrer", app.Groups.FindByName("Fahrzeuge").Key, "", "", "", "", "INV-006", #2/1/2024#, 0)
+        NewAsset(app, "Bohrer", app.Groups.FindByName("Fahrzeuge").Key, Sub(n) n.InventoryNumber = "INV-006")
         app.SelectedClient.LoadNodes(True)
         Assert.Equal(3, Node(app.SelectedClient, "Bohrer").PicIndex)
         app.Assets.Requery()
@@ -283,7 +244,7 @@ Public Class TreeTests
     Public Sub CheckSortNrRenumbersAGappedTreeInTreeOrder()
         Dim app = Seed(TreeType.Group)
         Dim client = app.SelectedClient
-        Ixtelix.Columna.Dal.AnlDataSet.GetInstance.ExecuteScalar($"UPDATE [anl_str] SET [astr_sort] = 40 WHERE [astr_key] = '{app.Assets.FindByName("Fräse Y").Key}'")
+        RunSql("UPDATE [anl_str] SET [astr_sort] = 40 WHERE [astr_key] = ?", app.Assets.FindByName("Fräse Y").Key)
         client.LoadNodes(True)
         Assert.Equal("Drehbänke:2, Fräse Y:40", Names(Node(client, "Maschinen")))
         client.CheckSortNr()

@@ -11,35 +11,18 @@ Imports Xunit
 Public Class ViewModelTests
 
     ''' <summary>
-    ''' Client 1 with the year 2024; groups Maschinen and Fahrzeuge, locations Halle A (sub location
-    ''' Raum 1) and Halle B, org units Produktion and Verwaltung; Drehbank (red) and Fräse (green) in
-    ''' Maschinen, the retired Lieferwagen (icon 25) in Fahrzeuge.
+    ''' The shared tree of SeedTree with Anbu values, and Fibu and Bebu values at 80 % and 60 % of
+    ''' them: Anhänger 1000 (residual 400) and O'Brien's Stapler 500 (residual 250).
     ''' </summary>
     Private Shared Function Seed() As Application
-        Dim app = StartApiWithYear()
-        Dim root = app.SelectedClient.Key
-        Dim g1 = NewNode(app.Groups, "Maschinen", root), g2 = NewNode(app.Groups, "Fahrzeuge", root)
-        Dim l1 = NewNode(app.Locations, "Halle A", root)
-        NewNode(app.Locations, "Halle B", root)
-        NewNode(app.Locations, "Raum 1", l1.Key)
-        NewNode(app.OrganizationalUnits, "Produktion", root)
-        NewNode(app.OrganizationalUnits, "Verwaltung", root)
-        NewAsset(app, "Drehbank", g1.Key, 3, 1000, 400)
-        NewAsset(app, "Fräse", g1.Key, 7, 500, 250)
-        NewAsset(app, "Lieferwagen", g2.Key, 25, 0, 0)
-        Return app
-    End Function
-
-    ''' <summary>An asset with Fibu and Bebu values at 80 % and 60 % of the Anbu ones.</summary>
-    Private Shared Function NewAsset(app As Application, name As String, grp As String, icon As Integer, initial As Double, residual As Double) As Asset
-        Dim a = app.Assets.AddNew()
-        a.Name = name
-        a.GroupKey = grp
-        a.IconIndex = icon
-        a.AnbuInitialValue = initial : a.FibuInitialValue = initial * 0.8 : a.BebuInitialValue = initial * 0.6
-        a.AnbuResidualValue = residual : a.FibuResidualValue = residual * 0.8 : a.BebuResidualValue = residual * 0.6
+        Dim app = SeedTree()
+        For Each v In {("Anhänger", 1000, 400), ("O'Brien's Stapler", 500, 250)}
+            Dim a = app.Assets.FindByName(v.Item1)
+            a.AnbuInitialValue = v.Item2 : a.FibuInitialValue = v.Item2 * 0.8 : a.BebuInitialValue = v.Item2 * 0.6
+            a.AnbuResidualValue = v.Item3 : a.FibuResidualValue = v.Item3 * 0.8 : a.BebuResidualValue = v.Item3 * 0.6
+        Next
         Assert.True(app.Assets.Save())
-        Return a
+        Return app
     End Function
 
     Private Shared Function Child(parent As ITreeNode, name As String) As ITreeNode
@@ -54,8 +37,8 @@ Public Class ViewModelTests
         app.FilterHelper = New SearchAndFilterHelper(app)
         app.SelectedClient.TreeType = TreeType.Group
         Dim vm As New NodeDetailsViewModel(app)
-        vm.SelNode = Child(app.SelectedClient, "Maschinen")
-        Assert.Equal(2, vm.TotalAssets)
+        vm.SelNode = Child(app.SelectedClient, "Fahrzeuge")
+        Assert.Equal(3, vm.TotalAssets)
         Assert.Equal(1, vm.TotalDeprctAssets)
         Assert.Equal(1500, vm.InitialAnbu)
         Assert.Equal(650, vm.ResidualAnbu)
@@ -63,7 +46,7 @@ Public Class ViewModelTests
         Assert.Equal(150, vm.ResidualNotOverDeprcKore, 6)
         Assert.Equal(0.8 / 0.6, vm.RatioResidualFibuKore, 6)
         vm.SelNode = app.SelectedClient
-        Assert.Equal(3, vm.TotalAssets)
+        Assert.Equal(5, vm.TotalAssets)
         Assert.Equal(1500, vm.InitialAnbu)
         app.Dispose()
     End Sub
@@ -71,9 +54,9 @@ Public Class ViewModelTests
     ' The booking window's amounts: Anbu is copied to Fibu and Kore, the residual-value
     ' command books one ledger down to zero, and the date defaults into the business year.
     <Fact>
-    Public Sub TheResidualValueCommandBooksOneLedgerDownToZero()
+    Public Sub TheBookingAmountsFollowAnbuAndTheResidualValueCommand()
         Dim app = Seed()
-        Dim asset = app.Assets.FindByName("Drehbank")
+        Dim asset = app.Assets.FindByName("Anhänger")
         Dim vm As New BookingViewModel(app, asset)
         Assert.Equal(If(Date.Today > #12/31/2024#, #12/31/2024#, Date.Today), vm.NewBookingDate)
         Assert.Empty(vm.Bookings)

@@ -17,12 +17,6 @@ namespace Ixtelix.TextTranslation
         /// <summary>Catalogue file variant ("" or e.g. "lblprinter").</summary>
         public static string FileNameSuffix { get; set; } = "";
 
-        /// <summary>
-        /// When set, GetMsg asks this instead of showing a box (message number, arguments → button),
-        /// so tests can answer messages.
-        /// </summary>
-        public static Func<int, string[], DialogResult> MessageHandler { get; set; }
-
         public static string GetLabel(int group, int index, string defaultText)
         {
             return defaultText;
@@ -35,7 +29,6 @@ namespace Ixtelix.TextTranslation
         public static DialogResult GetMsg(int msgNr, params string[] args)
         {
             args = args ?? new string[0];
-            if (MessageHandler != null) return MessageHandler(msgNr, args);
             var text = string.Join(Environment.NewLine,
                 new[] { "Meldung " + msgNr }.Concat(args.Where(a => !string.IsNullOrEmpty(a))));
             return MessageBox.Show(text, "Meldung " + msgNr, MessageBoxButtons.YesNoCancel);

@@ -5,8 +5,8 @@ Imports Xunit
 ''' <summary>
 ''' The Windows Forms dialogs of the UI part, opened through their COM managers on a Demo database
 ''' of the test's own. The dialogs are modal: a script answers them from inside their message loop
-''' with the forms' own buttons and fields, numbered messages are answered through
-''' GetLabelsMessages.MessageHandler, and every message box met is noted and closed.
+''' with the forms' own buttons and fields, numbered messages are answered as UiTestBase says, and
+''' every other message box met is noted and closed.
 ''' </summary>
 Public Class DialogTests
     Inherits UiTestBase
@@ -166,10 +166,7 @@ Public Class DialogTests
     <Fact>
     Public Sub ADiscardedAccountCopyLeavesNoError()
         Dim acc = NewAccount("1000", "Cash")
-        Ixtelix.TextTranslation.GetLabelsMessages.MessageHandler = Function(nr, args)
-                                                                      _asked.Add(nr)
-                                                                      Return DialogResult.No
-                                                                  End Function
+        MessageReply = DialogResult.No
         Dim messages = Answer(Sub() Manager("AccountDataManager").CopyAccount(_app, acc.Key, False), Click("cmdClose"))
         ' No to "save?" (563) discards the copy, and nothing fails after the dialog.
         Assert.Equal({563}, _asked)

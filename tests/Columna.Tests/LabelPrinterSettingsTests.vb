@@ -1,7 +1,6 @@
 Imports System.Windows.Forms
 Imports Application = Ixtelix.Columna.Api.Application
 Imports Ixtelix.Columna.LabelPrinter.UI
-Imports Ixtelix.TextTranslation
 Imports Xunit
 
 ''' <summary>
@@ -113,7 +112,7 @@ Public Class LabelPrinterSettingsTests
                 Assert.Equal({2, 3}, messages)
             End Using
         Finally
-            GetLabelsMessages.MessageHandler = Nothing
+            StopNotingMessages()
         End Try
         app.Dispose()
     End Sub

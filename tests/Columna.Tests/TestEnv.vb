@@ -1,7 +1,6 @@
 Imports System.Reflection
 Imports System.Windows.Forms
 Imports Ixtelix.Columna.Api
-Imports Ixtelix.TextTranslation
 Imports Xunit
 Imports Application = Ixtelix.Columna.Api.Application
 
@@ -127,23 +126,49 @@ Friend Module TestEnv
         End Using
     End Sub
 
+    ' The numbered messages' list and timer while NoteMessages runs, Nothing otherwise.
+    Private noted As List(Of Integer)
+    Private answerer As Timer
+
+    ''' <summary>The button that NoteMessages answers numbered messages with: Yes, No or Cancel.</summary>
+    Friend MessageReply As DialogResult
+
     ''' <summary>
-    ''' Answers every numbered message (GetLabelsMessages.GetMsg) Yes without a box and returns the
-    ''' list their numbers are noted in. The test sets the handler back to Nothing when done.
+    ''' Until StopNotingMessages, answers every numbered message (GetLabelsMessages.GetMsg shows it in
+    ''' a box titled "Meldung N" with Yes, No and Cancel) with MessageReply, Yes unless the test sets
+    ''' it, and returns the list their numbers are noted in. A timer does it, which ticks in the
+    ''' box's own message loop.
     ''' </summary>
     Function NoteMessages() As List(Of Integer)
         Dim asked As New List(Of Integer)
-        GetLabelsMessages.MessageHandler = Function(nr, args)
-                                               asked.Add(nr)
-                                               Return DialogResult.Yes
-                                           End Function
+        noted = asked
+        MessageReply = DialogResult.Yes
+        answerer = New Timer With {.Interval = 20}
+        AddHandler answerer.Tick,
+            Sub()
+                Dim box = Windows.Forms.Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Visible AndAlso IsNumbered(f))
+                If box Is Nothing OrElse box.DialogResult <> DialogResult.None Then Return
+                asked.Add(CInt(box.Text.Substring("Meldung ".Length)))
+                box.Controls.OfType(Of Button)().ElementAt(Array.IndexOf({DialogResult.Yes, DialogResult.No, DialogResult.Cancel}, MessageReply)).PerformClick()
+            End Sub
+        answerer.Start()
         Return asked
+    End Function
+
+    Sub StopNotingMessages()
+        answerer.Dispose()
+        noted = Nothing
+    End Sub
+
+    Private Function IsNumbered(box As Form) As Boolean
+        Return box.Text.StartsWith("Meldung ")
     End Function
 
     ''' <summary>
     ''' Runs <paramref name="open"/>, which shows a modal form. A timer ticking in its message loop
     ''' hands the newest visible form (a status window aside) to the next step; a message box is
-    ''' noted and closed, and a form left when the steps run out is closed, so nothing stays open.
+    ''' noted and closed (a numbered one is left to NoteMessages while it runs), and a form left when
+    ''' the steps run out is closed, so nothing stays open.
     ''' Returns the texts of the message boxes met.
     ''' </summary>
     Function Answer(open As Action, ParamArray steps() As Action(Of Form)) As List(Of String)
@@ -156,6 +181,7 @@ Friend Module TestEnv
                 Sub()
                     Dim top = Windows.Forms.Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Visible)
                     If top Is Nothing OrElse TypeOf top Is Ixtelix.Utilities.StatusInfo OrElse stepping Then Return
+                    If noted IsNot Nothing AndAlso IsNumbered(top) Then Return
                     Dim text = top.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
                     If text IsNot Nothing Then
                         messages.Add(CStr(text.GetValue(top)))
@@ -199,7 +225,7 @@ End Module
 
 ''' <summary>
 ''' Base of the UI tests: the Api with client 1 and its year 2024, numbered messages answered Yes and
-''' noted in _asked; Dispose sets the message handler back and disposes the Api.
+''' noted in _asked; Dispose stops the answering and disposes the Api.
 ''' </summary>
 Public MustInherit Class UiTestBase
     Implements IDisposable
@@ -208,7 +234,7 @@ Public MustInherit Class UiTestBase
     Protected ReadOnly _asked As List(Of Integer) = NoteMessages()
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        GetLabelsMessages.MessageHandler = Nothing
+        StopNotingMessages()
         _app.Dispose()
     End Sub
 

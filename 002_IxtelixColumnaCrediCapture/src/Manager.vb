@@ -111,7 +111,8 @@ Public Class Manager
 
     ''' <summary>
     ''' Adds the invoice's net amount to the asset's chosen values and marks the invoice as taken
-    ''' over by the asset (no longer shown); the edit view of the open invoices undoes exactly this.
+    ''' over by the asset (no longer shown); the edit view of the open invoices takes the ledger values
+    ''' and the text back out (the accepted ledgers are noted on the invoice), not the other values.
     ''' </summary>
     Private Function Take(invoice As OpenInvoice, asset As Asset, options As OverTakeOptions) As Boolean
         Dim amount As Double = invoice.AmountExclVAT

@@ -126,8 +126,7 @@ Friend Module TestEnv
         End Using
     End Sub
 
-    ' The numbered messages' list and timer while NoteMessages runs, Nothing otherwise.
-    Private noted As List(Of Integer)
+    ' The timer that answers numbered messages while NoteMessages runs, Nothing otherwise.
     Private answerer As Timer
 
     ''' <summary>The button that NoteMessages answers numbered messages with: Yes, No or Cancel.</summary>
@@ -141,7 +140,6 @@ Friend Module TestEnv
     ''' </summary>
     Function NoteMessages() As List(Of Integer)
         Dim asked As New List(Of Integer)
-        noted = asked
         MessageReply = DialogResult.Yes
         answerer = New Timer With {.Interval = 20}
         AddHandler answerer.Tick,
@@ -157,7 +155,7 @@ Friend Module TestEnv
 
     Sub StopNotingMessages()
         answerer.Dispose()
-        noted = Nothing
+        answerer = Nothing
     End Sub
 
     Private Function IsNumbered(box As Form) As Boolean
@@ -181,7 +179,7 @@ Friend Module TestEnv
                 Sub()
                     Dim top = Windows.Forms.Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Visible)
                     If top Is Nothing OrElse TypeOf top Is Ixtelix.Utilities.StatusInfo OrElse stepping Then Return
-                    If noted IsNot Nothing AndAlso IsNumbered(top) Then Return
+                    If answerer IsNot Nothing AndAlso IsNumbered(top) Then Return
                     Dim text = top.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
                     If text IsNot Nothing Then
                         messages.Add(CStr(text.GetValue(top)))

@@ -24,28 +24,18 @@ namespace Ixtelix.Columna.Dal
             {
                 tbl.Locale = System.Globalization.CultureInfo.InvariantCulture;
 
-                using (var ms = new MemoryStream())
-                {
-                    string schemaStr = resMngr.GetString(schemaName, System.Globalization.CultureInfo.InvariantCulture);
+                string schemaStr = resMngr.GetString(schemaName, System.Globalization.CultureInfo.InvariantCulture);
 
-                    if ( schemaStr is null || string.IsNullOrEmpty(schemaStr) )
-                        throw new System.InvalidOperationException("Schema für die Tabelle wurde nicht gefunden!");
+                if ( schemaStr is null || string.IsNullOrEmpty(schemaStr) )
+                    throw new System.InvalidOperationException("Schema für die Tabelle wurde nicht gefunden!");
 
-                    // The string is encoded with the system default code page before the XML
-                    // reader decodes it, so non-ASCII characters depend on whether that matches
-                    // the schema's declared encoding.
-                    var ms_encoding = System.Text.Encoding.Default;
+                // Das XSD-Schema laden.
+                using (var sr = new StringReader(schemaStr))
+                    tbl.ReadXmlSchema(sr);
 
-                    ms.Write(ms_encoding.GetBytes(schemaStr), 0, ms_encoding.GetBytes(schemaStr).Length);
-                    ms.Seek(0L, SeekOrigin.Begin);
-
-                    // Das XSD-Schema laden.
-                    tbl.ReadXmlSchema(ms);
-
-                    // result keeps a reference to a table that the using block disposes; it is
-                    // returned after disposal.
-                    result = tbl;
-                }
+                // result keeps a reference to a table that the using block disposes; it is
+                // returned after disposal.
+                result = tbl;
             }
 
             // Every schema must declare a primary key; a table without one is rejected here

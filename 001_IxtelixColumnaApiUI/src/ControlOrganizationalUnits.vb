@@ -120,7 +120,7 @@ Public Class ControlOrganizationalUnits
     End Property
 
     ''' <summary>
-    ''' Return the XOrganizationalUnit currently selected
+    ''' Return the OrganizationalUnit currently selected
     ''' in the data source.
     ''' </summary>
     <System.ComponentModel.Browsable(False)>
@@ -186,7 +186,7 @@ Public Class ControlOrganizationalUnits
     ''' SubOrganizationalUnits collection. The sub buttons therefore always act on the children of
     ''' the unit selected on the left.
     ''' </summary>
-    Private Sub LocationsBindingSource_CurrentChanged(sender As Object, e As EventArgs) Handles OrganizationalUnitsBindingSource.CurrentChanged
+    Private Sub OrganizationalUnitsBindingSource_CurrentChanged(sender As Object, e As EventArgs) Handles OrganizationalUnitsBindingSource.CurrentChanged
         '
         ' if CurrentOrganizationalUnit changed, then CurrentSubOrganizationalUnit.
         '
@@ -379,7 +379,7 @@ Public Class ControlOrganizationalUnits
     End Property
 
     ''' <summary>
-    ''' Return the XOrganizationalUnit currently selected
+    ''' Return the OrganizationalUnit currently selected
     ''' in the data source.
     ''' </summary>
     <System.ComponentModel.Browsable(False)>

@@ -352,9 +352,9 @@ Public Class ControlManualMethodValues
 
                     For i As Integer = 0 To dgvManualMethodValues.RowCount - 1
                         If i = ValCell.RowIndex Then
-                            total += Convert.ToDecimal(CType(dgvManualMethodValues.Rows(i).Cells(1).EditedFormattedValue, Object))
+                            total += Convert.ToDecimal(dgvManualMethodValues.Rows(i).Cells(1).EditedFormattedValue)
                         Else
-                            total += Convert.ToDecimal(CType(dgvManualMethodValues.Rows(i).Cells(1).Value, Object))
+                            total += Convert.ToDecimal(dgvManualMethodValues.Rows(i).Cells(1).Value)
                         End If
                     Next
 

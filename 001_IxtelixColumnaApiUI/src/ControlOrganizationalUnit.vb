@@ -42,9 +42,7 @@ Public Class ControlOrganizationalUnit
     ''' binding writes into CostProfitCenter as soon as the selection changes.
     ''' </summary>
     Public Sub LoadComboboxData()
-        Dim accounts As PoolAccounts
-        accounts = App.PoolAccounts.FilterByAccountTypes(AccountTypes.CostCenter Or AccountTypes.ProfitCenter)
-        ComboBox1.DataSource = accounts
+        ComboBox1.DataSource = App.PoolAccounts.FilterByAccountTypes(AccountTypes.CostCenter Or AccountTypes.ProfitCenter)
         ComboBox1.DisplayMember = "CboDisplayMember"
         ComboBox1.ValueMember = "Id"
     End Sub

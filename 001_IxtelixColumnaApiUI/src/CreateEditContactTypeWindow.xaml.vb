@@ -30,8 +30,7 @@ Partial Public Class CreateEditContactTypeWindow
         If Not buttonClicked Then
             ' Cancel is the default button, and dismissing the prompt also returns Cancel, which
             ' keeps the dialog open.
-            Dim result = MessageBox.Show(UIStrings.msgSaveChanges, Title, MessageBoxButton.YesNoCancel, MessageBoxImage.Question, MessageBoxResult.Cancel)
-            Select Case result
+            Select Case MessageBox.Show(UIStrings.msgSaveChanges, Title, MessageBoxButton.YesNoCancel, MessageBoxImage.Question, MessageBoxResult.Cancel)
                 Case MessageBoxResult.Cancel
                     e.Cancel = True
                     Return

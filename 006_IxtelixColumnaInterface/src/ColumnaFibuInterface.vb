@@ -99,7 +99,7 @@ Public Class ColumnaFibuInterface
     ''' </summary>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    ''' preserve the signature for the Vorhaben 1 V tricksereien...
+    ''' preserve the signature: IColumnaInterface.ExportBuchung is a COM contract.
     ''' 
     Public Function ExportBuchung(ByVal docDate As Date, accountNr As String, contraAccountNr As String, text As String, credit As Single, Optional costCenterCode As String = "", Optional isCompound As Boolean = False) As Integer Implements IColumnaInterface.ExportBuchung
         ' Wraps the loose arguments in a Booking; DocNum and BookingType keep their defaults.

@@ -61,7 +61,6 @@ Public Class FibuHandler
             Return False
         End If
 
-        'Vorhaben40-Fix
         _app.DeleteOldMirusSettings()
 
         ' The base settings live under fixed keys with 0, 0 as the other arguments;

@@ -129,8 +129,7 @@ Public Class FibuConnections
     ''' </summary>
     ''' <param name="manager">Manager.</param>
     ''' <param name="businessYear">Das Geschäftsjahr, dem die Fibuverbindungen zugeordnet sind.</param>
-    ''' <remarks>Dieser Konstruktor enstand im Zuge des Bugfix 8667.
-    ''' Stellt die Verbindung zwischen einem übergebenen Geschäftsjahr
+    ''' <remarks>Stellt die Verbindung zwischen einem übergebenen Geschäftsjahr
     ''' und den zugehörigen Fibuverbindungen her.</remarks>
     Friend Sub New(ByVal manager As Application, ByVal businessYear As BusinessYear)
         MyBase.New(manager, Nothing, "", "")
@@ -141,7 +140,6 @@ Public Class FibuConnections
     ''' <summary>
     ''' Stellt die Referenz zum aktuellen Geschäftsjahr für das gültige Sachgebiet bereit.
     ''' </summary>
-    ''' <remarks>Neu eingeführt im Zuge des Bugfix 8667.</remarks>
     Friend ReadOnly Property BusinessYear As Ixtelix.Columna.Api.BusinessYear
         Get
             ' Returns the business year given to the business-year constructor.

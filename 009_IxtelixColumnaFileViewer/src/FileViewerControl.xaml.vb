@@ -631,10 +631,10 @@ Public Class FileViewerPanel
             Dim child As DependencyObject = VisualTreeHelper.GetChild(parentObject, i)
 
             ' If the child is not of the request child type child
-            Dim childType As T = TryCast(child, T)
+            Dim typedChild As T = TryCast(child, T)
             ' The search descends only into children that are not T. A T with a different name is
             ' skipped together with its subtree.
-            If childType Is Nothing Then
+            If typedChild Is Nothing Then
                 ' recursively drill down the tree
                 foundChild = FindChild(Of T)(child, childName)
 

@@ -262,23 +262,23 @@ namespace Ixtelix.Columna.CrediCapture.Topal
             if (topalManager == null) topalManager = new TopalServerAPI.Manager();
             bool success = false;
             string res = "";
-            int result = 0;
+            int attempts = 0;
 
             try
             {
                 success = topalManager.Login(ip, username, password, out res);
-                ++result;
+                ++attempts;
                 // Wenn eine Domäne benutzt wird, muss man sich 
                 // zweimal einloggen
                 while (!success)
                 {
-                    if (result > 2)
+                    if (attempts > 2)
                     {
                         throw new InvalidOperationException(res);
                     }
                     topalManager.Logout();
                     success = topalManager.Login(ip, username, password, out res);
-                    ++result; // See if we can login again.
+                    ++attempts; // See if we can login again.
                 }
             }
             catch (InvalidOperationException saExc)

@@ -211,11 +211,11 @@ Public Class SearchAndFilterHelper
         If rootNode.Nodes Is Nothing Then Return Nothing
         If rootNode.IsExpanded = False Then rootNode.LoadNodes(False)
 
-        Dim reqNote As ITreeNode = rootNode.Nodes.Where(Function(itm) Equals(itm.Key.ToString(), searchedKey)).FirstOrDefault
-        If reqNote IsNot Nothing Then Return reqNote
+        Dim reqNode As ITreeNode = rootNode.Nodes.Where(Function(itm) Equals(itm.Key.ToString(), searchedKey)).FirstOrDefault
+        If reqNode IsNot Nothing Then Return reqNode
         For Each childNode As ITreeNode In rootNode.Nodes
-            reqNote = GetNode(childNode, searchedKey)
-            If reqNote IsNot Nothing Then Return reqNote
+            reqNode = GetNode(childNode, searchedKey)
+            If reqNode IsNot Nothing Then Return reqNode
         Next
         Return Nothing
     End Function
@@ -227,37 +227,37 @@ Public Class SearchAndFilterHelper
     ''' </summary>
     Private Function GetNode(resultItem As SearchResultItem) As ITreeNode
         If resultItem Is Nothing Then Return Nothing
-        Dim reqNote As ITreeNode
+        Dim reqNode As ITreeNode
         Select Case resultItem.TvType
             Case 0
                 ' For TvType 0, the hit hangs either directly under a subgroup or group, or one
                 ' level deeper under the node whose key is ParentKey. The sub-group path is tried
                 ' first.
                 If String.IsNullOrWhiteSpace(resultItem.SubGrpNodeKey) = False Then
-                    Dim grpNote As ITreeNode = Client.Nodes.Where(Function(itm) Equals(itm.Key.ToString(), resultItem.GrpNodeKey)).FirstOrDefault
-                    grpNote.LoadNodes(False)
-                    Dim subGrpNode As ITreeNode = grpNote.Nodes.Where(Function(itm) Equals(itm.Key.ToString(), resultItem.SubGrpNodeKey)).FirstOrDefault
+                    Dim grpNode As ITreeNode = Client.Nodes.Where(Function(itm) Equals(itm.Key.ToString(), resultItem.GrpNodeKey)).FirstOrDefault
+                    grpNode.LoadNodes(False)
+                    Dim subGrpNode As ITreeNode = grpNode.Nodes.Where(Function(itm) Equals(itm.Key.ToString(), resultItem.SubGrpNodeKey)).FirstOrDefault
                     subGrpNode.LoadNodes(False)
                     If String.Equals(resultItem.ParentKey, resultItem.SubGrpNodeKey) Then
-                        reqNote = subGrpNode.Nodes.Where(Function(itm) Equals(itm.Key.ToString(), resultItem.Key)).FirstOrDefault
-                        Return reqNote
+                        reqNode = subGrpNode.Nodes.Where(Function(itm) Equals(itm.Key.ToString(), resultItem.Key)).FirstOrDefault
+                        Return reqNode
                     Else
-                        Dim classGrpNote As ITreeNode = subGrpNode.Nodes.Where(Function(itm) Equals(itm.Key.ToString(), resultItem.ParentKey)).FirstOrDefault
-                        classGrpNote.LoadNodes(False)
-                        reqNote = classGrpNote.Nodes.Where(Function(itm) Equals(itm.Key.ToString(), resultItem.Key)).FirstOrDefault
-                        Return reqNote
+                        Dim classGrpNode As ITreeNode = subGrpNode.Nodes.Where(Function(itm) Equals(itm.Key.ToString(), resultItem.ParentKey)).FirstOrDefault
+                        classGrpNode.LoadNodes(False)
+                        reqNode = classGrpNode.Nodes.Where(Function(itm) Equals(itm.Key.ToString(), resultItem.Key)).FirstOrDefault
+                        Return reqNode
                     End If
                 ElseIf String.IsNullOrWhiteSpace(resultItem.GrpNodeKey) = False Then
-                    Dim grpNote As ITreeNode = Client.Nodes.Where(Function(itm) Equals(itm.Key.ToString(), resultItem.GrpNodeKey)).FirstOrDefault
-                    grpNote.LoadNodes(False)
+                    Dim grpNode As ITreeNode = Client.Nodes.Where(Function(itm) Equals(itm.Key.ToString(), resultItem.GrpNodeKey)).FirstOrDefault
+                    grpNode.LoadNodes(False)
                     If String.Equals(resultItem.ParentKey, resultItem.GrpNodeKey) Then
-                        reqNote = grpNote.Nodes.Where(Function(itm) Equals(itm.Key.ToString(), resultItem.Key)).FirstOrDefault
-                        Return reqNote
+                        reqNode = grpNode.Nodes.Where(Function(itm) Equals(itm.Key.ToString(), resultItem.Key)).FirstOrDefault
+                        Return reqNode
                     Else
-                        Dim classGrpNote As ITreeNode = grpNote.Nodes.Where(Function(itm) Equals(itm.Key.ToString(), resultItem.ParentKey)).FirstOrDefault
-                        classGrpNote.LoadNodes(False)
-                        reqNote = classGrpNote.Nodes.Where(Function(itm) Equals(itm.Key.ToString(), resultItem.Key)).FirstOrDefault
-                        Return reqNote
+                        Dim classGrpNode As ITreeNode = grpNode.Nodes.Where(Function(itm) Equals(itm.Key.ToString(), resultItem.ParentKey)).FirstOrDefault
+                        classGrpNode.LoadNodes(False)
+                        reqNode = classGrpNode.Nodes.Where(Function(itm) Equals(itm.Key.ToString(), resultItem.Key)).FirstOrDefault
+                        Return reqNode
                     End If
                 Else
                     Return Nothing
@@ -267,9 +267,9 @@ Public Class SearchAndFilterHelper
                 If resultItem.ParentKey = Client.Key Then
                     Return Client.Nodes.Where(Function(itm) Equals(itm.Key.ToString(), resultItem.Key)).FirstOrDefault
                 Else
-                    Dim classNote As ITreeNode = Client.Nodes.Where(Function(itm) Equals(itm.Key.ToString(), resultItem.ParentKey)).FirstOrDefault
-                    classNote.LoadNodes(False)
-                    Return classNote.Nodes.Where(Function(itm) Equals(itm.Key.ToString(), resultItem.Key)).FirstOrDefault
+                    Dim classNode As ITreeNode = Client.Nodes.Where(Function(itm) Equals(itm.Key.ToString(), resultItem.ParentKey)).FirstOrDefault
+                    classNode.LoadNodes(False)
+                    Return classNode.Nodes.Where(Function(itm) Equals(itm.Key.ToString(), resultItem.Key)).FirstOrDefault
                 End If
         End Select
         Return Nothing

@@ -60,7 +60,7 @@ Public Class Group
     End Property
 #End Region
 
-#Region "slave0"
+#Region "Assets"
     Public ReadOnly Property Assets As Assets
         Get
             ' Built once and cached like SubGroups.

@@ -136,18 +136,18 @@ Public Module TreeNodeExtension
         ' Only the last root location by Order2 is examined. Of it, only the last sublocation is
         ' used, or the root's own assets when it has none. For example, a last root at 40 whose
         ' last sublocation's last asset is 45 yields 46.
-        Dim lstGrp = item.Manager.RootLocations.OrderBy(Function(itm) itm.Order2).LastOrDefault
+        Dim lstRoot = item.Manager.RootLocations.OrderBy(Function(itm) itm.Order2).LastOrDefault
         ' With no root locations the first position is 1. The item itself only supplies the
         ' manager.
-        If lstGrp Is Nothing Then Return 1
-        Dim lstSubGrp = lstGrp.SubLocations.OrderBy(Function(itm) itm.Order2).LastOrDefault
-        If lstSubGrp Is Nothing Then
-            Dim lstAsset = lstGrp.Assets.OrderBy(Function(itm) itm.Order2).LastOrDefault
-            If lstAsset Is Nothing Then Return lstGrp.Order2 + 1
+        If lstRoot Is Nothing Then Return 1
+        Dim lstSub = lstRoot.SubLocations.OrderBy(Function(itm) itm.Order2).LastOrDefault
+        If lstSub Is Nothing Then
+            Dim lstAsset = lstRoot.Assets.OrderBy(Function(itm) itm.Order2).LastOrDefault
+            If lstAsset Is Nothing Then Return lstRoot.Order2 + 1
             Return lstAsset.Order2 + 1
         Else
-            Dim lstAsset = lstSubGrp.Assets.OrderBy(Function(itm) itm.Order2).LastOrDefault
-            If lstAsset Is Nothing Then Return lstSubGrp.Order2 + 1
+            Dim lstAsset = lstSub.Assets.OrderBy(Function(itm) itm.Order2).LastOrDefault
+            If lstAsset Is Nothing Then Return lstSub.Order2 + 1
             Return lstAsset.Order2 + 1
         End If
     End Function
@@ -156,16 +156,16 @@ Public Module TreeNodeExtension
     Public Function GetSortNr(item As OrganizationalUnit) As Integer
         If item Is Nothing Then Return 0
         ' Same rule as for locations, using Order3 and organisational units.
-        Dim lstGrp = item.Manager.RootOrgUnits.OrderBy(Function(itm) itm.Order3).LastOrDefault
-        If lstGrp Is Nothing Then Return 1
-        Dim lstSubGrp = lstGrp.SubOrganizationalUnits.OrderBy(Function(itm) itm.Order3).LastOrDefault
-        If lstSubGrp Is Nothing Then
-            Dim lstAsset = lstGrp.Assets.OrderBy(Function(itm) itm.Order3).LastOrDefault
-            If lstAsset Is Nothing Then Return lstGrp.Order3 + 1
+        Dim lstRoot = item.Manager.RootOrgUnits.OrderBy(Function(itm) itm.Order3).LastOrDefault
+        If lstRoot Is Nothing Then Return 1
+        Dim lstSub = lstRoot.SubOrganizationalUnits.OrderBy(Function(itm) itm.Order3).LastOrDefault
+        If lstSub Is Nothing Then
+            Dim lstAsset = lstRoot.Assets.OrderBy(Function(itm) itm.Order3).LastOrDefault
+            If lstAsset Is Nothing Then Return lstRoot.Order3 + 1
             Return lstAsset.Order3 + 1
         Else
-            Dim lstAsset = lstSubGrp.Assets.OrderBy(Function(itm) itm.Order3).LastOrDefault
-            If lstAsset Is Nothing Then Return lstSubGrp.Order3 + 1
+            Dim lstAsset = lstSub.Assets.OrderBy(Function(itm) itm.Order3).LastOrDefault
+            If lstAsset Is Nothing Then Return lstSub.Order3 + 1
             Return lstAsset.Order3 + 1
         End If
     End Function
@@ -462,18 +462,18 @@ Public Module TreeNodeExtension
             Return
         End If
 
-        Dim isOk As Boolean
+        Dim needsRenumber As Boolean
         Dim counter As Integer
-        ' isOk becomes True at the first node whose SortNr differs from its 1-based position. Only
+        ' needsRenumber becomes True at the first node whose SortNr differs from its 1-based position. Only
         ' then is the list reloaded and renumbered.
         For Each item In OneNodeList
             counter += 1
             If item.SortNr <> counter Then
-                isOk = True
+                needsRenumber = True
                 Exit For
             End If
         Next
-        If Not isOk Then Return
+        If Not needsRenumber Then Return
         LoadOneNodeList(client, True)
         NewCountForSortNbr(client)
     End Sub

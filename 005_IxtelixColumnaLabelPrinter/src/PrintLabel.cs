@@ -95,9 +95,8 @@ namespace Ixtelix.Columna.LabelPrinter
                     // Font size is read as an int, so fractional point sizes cannot be stored.
                     _font = new Font(GetSetting<string>("Font"), GetSetting<int>("FontSize"));
                 }
-                catch (Exception ex)
+                catch (Exception)
                 {
-                    Exception ex2 = ex;
                     throw;
                 }
                 try
@@ -106,9 +105,8 @@ namespace Ixtelix.Columna.LabelPrinter
                     // as -1.
                     _data = GetDataFromSQL(LoadLongText("SQLStatement")); // The SQL-Statements !
                 }
-                catch (Exception ex)
+                catch (Exception)
                 {
-                    Exception ex2 = ex;
                     throw;
                 }
             }
@@ -174,9 +172,8 @@ namespace Ixtelix.Columna.LabelPrinter
             {
                 dt = Ixtelix.Columna.Dal.AnlDataSet.GetInstance.GetDataTableFromSql(sql);
             }
-            catch (Exception ex)
+            catch (Exception)
             {
-                Exception ex2 = ex;
                 throw;
             }
 
@@ -333,9 +330,8 @@ namespace Ixtelix.Columna.LabelPrinter
             {
                 LoadSettings();
             }
-            catch (Exception ex)
+            catch (Exception)
             {
-                Exception exc = ex;
                 returnValue = -1; // could not load settings
                 return returnValue;
             }
@@ -346,19 +342,16 @@ namespace Ixtelix.Columna.LabelPrinter
                 _pd.PrintPage += PrintPageHandler;
                 _pd.Print();
             }
-            catch (InvalidPrinterException ex)
+            catch (InvalidPrinterException)
             {
-                InvalidPrinterException exc = ex;
                 returnValue = -2; // invalid printer
             }
-            catch (ArgumentException ex)
+            catch (ArgumentException)
             {
-                ArgumentException exc = ex;
                 returnValue = -3; // invalid arguments
             }
-            catch (Exception ex)
+            catch (Exception)
             {
-                Exception exc = ex;
                 returnValue = -4; // unknown error
             }
             finally

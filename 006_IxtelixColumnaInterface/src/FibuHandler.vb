@@ -215,8 +215,6 @@ Public Class FibuHandler
         Next
         ' Saved once, after all accounts are processed.
         columnaData.Save(False)
-        Dim msg As String = String.Format("PoolAccounts:: imported: {0} updated: {1} ", counterImport,
-                                          counterUpdate)
 
         Return {counterImport, counterUpdate}
     End Function

@@ -141,9 +141,7 @@ Public Class TopalImport
 
         Dim topalDefinition As Ces.Api.CesProfile
 
-        Dim [tc] As Ixtelix.InterfaceTo.TopalConnect = New Ixtelix.InterfaceTo.TopalConnect()
-
-        topalDefinition = [tc].GetTopalProfile(cesFile, TopalProfileName)
+        topalDefinition = New Ixtelix.InterfaceTo.TopalConnect().GetTopalProfile(cesFile, TopalProfileName)
 
         If (topalDefinition IsNot Nothing) Then
             TopalProfileName = topalDefinition.Name
@@ -341,15 +339,13 @@ Public Class TopalImport
             If account Is Nothing Then
                 account = New Api.Account()
                 account.Id = accountid
-                Dim tmpName As String
                 ' Names are split at 50 characters: a 63-character name gives a 50-character
                 ' Name and a 13-character Description. A shorter name leaves Description as it
                 ' was, and a null name throws at Length.
                 If accountname.Length <= 50 Then
                     account.Name = accountname
                 Else
-                    tmpName = accountname.Substring(0, 50)
-                    account.Name = tmpName
+                    account.Name = accountname.Substring(0, 50)
                     account.Description = accountname.Substring(50)
                 End If
                 account.AccountingType = Api.AccountingType.Fibu
@@ -384,12 +380,10 @@ Public Class TopalImport
                 ' BeginEdit and EndEdit bracket the changes to an existing entry; EndEdit is
                 ' not reached if a setter throws.
                 account.BeginEdit()
-                Dim tmpName As String
                 If accountname.Length <= 50 Then
                     account.Name = accountname
                 Else
-                    tmpName = accountname.Substring(0, 50)
-                    account.Name = tmpName
+                    account.Name = accountname.Substring(0, 50)
                     account.Description = accountname.Substring(50)
                 End If
                 account.AccountingType = Api.AccountingType.Fibu
@@ -440,12 +434,10 @@ Public Class TopalImport
             If poolAccount Is Nothing Then
                 poolAccount = New Api.PoolAccount()
                 poolAccount.Id = poolaccountid
-                Dim tmpName As String
                 If poolaccountname.Length <= 50 Then
                     poolAccount.Name = poolaccountname
                 Else
-                    tmpName = poolaccountname.Substring(0, 50)
-                    poolAccount.Name = tmpName
+                    poolAccount.Name = poolaccountname.Substring(0, 50)
                     poolAccount.Description = poolaccountname.Substring(50)
                 End If
                 poolAccount.AccountingType = Api.AccountingType.Fibu
@@ -482,12 +474,10 @@ Public Class TopalImport
                 anlApp.PoolAccounts.Add(poolAccount)
             Else
                 poolAccount.BeginEdit()
-                Dim tmpName As String
                 If poolaccountname.Length <= 50 Then
                     poolAccount.Name = poolaccountname
                 Else
-                    tmpName = poolaccountname.Substring(0, 50)
-                    poolAccount.Name = tmpName
+                    poolAccount.Name = poolaccountname.Substring(0, 50)
                     poolAccount.Description = poolaccountname.Substring(50)
                 End If
                 poolAccount.AccountingType = Api.AccountingType.Fibu
@@ -546,8 +536,7 @@ Public Class TopalImport
                 If costCenterName.Length <= 50 Then
                     account.Name = costCenterName
                 Else
-                    Dim tmpName As String = costCenterName.Substring(0, 50)
-                    account.Name = tmpName
+                    account.Name = costCenterName.Substring(0, 50)
                     account.Description = costCenterName.Substring(50)
                 End If
                 If isProject Then
@@ -567,8 +556,7 @@ Public Class TopalImport
                 If costCenterName.Length <= 50 Then
                     account.Name = costCenterName
                 Else
-                    Dim tmpName As String = costCenterName.Substring(0, 50)
-                    account.Name = tmpName
+                    account.Name = costCenterName.Substring(0, 50)
                     account.Description = costCenterName.Substring(50)
                 End If
                 If isProject Then
@@ -600,8 +588,7 @@ Public Class TopalImport
                 If costCenterName.Length <= 50 Then
                     costcenter.Name = costCenterName
                 Else
-                    Dim tmpName As String = costCenterName.Substring(0, 50)
-                    costcenter.Name = tmpName
+                    costcenter.Name = costCenterName.Substring(0, 50)
                     costcenter.Description = costCenterName.Substring(50)
                 End If
                 If isProject Then
@@ -627,8 +614,7 @@ Public Class TopalImport
                 If costCenterName.Length <= 50 Then
                     costcenter.Name = costCenterName
                 Else
-                    Dim tmpName As String = costCenterName.Substring(0, 50)
-                    costcenter.Name = tmpName
+                    costcenter.Name = costCenterName.Substring(0, 50)
                     costcenter.Description = costCenterName.Substring(50)
                 End If
                 If isProject Then

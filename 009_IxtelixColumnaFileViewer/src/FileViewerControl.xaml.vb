@@ -598,8 +598,7 @@ Public Class FileViewerPanel
                 .Name = sFileName
                 .FileType = sFileType
                 .FilePath = Path.GetDirectoryName(sFilePath)
-                Dim _fileTypeBitmap = FileAttachment.GetFileTypeBitmap(sFilePath)
-                .FileTypeBitmap = _fileTypeBitmap
+                .FileTypeBitmap = FileAttachment.GetFileTypeBitmap(sFilePath)
                 .Save(False)
                 UpdateDataGrid(True)
                 dbGridView.ScrollIntoView(dbGridView.Items(dbGridView.Items.Count - 1))
@@ -745,15 +744,7 @@ Public Class FileViewerPanel
         ' ContainerFromItem returns Nothing for a row that has not been generated yet, and the
         ' search then yields Nothing.
         Dim row As DataGridRow = dbGridView.ItemContainerGenerator.ContainerFromItem(dbGridView.SelectedItem)
-        Dim txt As System.Windows.Controls.TextBox
-
-        txt = FindChild(Of System.Windows.Controls.TextBox)(row, fieldName)
-
-        If Not txt Is Nothing Then
-            Return txt
-        End If
-
-        Return Nothing
+        Return FindChild(Of System.Windows.Controls.TextBox)(row, fieldName)
 
     End Function
 

@@ -90,7 +90,7 @@ Public Class ControlOpenInvoices
 
     <Browsable(True)> _
     <Bindable(True)> _
-    <DefaultValue(CType(OpenInvoicesView.NewWizard, OpenInvoicesView))> _
+    <DefaultValue(OpenInvoicesView.NewWizard)> _
   Public Property View() As OpenInvoicesView
         Get
 

@@ -206,18 +206,18 @@ Public Class BookingWrapperCtrl
     Protected Overrides Sub WndProc(ByRef m As Message)
         ' WM_SETFOCUS raises Enter here because the host's focus handling does not raise it for
         ' this control.
-        If m.Msg = &H7 Then
+        If m.Msg = ActiveXControlHelpers.WM_SETFOCUS Then
             ' Raise the AxOnEnter event manually.
             MyBase.OnEnter(New System.EventArgs)
 
-        ElseIf m.Msg = &H210 AndAlso (m.WParam.ToInt32 = &H201 OrElse m.WParam.ToInt32 = &H204) Then
+        ElseIf m.Msg = ActiveXControlHelpers.WM_PARENTNOTIFY AndAlso (m.WParam.ToInt32 = ActiveXControlHelpers.WM_LBUTTONDOWN OrElse m.WParam.ToInt32 = ActiveXControlHelpers.WM_RBUTTONDOWN) Then
             ' Raise the AxOnEnter event manually.
             If Me.ContainsFocus Then
             Else
                 MyBase.OnEnter(New System.EventArgs)
             End If
 
-        ElseIf m.Msg = &H2 Then
+        ElseIf m.Msg = ActiveXControlHelpers.WM_DESTROY Then
             If Not Me.IsDisposed AndAlso Not Me.Disposing Then
                 MyBase.Dispose()
             End If

@@ -245,14 +245,13 @@ Public Class FileViewerWrapperCtrl
 
     <System.Security.Permissions.SecurityPermission(System.Security.Permissions.SecurityAction.LinkDemand, Flags:=System.Security.Permissions.SecurityPermissionFlag.UnmanagedCode)>
     Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
-        ' 7 = WM_SETFOCUS, 528 = WM_PARENTNOTIFY, 513 = WM_LBUTTONDOWN, 516 = WM_RBUTTONDOWN, 2 = WM_DESTROY
-        If m.Msg = 7 Then
+        If m.Msg = ActiveXControlHelpers.WM_SETFOCUS Then
             Me.OnEnter(New System.EventArgs())
-        ElseIf m.Msg = 528 AndAlso (m.WParam.ToInt32() = 513 OrElse m.WParam.ToInt32() = 516) Then
+        ElseIf m.Msg = ActiveXControlHelpers.WM_PARENTNOTIFY AndAlso (m.WParam.ToInt32() = ActiveXControlHelpers.WM_LBUTTONDOWN OrElse m.WParam.ToInt32() = ActiveXControlHelpers.WM_RBUTTONDOWN) Then
             If Not Me.ContainsFocus Then
                 Me.OnEnter(New System.EventArgs())
             End If
-        ElseIf m.Msg = 2 Then
+        ElseIf m.Msg = ActiveXControlHelpers.WM_DESTROY Then
             ' The guard stops this from disposing a second time when WM_DESTROY arrives during or
             ' after disposal.
             If Not Me.IsDisposed AndAlso Not Me.Disposing Then

@@ -189,17 +189,17 @@ Public Class Settings
 
     <SecurityPermission(SecurityAction.LinkDemand, Flags:=SecurityPermissionFlag.UnmanagedCode)> _
     Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
-        If m.Msg = &H7 Then 'WM_SETFOCUS
+        If m.Msg = ActiveXControlHelpers.WM_SETFOCUS Then
             ' If we're getting the WM_SETFOCUS, raise an Enter event
             MyBase.OnEnter(New EventArgs())
-        ElseIf m.Msg = &H210 AndAlso _
-          (m.WParam.ToInt32() = &H201 OrElse m.WParam.ToInt32() = &H204) Then 'WM_PARENTNOTIFY with WM_LBUTTONDOWN or WM_RBUTTONDOWN
+        ElseIf m.Msg = ActiveXControlHelpers.WM_PARENTNOTIFY AndAlso _
+          (m.WParam.ToInt32() = ActiveXControlHelpers.WM_LBUTTONDOWN OrElse m.WParam.ToInt32() = ActiveXControlHelpers.WM_RBUTTONDOWN) Then
             'The UserControl will never raise the Focus Events if a Child Control Receives focus during a user initiated mouse click.
             'Therefore if We get a WM_PARENTNOTIFY and the UserControls Window Handle w
             If Not Me.ContainsFocus Then
                 MyBase.OnEnter(New EventArgs())
             End If
-        ElseIf m.Msg = &H2 Then 'WM_DESTROY
+        ElseIf m.Msg = ActiveXControlHelpers.WM_DESTROY Then
             ' Dispose destroys the window handle, which can bring WM_DESTROY back; the guard keeps
             ' Dispose from running twice.
             If Not IsDisposed AndAlso Not Disposing Then

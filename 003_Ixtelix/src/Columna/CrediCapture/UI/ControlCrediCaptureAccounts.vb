@@ -237,15 +237,12 @@ Public Class ControlCrediCaptureAccounts
     <System.Security.Permissions.SecurityPermission(System.Security.Permissions.SecurityAction.LinkDemand, Flags:=System.Security.Permissions.SecurityPermissionFlag.UnmanagedCode)> _
     Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
 
-        ' WM_SETFOCUS
-        If m.Msg = &H7 Then
+        If m.Msg = ActiveXControlHelpers.WM_SETFOCUS Then
             ' We received a SetFocus message so simulate the usercontrol's Got Focus event.
             Me.OnEnter(New EventArgs())
         Else
-            ' WM_PARENTNOTIFY
-            If m.Msg = &H210 Then
-                ' MouseDown or MBUTTONDOWN
-                If m.WParam.ToInt32() = &H201 OrElse m.WParam.ToInt32() = &H204 Then
+            If m.Msg = ActiveXControlHelpers.WM_PARENTNOTIFY Then
+                If m.WParam.ToInt32() = ActiveXControlHelpers.WM_LBUTTONDOWN OrElse m.WParam.ToInt32() = ActiveXControlHelpers.WM_RBUTTONDOWN Then
                     ' Enter is simulated only when focus is not already inside, so a click within
                     ' the control does not raise it again.
                     If Not (Me.ContainsFocus) Then
@@ -260,7 +257,7 @@ Public Class ControlCrediCaptureAccounts
         ' Handle WM_DESTROY messages by forcing the disposing of this usercontrol.
         ' This is required to allow the usercontrol to properly handle SetFocus messages after the underlying native window has been 
         ' destroyed.
-        If m.Msg = &H2 Then
+        If m.Msg = ActiveXControlHelpers.WM_DESTROY Then
             ' The guard keeps Dispose from being entered twice when WM_DESTROY arrives during or
             ' after disposal.
             If Not (Me.IsDisposed) AndAlso Not (Me.Disposing) Then

@@ -265,16 +265,16 @@ Public Class ControlOverTakeOptWithGroups
         'Need to handle WM_SETFOCUS.  This will be sent to the container if the focus was set to the control using the Form.ActiveControl property.
         'WM_ACTIVATE with a low-word of either WA_ACTIVE or WA_CLICKACTIVE will be sent by another control in the container if that control is clicked.
         Select Case m.Msg
-            Case &H7
+            Case ActiveXControlHelpers.WM_SETFOCUS
                 OnEnter(New EventArgs)
             ' WM_PARENTNOTIFY; a wParam of WM_LBUTTONDOWN or WM_RBUTTONDOWN means a child was
             ' clicked, which raises Enter only if focus was outside this control.
-            Case &H210
-                If (m.WParam.ToInt32 = &H201 OrElse m.WParam.ToInt32 = &H204) Then
+            Case ActiveXControlHelpers.WM_PARENTNOTIFY
+                If (m.WParam.ToInt32 = ActiveXControlHelpers.WM_LBUTTONDOWN OrElse m.WParam.ToInt32 = ActiveXControlHelpers.WM_RBUTTONDOWN) Then
                     If Not ContainsFocus() Then OnEnter(New EventArgs)
                 End If
             ' WM_DESTROY: disposes with the window, guarded so Dispose runs only once.
-            Case &H2
+            Case ActiveXControlHelpers.WM_DESTROY
                 If Not IsDisposed AndAlso Not Disposing Then Dispose()
         End Select
 

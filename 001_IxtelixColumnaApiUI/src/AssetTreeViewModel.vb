@@ -283,7 +283,7 @@ Public Class AssetTreeViewModel
             OnCancelDragAndDrop()
             Return
         End If
-        If TreeType = TreeType.Group AndAlso source.TvType = 0 AndAlso parentKey <> oldParentKey Then
+        If TreeType = TreeType.Group AndAlso source.TvType = TreeViewNodeType.Asset AndAlso parentKey <> oldParentKey Then
             OnCheckAndDeleteInv(source.Key, target.Key)
             OnUpdateDprctGrp(source.Key)
         End If

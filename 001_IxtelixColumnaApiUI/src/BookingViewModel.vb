@@ -258,7 +258,7 @@ Public Class BookingViewModel
     ''' An AccountingType of zero means no ledger was passed, so nothing happens.
     ''' </summary>
     Private Sub RestValue(accType As AccountingType)
-        If accType = 0 Then Return
+        If accType = AccountingType.None Then Return
 
         SetBusyState()
         Select Case accType
@@ -290,7 +290,7 @@ Public Class BookingViewModel
     ''' ledgers left empty.
     ''' </summary>
     Private Sub BookOne(accType As AccountingType)
-        If accType = 0 Then Return
+        If accType = AccountingType.None Then Return
 
         SetBusyState()
         Dim amount As Double

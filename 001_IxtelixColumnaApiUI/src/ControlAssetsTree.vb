@@ -38,7 +38,7 @@ Public Class ControlAssetsTree
             n.LoadNodes(False)
             Dim item = items.Add(n.Key, n.DisplayName)
             item.Tag = n
-            If n.TvType = 0 Then
+            If n.TvType = TreeViewNodeType.Asset Then
                 item.ForeColor = ControlAssetsTreeLegend.StatusColor(ConvertAssetStatus(n.PicIndex))
             Else
                 item.NodeFont = New Font(TreeView1.Font, FontStyle.Bold)
@@ -49,7 +49,7 @@ Public Class ControlAssetsTree
 
     Private Sub TreeView1_NodeMouseDoubleClick(sender As Object, e As TreeNodeMouseClickEventArgs) Handles TreeView1.NodeMouseDoubleClick
         Dim node As ITreeNode = e.Node.Tag
-        If node.TvType = 0 Then
+        If node.TvType = TreeViewNodeType.Asset Then
             OpenAsset(_app.Assets.FindByKey(node.Key))
         Else
             OpenGroup(_app.Groups.FindByKey(node.Key))

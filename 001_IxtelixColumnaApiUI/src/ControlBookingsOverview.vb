@@ -71,9 +71,9 @@ Public Class ControlBookingsOverview
                     For Each b As Booking In Bookings
                         ' BookingType 3 counts as a value change and every other type as
                         ' depreciation, so the split follows whatever ResetDataSource loaded.
-                        If Not (b.BookingType = 3) Then
+                        If Not (b.BookingType = BookingType.Wertveränderung) Then
                             wert1 = wert1 + b.Amount
-                        ElseIf b.BookingType = 3 Then
+                        ElseIf b.BookingType = BookingType.Wertveränderung Then
                             wert2 = wert2 + b.Amount
                         End If
 
@@ -206,7 +206,7 @@ Public Property Position() As Integer
         ' (index -1) the current data source stays as it is.
         If ComboBox5.SelectedIndex = 0 Then
             DataSource = New Bookings(App, From b In App.Bookings Where b.AssetKey = _
-                Asset.Key And Booking.ConvertEventType(b.EventType) = Type And (b.BookingType = 0 Or b.BookingType = 1 Or b.BookingType = 3 Or b.BookingType = 4))
+                Asset.Key And Booking.ConvertEventType(b.EventType) = Type And (b.BookingType = 0 Or b.BookingType = 1 Or b.BookingType = BookingType.Wertveränderung Or b.BookingType = BookingType.Löschung))
         ElseIf ComboBox5.SelectedIndex = 1 Then
             DataSource = New Bookings(App, From b In App.Bookings Where b.AssetKey = _
                 Asset.Key And Booking.ConvertEventType(b.EventType) = Type And (b.BookingType = 5))

@@ -9,8 +9,8 @@ Public Class ControlСustomFieldData
     Public Sub New()
         InitializeComponent()
         ' The type codes of CustomField.Type, named as CustomField.TypeAsString names them.
-        FillItems(ComboBox1, {New KeyValuePair(Of Object, String)(1, "String"), New KeyValuePair(Of Object, String)(2, "Integer"),
-                              New KeyValuePair(Of Object, String)(3, "Double"), New KeyValuePair(Of Object, String)(4, "Date")})
+        FillItems(ComboBox1, {New KeyValuePair(Of Object, String)(CInt(CustomFieldType.cftString), "String"), New KeyValuePair(Of Object, String)(CInt(CustomFieldType.cftInteger), "Integer"),
+                              New KeyValuePair(Of Object, String)(CInt(CustomFieldType.cftValuta), "Double"), New KeyValuePair(Of Object, String)(CInt(CustomFieldType.cftDate), "Date")})
     End Sub
 
     Public Property App As Application

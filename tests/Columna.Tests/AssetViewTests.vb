@@ -26,7 +26,7 @@ Public Class AssetViewTests
         _machines = NewGroup(_app, "Maschinen")
         Dim vehicles = NewGroup(_app, "Fahrzeuge")
         _lathes = NewNode(_app.Groups, "Drehbänke", _machines.Key)
-        For Each t In {4, 2, 1}
+        For Each t In {CustomFieldType.cftDate, CustomFieldType.cftInteger, CustomFieldType.cftString}
             Dim f = _app.CustomFields.AddNew()
             f.Name = {"", "Hersteller", "Leistung kW", "", "Prüfdatum"}(t)
             f.Type = t
@@ -53,7 +53,7 @@ Public Class AssetViewTests
         maker.InputValueString = "Maho"
         Assert.True(_app.CustomFieldValues.Save())
         NewBooking(BookingEventType.Fibu, 0, 1400, "Abschreibung 2023")
-        NewBooking(BookingEventType.Fibu, 3, 500, "Aufwertung")
+        NewBooking(BookingEventType.Fibu, BookingType.Wertveränderung, 500, "Aufwertung")
         NewBooking(BookingEventType.Kore, 0, 900, "Kalk. Abschreibung")
         _mill.AnbuHistKey = NewBooking(BookingEventType.Anbu, 1, 700, "Vor Übernahme Anbu").Key
         _mill.FibuHistKey = NewBooking(BookingEventType.Fibu, 1, 650, "Vor Übernahme Fibu").Key
@@ -63,7 +63,7 @@ Public Class AssetViewTests
             p.AssetId = _mill.Id
             p.Type = t
             p.Text = "Plan " & t.ToString()
-            p.State = 1
+            p.State = DepreciationPlanState.active
             p.DepreciationValue = 1000
         Next
         Assert.True(_app.DepreciationPlans.Save())

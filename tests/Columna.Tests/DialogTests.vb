@@ -322,7 +322,7 @@ Public Class DialogTests
             Answer(Sub() frm.ShowDialog(),
                    Click("cmdNew"),
                    Sub(f)
-                       Pick(f, "ComboBox1", 4)
+                       Pick(f, "ComboBox1", CInt(CustomFieldType.cftDate))
                        Fill("txtName", "Inspected", "cmdOk")(f)
                    End Sub,
                    Click("cmdClose"))

@@ -1630,8 +1630,7 @@ Public Class Application
     End Sub
 
     Public Function GetLanguageCode() As String
-        Dim lang As String = Registry.GetValue("HKEY_CURRENT_USER\SOFTWARE\IXTELIX\ANLAGE\Projekt", "Sprache", Nothing)
-        Return lang
+        Return Registry.GetValue("HKEY_CURRENT_USER\SOFTWARE\IXTELIX\ANLAGE\Projekt", "Sprache", Nothing)
     End Function
 
     Public Sub ResetContactTypesCollection()

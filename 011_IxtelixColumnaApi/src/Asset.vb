@@ -250,11 +250,6 @@ Public Class Asset
                 Not prop.Name.Equals("InventoryNrKey", StringComparison.CurrentCultureIgnoreCase) AndAlso
                 Not prop.Name.Equals("InventoryNumber", StringComparison.CurrentCultureIgnoreCase) AndAlso
                 Not prop.Name.Equals("InventoryNrMode", StringComparison.CurrentCultureIgnoreCase) Then
-                If prop.Name.Equals("ParentGroupKey", StringComparison.CurrentCultureIgnoreCase) OrElse prop.Name.Equals("ParentPlaceKey", StringComparison.CurrentCultureIgnoreCase) OrElse prop.Name.Equals("ParentOrgUnitKey", StringComparison.CurrentCultureIgnoreCase) Then
-                    Dim grpKey As String = ParentGroupKey
-                    Dim plcKey As String = ParentPlaceKey
-                    Dim orgKey As String = ParentOrgUnitKey
-                End If
                 Dim prop2 As System.Reflection.PropertyInfo = copyItem.GetType().GetProperty(prop.Name, flags)
                 If prop2 IsNot Nothing AndAlso prop2.CanWrite Then
                     prop2.SetValue(copyItem, prop.GetValue(orgItem))

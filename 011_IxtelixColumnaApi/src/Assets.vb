@@ -71,7 +71,6 @@ Public Class Assets
 
 
     Protected Overrides Sub RemoveItem(index As Integer)
-        Dim e As Asset = Me(index)
         MyBase.RemoveItem(index)
     End Sub
 

@@ -167,7 +167,6 @@ Public Class ContactType
   ''' description made only of whitespace is rejected.
   ''' </summary>
   Protected Overrides Function Validating() As Boolean
-    Dim ret As Boolean = True
     If String.IsNullOrWhiteSpace(Me.Description) Then
       Me.SetColumnError("Die Bezeichnung darf nicht leer sein", NameOf(ContactType.Description))
       Return False
@@ -178,7 +177,7 @@ Public Class ContactType
       Me.SetColumnError("Diese Bezeichnung wurde bereits verwendet. Bitte eine neue Bezeichnung eingeben", NameOf(ContactType.Description))
       Return False
     End If
-    Return ret
+    Return True
   End Function
   Protected Overrides Function DeleteReferenceData() As Boolean
     Return True

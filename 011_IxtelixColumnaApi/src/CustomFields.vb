@@ -147,8 +147,7 @@ Public Class CustomFields
 		' This Equals is the shared Object.Equals, so strings compare by value, ordinal and
 		' case-sensitive. Key reads as "" when missing, so a Nothing key matches no row. The
 		' first match in list order is returned.
-		Dim r = (From itm In Me Where Equals(itm.Key, key)).FirstOrDefault
-		Return r
+		Return (From itm In Me Where Equals(itm.Key, key)).FirstOrDefault
 	End Function
 
 	''' <inheritdoc/>
@@ -156,8 +155,7 @@ Public Class CustomFields
 		If Me.Count <= 0 Then Return Nothing
 		' Both integers are boxed and compared by value. There is no guard for 0 here, so an
 		' id of 0 can return a row whose Id is missing or 0.
-		Dim r = (From itm In Me Where Equals(itm.Id, id)).FirstOrDefault
-		Return r
+		Return (From itm In Me Where Equals(itm.Id, id)).FirstOrDefault
 	End Function
 
 	Private Shadows Sub Requery() Implements ICustomFields.Requery

@@ -124,9 +124,8 @@ Public Class FileAttachment : Inherits DataRowObject(Of Application) : Implement
     ''' There are no field rules. Earlier errors are cleared and validation always passes.
     ''' </summary>
     Protected Overrides Function Validating() As Boolean
-        Dim ok As Boolean = True
         ClearErrors()
-        Return ok
+        Return True
     End Function
 
 #End Region
@@ -176,8 +175,7 @@ Public Class FileAttachment : Inherits DataRowObject(Of Application) : Implement
         BeginEdit()
         ' The icon is Nothing when no associated application or icon is found, and Nothing is
         ' then stored as the icon.
-        Dim bmp = GetFileTypeBitmap(filePath)
-        FileTypeBitmap = bmp
+        FileTypeBitmap = GetFileTypeBitmap(filePath)
         EndEdit()
         Return True
     End Function
@@ -241,14 +239,12 @@ Public Class FileAttachment : Inherits DataRowObject(Of Application) : Implement
     ''' </summary>
     Private Shared Function ImageToBytes(ByVal img As System.Drawing.Image) As Byte()
         Dim converter As New System.Drawing.ImageConverter
-        Dim data As Byte() = CType(converter.ConvertTo(img, GetType(Byte())), Byte())
-        Return data
+        Return CType(converter.ConvertTo(img, GetType(Byte())), Byte())
     End Function
 
     Private Shared Function BytesToImage(ByVal byteArray As Byte()) As System.Drawing.Image
         Dim converter As New System.Drawing.ImageConverter
-        Dim img As System.Drawing.Image = CType(converter.ConvertFrom(byteArray), System.Drawing.Image)
-        Return img
+        Return CType(converter.ConvertFrom(byteArray), System.Drawing.Image)
     End Function
 
 #Region " IComparable "

@@ -64,8 +64,6 @@ Public Class Groups
 
 
     Protected Overrides Sub RemoveItem(ByVal index As Integer)
-        Dim item As Group = Items(index)
-
         MyBase.RemoveItem(index)
 
     End Sub

@@ -71,7 +71,7 @@ Public Class Location
 			' This matches assets by PlaceKey or SubPlaceKey. The Assets property filters on
 			' ParentPlaceKey instead, so an asset can make a location in use without appearing
 			' in its Assets list, and the reverse.
-			If (Manager.Assets.Cast(Of Asset)().Where(Function(itm) itm.PlaceKey = Key Or itm.SubPlaceKey = Key).Count > 0) Then
+			If (Manager.Assets.Where(Function(itm) itm.PlaceKey = Key Or itm.SubPlaceKey = Key).Count > 0) Then
 				Return True
 			Else
 				Return False
@@ -464,8 +464,6 @@ Public Class Locations
 	End Sub
 
 	Protected Overrides Sub RemoveItem(index As Integer)
-		Dim oldItem As Location = Nothing
-		oldItem = Me.Item(index)
 		MyBase.RemoveItem(index)
 	End Sub
 

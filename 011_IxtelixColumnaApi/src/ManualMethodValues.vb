@@ -76,11 +76,11 @@ Public Class ManualMethodValues
     End Sub
 
     Friend Sub New(ByVal manager As Columna.Api.Application, ByVal getList As System.Func(Of IEnumerable(Of ManualMethodValue)), ByVal sort As String, ByVal sourceList As ManualMethodValues)
-        MyBase.New(manager, getList, sort, CType(sourceList, Data.DataTableObject(Of ManualMethodValue)))
+        MyBase.New(manager, getList, sort, sourceList)
     End Sub
 
     Friend Sub New(ByVal manager As Columna.Api.Application, ByVal getList As System.Func(Of IEnumerable(Of ManualMethodValue)), ByVal sourceList As ManualMethodValues)
-        MyBase.New(manager, getList, "", CType(sourceList, Data.DataTableObject(Of ManualMethodValue)))
+        MyBase.New(manager, getList, "", sourceList)
     End Sub
 
     ''' <summary>

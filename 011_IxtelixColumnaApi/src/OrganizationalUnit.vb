@@ -78,7 +78,6 @@ Public Class OrganizationalUnits
     End Sub
 
     Protected Overrides Sub RemoveItem(ByVal index As Integer)
-        Dim orgUnit As OrganizationalUnit = Me(index)
         MyBase.RemoveItem(index)
     End Sub
 
@@ -110,11 +109,11 @@ Public Class OrganizationalUnits
     End Sub
 
     Friend Sub New(ByVal manager As Columna.Api.Application, ByVal getList As System.Func(Of IEnumerable(Of OrganizationalUnit)), ByVal sort As String, ByVal sourceList As OrganizationalUnits)
-        MyBase.New(manager, getList, sort, CType(sourceList, Data.DataTableObject(Of OrganizationalUnit)))
+        MyBase.New(manager, getList, sort, sourceList)
     End Sub
 
     Friend Sub New(ByVal manager As Columna.Api.Application, ByVal getList As System.Func(Of IEnumerable(Of OrganizationalUnit)), ByVal sourceList As OrganizationalUnits)
-        MyBase.New(manager, getList, "", CType(sourceList, Data.DataTableObject(Of OrganizationalUnit)))
+        MyBase.New(manager, getList, "", sourceList)
     End Sub
 
     Private ReadOnly Property IOrganizationalUnits_Item(ByVal index As Integer) As OrganizationalUnit Implements IOrganizationalUnits.Item
@@ -238,7 +237,7 @@ Public Class OrganizationalUnit
             ' Scans all assets on every call. A unit counts as used when it is either the
             ' asset's OrgUnitKey or its SubOrgUnitKey. The Assets relation matches on
             ' ParentOrgUnitKey instead, so the two can disagree.
-            If Manager.Assets.Cast(Of Asset).Where(Function(itm) itm.OrgUnitKey = Key Or itm.SubOrgUnitKey = Key).Count > 0 Then
+            If Manager.Assets.Where(Function(itm) itm.OrgUnitKey = Key Or itm.SubOrgUnitKey = Key).Count > 0 Then
                 Return True
             Else
                 Return False

@@ -95,24 +95,24 @@ Public Class DepreciationMethod
    Public Overloads Property PercentValueOrDuration As Double Implements IDepreciationMethod.PercentValueOrDuration
       Get
          If Me.MethodType = MethodType.Linear AndAlso Me.DepreciationType = Api.DepreciationType.Percent Then
-            Return CType(Me.PrctValOrDur * 100, Double)
+            Return Me.PrctValOrDur * 100
          ElseIf Me.MethodType = Api.MethodType.GeometrischDegressiv Then
-            Return CType(Me.PrctValOrDur * 100, Double)
+            Return Me.PrctValOrDur * 100
          End If
-         Return CType(Me.PrctValOrDur, Double)
+         Return Me.PrctValOrDur
       End Get
       Set(value As Double)
          ' The scaling depends on MethodType and DepreciationType at the moment of the call, so
          ' set those first. Changing them afterwards reinterprets the stored number: a stored
          ' 0.2 that read as 20 would then read as 0.2.
          If Me.MethodType = MethodType.Linear AndAlso Me.DepreciationType = Api.DepreciationType.Percent Then
-            Me.PrctValOrDur = CType(value / 100, Double)
+            Me.PrctValOrDur = value / 100
             Return
          ElseIf Me.MethodType = Api.MethodType.GeometrischDegressiv Then
-            Me.PrctValOrDur = CType(value / 100, Double)
+            Me.PrctValOrDur = value / 100
             Return
          End If
-         Me.PrctValOrDur = CType(value, Double)
+         Me.PrctValOrDur = value
       End Set
    End Property
 

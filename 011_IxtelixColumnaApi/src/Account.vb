@@ -41,11 +41,11 @@ Public Class Account
         Dim result = True
         ' These two settings must be made before any GetLabel call below, which reads them.
         ' The third GetLabel argument is the text used when no translation is found.
-        Ixtelix.TextTranslation.GetLabelsMessages.ProductNumber = 25
+        Ixtelix.TextTranslation.GetLabelsMessages.ProductNumber = Ixtelix.Ces.Api.Products.Columna
         Ixtelix.TextTranslation.GetLabelsMessages.FileNameSuffix = ""
 
         'Fibu-Typ
-        If AccountingType = 0 Then
+        If AccountingType = AccountingType.None Then
             SetColumnError(Ixtelix.TextTranslation.GetLabelsMessages.GetLabel(232, 8, "Bitte wählen Sie einen gültigen Fibu-Typ aus!"), "AccountingType")
             result = False
         End If
@@ -63,20 +63,20 @@ Public Class Account
         End If
 
         'Konto-Typ
-        If Me.Type = 0 Then
+        If Me.Type = AccountTypes.None Then
             result = False
             SetColumnError(Ixtelix.TextTranslation.GetLabelsMessages.GetLabel(232, 3, "Bitte wählen Sie einen Kontentyp aus!"), "Type")
         End If
 
         'Konto-Subtyp
         If Me.Type = AccountTypes.CostCenter Then
-            If Me.SubType = 0 Then
+            If Me.SubType = AccountSubTypes.None Then
                 result = False
                 SetColumnError(Ixtelix.TextTranslation.GetLabelsMessages.GetLabel(232, 4, "Bitte wählen Sie noch Haupt-, Hilfs- oder ") & _
                                Ixtelix.TextTranslation.GetLabelsMessages.GetLabel(232, 5, "Vorkostenstelle aus!"), "SubType")
             End If
         ElseIf Me.Type = AccountTypes.CostType Then
-            If Me.SubType = 0 Then
+            If Me.SubType = AccountSubTypes.None Then
                 result = False
                 SetColumnError(Ixtelix.TextTranslation.GetLabelsMessages.GetLabel(232, 6, "Bitte wählen Sie noch Aufwand oder Ertrag ") & _
                                Ixtelix.TextTranslation.GetLabelsMessages.GetLabel(232, 7, "aus!"), "SubType")

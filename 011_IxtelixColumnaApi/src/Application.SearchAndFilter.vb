@@ -229,7 +229,7 @@ Public Class SearchAndFilterHelper
         If resultItem Is Nothing Then Return Nothing
         Dim reqNode As ITreeNode
         Select Case resultItem.TvType
-            Case 0
+            Case AssetType.Asset
                 ' For TvType 0, the hit hangs either directly under a subgroup or group, or one
                 ' level deeper under the node whose key is ParentKey. The sub-group path is tried
                 ' first.
@@ -450,7 +450,7 @@ Public Class SearchAndFilterHelper
             If _groupFilterItems Is Nothing Then
                 ' Loaded once on first read and cached. UpdateFilterItems drops the cache so the
                 ' next read queries again.
-                _groupFilterItems = LoadFilterItems(New ObservableCollection(Of FilterItem), Client.Key, 1)
+                _groupFilterItems = LoadFilterItems(New ObservableCollection(Of FilterItem), Client.Key, CInt(TreeType.Group))
             End If
             Return _groupFilterItems
         End Get
@@ -521,7 +521,7 @@ Public Class SearchAndFilterHelper
     Public ReadOnly Property LocationFilterItems As ObservableCollection(Of FilterItem)
         Get
             If _locationFilterItems Is Nothing Then
-                _locationFilterItems = LoadFilterItems(New ObservableCollection(Of FilterItem), Client.Key, 2)
+                _locationFilterItems = LoadFilterItems(New ObservableCollection(Of FilterItem), Client.Key, CInt(TreeType.Location))
             End If
             Return _locationFilterItems
         End Get
@@ -586,7 +586,7 @@ Public Class SearchAndFilterHelper
     Public ReadOnly Property OrgUnitFilterItems As ObservableCollection(Of FilterItem)
         Get
             If _orgUnitFilterItems Is Nothing Then
-                _orgUnitFilterItems = LoadFilterItems(New ObservableCollection(Of FilterItem), Client.Key, 3)
+                _orgUnitFilterItems = LoadFilterItems(New ObservableCollection(Of FilterItem), Client.Key, CInt(TreeType.OrgUnit))
             End If
             Return _orgUnitFilterItems
         End Get
@@ -655,13 +655,13 @@ Public Class SearchAndFilterHelper
         Select Case TreeTypeFilter
             Case TreeType.Group
                 subGroupList.Clear()
-                LoadFilterItems(subGroupList, SelGroupFilter?.Key, 1)
+                LoadFilterItems(subGroupList, SelGroupFilter?.Key, CInt(TreeType.Group))
             Case TreeType.Location
                 subLocationList.Clear()
-                LoadFilterItems(subLocationList, SelLocationFilter?.Key, 2)
+                LoadFilterItems(subLocationList, SelLocationFilter?.Key, CInt(TreeType.Location))
             Case TreeType.OrgUnit
                 subOrgUnitList.Clear()
-                LoadFilterItems(subOrgUnitList, SelOrgUnitFilter?.Key, 3)
+                LoadFilterItems(subOrgUnitList, SelOrgUnitFilter?.Key, CInt(TreeType.OrgUnit))
         End Select
     End Sub
 

@@ -64,7 +64,7 @@ Public Class Assets
         ' Only items flagged as new get Type set to 0; items that are already stored keep
         ' their loaded Type when inserted.
         If item.IsNew Then
-            item.Type = 0
+            item.Type = AssetType.Asset
         End If
         MyBase.InsertItem(index, item)
     End Sub

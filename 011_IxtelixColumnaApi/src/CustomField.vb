@@ -87,13 +87,13 @@ Public Class CustomField
 			' Maps the stored type code to a display name. Codes outside 1 to 4, including the
 			' 0 read for a missing value, give an empty string.
 			Select Case Type
-				Case 1
+				Case CustomFieldType.cftString
 					Return "String"
-				Case 2
+				Case CustomFieldType.cftInteger
 					Return "Integer"
-				Case 3
+				Case CustomFieldType.cftValuta
 					Return "Double"
-				Case 4
+				Case CustomFieldType.cftDate
 					Return "Date"
 				Case Else
 					Return ""
@@ -108,9 +108,9 @@ Public Class CustomField
 			' limits. Type 1, 0 or any other code gives an empty string. With no stored
 			' limits, a type 3 field shows "0" here and "1000000000" in InputUpper. Both are
 			' formatted with the current culture.
-			If Type = 2 Or Type = 3 Then
+			If Type = CustomFieldType.cftInteger Or Type = CustomFieldType.cftValuta Then
 				Return InputLoverLimit.ToString()
-			ElseIf Type = 4 Then
+			ElseIf Type = CustomFieldType.cftDate Then
 				Return DateInputLowerLimit.ToShortDateString()
 			Else
 				Return ""
@@ -123,9 +123,9 @@ Public Class CustomField
 		Get
 			' Uses the same type checks as InputLower. Keep the two in step so a field never
 			' shows only one bound.
-			If Type = 2 Or Type = 3 Then
+			If Type = CustomFieldType.cftInteger Or Type = CustomFieldType.cftValuta Then
 				Return InputUpperLimit.ToString()
-			ElseIf Type = 4 Then
+			ElseIf Type = CustomFieldType.cftDate Then
 				Return DateInputUpperLimit.ToShortDateString()
 			Else
 				Return ""

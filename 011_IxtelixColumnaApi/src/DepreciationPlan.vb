@@ -25,7 +25,7 @@ Public Class DepreciationPlan
 	''' </summary>
 	Public ReadOnly Property StateAsString As String
 		Get
-			If State = 1 Then Return "+" Else Return "-"
+			If State = DepreciationPlanState.active Then Return "+" Else Return "-"
 		End Get
 	End Property
 

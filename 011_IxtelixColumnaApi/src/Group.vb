@@ -258,7 +258,7 @@ Public Class Group
     Public Property Type As Integer Implements IGroup.Type
         Get
             ' Defaults to 1, the same value Groups.InsertItem assigns to new groups.
-            Return GetRowValue(Of Integer)(NameOf(Type), 1)
+            Return GetRowValue(Of Integer)(NameOf(Type), AssetType.Group)
         End Get
         Set(ByVal Value As Integer)
             SetRowValue(NameOf(Type), Value)

@@ -55,7 +55,7 @@ Public Class Groups
         ' New groups always start with Type 1 and SubType 0, which replaces any values the
         ' caller set. Loaded groups keep their stored values.
         If item.IsNew Then
-            item.Type = 1
+            item.Type = AssetType.Group
             item.SubType = 0
         End If
         MyBase.InsertItem(index, item)

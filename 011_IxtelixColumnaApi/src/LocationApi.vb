@@ -457,7 +457,7 @@ Public Class Locations
 	''' </summary>
 	Protected Overrides Sub InsertItem(index As Integer, item As Location)
 		If item.IsNew Then
-			item.Type = 2
+			item.Type = AssetType.Place
 			item.SubType = 0
 		End If
 		MyBase.InsertItem(index, item)

@@ -198,13 +198,13 @@ Public Class TreeNode
     Property SortNr As Integer Implements ITreeNode.SortNr
         Get
             Select Case TvType
-                Case 1
+                Case AssetType.Group
                     Return GrpOrder1
-                Case 2
+                Case AssetType.Place
                     Return LocOrder2
-                Case 3
+                Case AssetType.OrgUnit
                     Return OrgOrder3
-                Case 0
+                Case AssetType.Asset
                     Select Case Client.TreeType
                         Case TreeType.Group
                             Return GrpOrder1
@@ -220,13 +220,13 @@ Public Class TreeNode
         End Get
         Set
             Select Case TvType
-                Case 1
+                Case AssetType.Group
                     GrpOrder1 = Value
-                Case 2
+                Case AssetType.Place
                     LocOrder2 = Value
-                Case 3
+                Case AssetType.OrgUnit
                     OrgOrder3 = Value
-                Case 0
+                Case AssetType.Asset
                     Select Case Client.TreeType
                         Case TreeType.Group
                             GrpOrder1 = Value
@@ -286,12 +286,12 @@ Public Class TreeNode
                 Case TreeSortValue.Manually
                     Return SortNr
                 Case TreeSortValue.AssetStatus
-                    If Me.TvType = 0 Then
+                    If Me.TvType = AssetType.Asset Then
                         Return Utilities.ConvertAssetStatus(PicIndex)
                     End If
                     Return DisplayName
                 Case TreeSortValue.InventoryNr
-                    If Me.TvType = 0 Then
+                    If Me.TvType = AssetType.Asset Then
                         Return Me.InventoryNumber
                     End If
                     Return DisplayName
@@ -459,10 +459,10 @@ Public Class TreeNode
     Private Function DefineNodeType() As NodeType
         If ParentNode Is Nothing Then Return NodeType.Asset
         Select Case TvType
-            Case 0 : Return If(ParentNode.NodeType <> NodeType.Asset, NodeType.Asset, NodeType.SubAsset)
-            Case 1 : Return If(ParentNode.NodeType = NodeType.Client, NodeType.Group, NodeType.SubGroup)
-            Case 2 : Return If(ParentNode.NodeType = NodeType.Client, NodeType.Location, NodeType.SubLocation)
-            Case 3 : Return If(ParentNode.NodeType = NodeType.Client, NodeType.OrgUnit, NodeType.SubOrgUnit)
+            Case AssetType.Asset : Return If(ParentNode.NodeType <> NodeType.Asset, NodeType.Asset, NodeType.SubAsset)
+            Case AssetType.Group : Return If(ParentNode.NodeType = NodeType.Client, NodeType.Group, NodeType.SubGroup)
+            Case AssetType.Place : Return If(ParentNode.NodeType = NodeType.Client, NodeType.Location, NodeType.SubLocation)
+            Case AssetType.OrgUnit : Return If(ParentNode.NodeType = NodeType.Client, NodeType.OrgUnit, NodeType.SubOrgUnit)
         End Select
         Return NodeType.Asset
     End Function
@@ -483,7 +483,7 @@ Public Class TreeNode
     ''' </summary>
     Public Function SaveNode() As Boolean Implements ITreeNode.SaveNode
         Select Case Me.TvType
-            Case 0
+            Case AssetType.Asset
                 Dim asset = Client.Manager.Assets.Where(Function(itm) String.Equals(itm.Key, Me.Key)).FirstOrDefault
                 If Not asset Is Nothing Then
                     asset.Name = Me.DisplayName
@@ -495,7 +495,7 @@ Public Class TreeNode
                     asset.InventoryNumber = Me.InventoryNumber
                     Return asset.Save(False)
                 End If
-            Case 1
+            Case AssetType.Group
                 Dim group = Client.Manager.Groups.Where(Function(itm) String.Equals(itm.Key, Me.Key)).FirstOrDefault
                 If Not group Is Nothing Then
                     group.Name = Me.DisplayName
@@ -513,7 +513,7 @@ Public Class TreeNode
                         Return False
                     End If
                 End If
-            Case 2
+            Case AssetType.Place
                 Dim place = Client.Manager.Locations.Where(Function(itm) String.Equals(itm.Key, Me.Key)).FirstOrDefault
                 If Not place Is Nothing Then
                     place.Name = Me.DisplayName
@@ -524,7 +524,7 @@ Public Class TreeNode
                     place.Order3 = Me.OrgOrder3
                     Return place.Save(False)
                 End If
-            Case 3
+            Case AssetType.OrgUnit
                 Dim orgUnit = Client.Manager.OrganizationalUnits.Where(Function(itm) String.Equals(itm.Key, Me.Key)).FirstOrDefault
                 If Not orgUnit Is Nothing Then
                     orgUnit.Name = Me.DisplayName
@@ -550,7 +550,7 @@ Public Class TreeNode
         Dim place As Location
         Dim orgUnit As OrganizationalUnit
         Select Case Me.TvType
-            Case 0
+            Case AssetType.Asset
                 asset = Client.Manager.Assets.Where(Function(itm) String.Equals(itm.Key, Me.Key)).FirstOrDefault
                 If asset IsNot Nothing AndAlso asset.IsNew Then
                     asset.Cancel()
@@ -570,7 +570,7 @@ Public Class TreeNode
                 End If
                 Exit Sub
 
-            Case 1
+            Case AssetType.Group
                 group = Client.Manager.Groups.Where(Function(itm) String.Equals(itm.Key, Me.Key)).FirstOrDefault
                 If group IsNot Nothing AndAlso group.IsNew Then
                     group.Cancel()
@@ -586,7 +586,7 @@ Public Class TreeNode
                     End If
                 End If
 
-            Case 2
+            Case AssetType.Place
                 place = Client.Manager.Locations.Where(Function(itm) String.Equals(itm.Key, Me.Key)).FirstOrDefault
                 If place IsNot Nothing AndAlso place.IsNew Then
                     place.Cancel()
@@ -601,7 +601,7 @@ Public Class TreeNode
                         Me.OrgOrder3 = place.Order3
                     End If
                 End If
-            Case 3
+            Case AssetType.OrgUnit
                 orgUnit = Client.Manager.OrganizationalUnits.Where(Function(itm) String.Equals(itm.Key, Me.Key)).FirstOrDefault
                 If orgUnit IsNot Nothing AndAlso orgUnit.IsNew Then
                     orgUnit.Cancel()
@@ -626,11 +626,11 @@ Public Class TreeNode
     ''' </summary>
     Public Function GetMaxSortNr() As Integer Implements ITreeNode.GetMaxSortNr
         Select Case TvType
-            Case 1
+            Case AssetType.Group
                 Return TreeType.Group.GetMaxOrder
-            Case 2
+            Case AssetType.Place
                 Return TreeType.Location.GetMaxOrder
-            Case 3
+            Case AssetType.OrgUnit
                 Return TreeType.OrgUnit.GetMaxOrder
         End Select
         Return Client.TreeType.GetMaxOrder

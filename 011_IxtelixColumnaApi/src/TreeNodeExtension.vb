@@ -123,7 +123,7 @@ Public Module TreeNodeExtension
         If item.Nodes Is Nothing Then Return Nothing
         If lastGrp Then
             'collect all items without assets
-            Return item.Nodes.Where(Function(itm) itm.TvType <> NodeType.Asset).OrderBy(Function(itm) itm.SortNr).ThenBy(Function(itm) itm.Id).ToList
+            Return item.Nodes.Where(Function(itm) itm.TvType <> AssetType.Asset).OrderBy(Function(itm) itm.SortNr).ThenBy(Function(itm) itm.Id).ToList
         Else
             Return item.Nodes.ToList
         End If
@@ -296,7 +296,7 @@ Public Module TreeNodeExtension
     <Runtime.CompilerServices.Extension>
     Public Function DropOnto(sourceNode As TreeNode, destinationNode As TreeNode, Client As Client) As String
         If Not sourceNode.CanDragAndDrop(destinationNode) Then Return Nothing
-        Dim intoGroup = destinationNode.TvType = 1 AndAlso sourceNode.TvType = 0
+        Dim intoGroup = destinationNode.TvType = AssetType.Group AndAlso sourceNode.TvType = AssetType.Asset
         Dim parentKey = sourceNode.ParentNode.Key
         If sourceNode.SameParent(destinationNode) AndAlso Not intoGroup Then
             sourceNode.InsertAtSpecificPosition(destinationNode, Client)
@@ -307,7 +307,7 @@ Public Module TreeNodeExtension
                 Dim top = destinationNode.ParentNode Is Client
                 grouping = If(top, parentKey, destinationNode.ParentNode.Key)
                 subGrouping = If(top, "", parentKey)
-            ElseIf sourceNode.TvType = 0 Then
+            ElseIf sourceNode.TvType = AssetType.Asset Then
                 grouping = {destinationNode.GroupKey, destinationNode.PlaceKey, destinationNode.OrgUnitKey}(Client.TreeType - 1)
                 subGrouping = {destinationNode.SubGroupKey, destinationNode.SubPlaceKey, destinationNode.SubOrgUnitKey}(Client.TreeType - 1)
             Else
@@ -316,7 +316,7 @@ Public Module TreeNodeExtension
                 subGrouping = sourceNode.Key
             End If
             sourceNode.UpdateParentKey(parentKey, Client.TreeType)
-            If sourceNode.TvType = 0 Then sourceNode.UpdateGrouping(grouping, subGrouping, Client.TreeType)
+            If sourceNode.TvType = AssetType.Asset Then sourceNode.UpdateGrouping(grouping, subGrouping, Client.TreeType)
             If Not intoGroup Then sourceNode.InsertAtSpecificPosition(destinationNode, Client)
             UpdateChildrenGrouping(sourceNode, grouping, subGrouping, Client.TreeType)
         End If
@@ -328,7 +328,7 @@ Public Module TreeNodeExtension
     Private Sub UpdateChildrenGrouping(node As ITreeNode, Grouping As String, SubGrouping As String, TreeType As TreeType)
         node.LoadNodes(False)
         For Each child As TreeNode In node.Nodes
-            If child.TvType = 0 Then child.UpdateGrouping(Grouping, SubGrouping, TreeType)
+            If child.TvType = AssetType.Asset Then child.UpdateGrouping(Grouping, SubGrouping, TreeType)
             UpdateChildrenGrouping(child, Grouping, SubGrouping, TreeType)
         Next
     End Sub
@@ -426,10 +426,10 @@ Public Module TreeNodeExtension
         End If
 
         If newPbAssetSortNr <> -1 Then
-            Dim OneNodeOfSortNrMinusOne = OneNodeList.Where(Function(itm) itm.TvType = NodeType.Asset AndAlso itm.SortNr = newPbAssetSortNr - 1).FirstOrDefault
+            Dim OneNodeOfSortNrMinusOne = OneNodeList.Where(Function(itm) itm.TvType = AssetType.Asset AndAlso itm.SortNr = newPbAssetSortNr - 1).FirstOrDefault
             ' The asset that still has SortNr 0 is the one being placed. It is given the requested
             ' number and then moved in the list to just after the asset numbered one lower.
-            Dim AssetToMove = OneNodeList.Where(Function(itm) itm.TvType = NodeType.Asset AndAlso itm.SortNr = 0).FirstOrDefault
+            Dim AssetToMove = OneNodeList.Where(Function(itm) itm.TvType = AssetType.Asset AndAlso itm.SortNr = 0).FirstOrDefault
             If AssetToMove IsNot Nothing Then AssetToMove.SortNr = newPbAssetSortNr
             If OneNodeOfSortNrMinusOne IsNot Nothing Then
                 ' Removal comes before insertion so that IndexOf in InsertAfterNode is computed on

@@ -69,7 +69,7 @@ Friend Module TreeNodeHelper
                 Dim node As TreeNode
                 ' Type 0 rows also use columns 13 to 18, 21 and 22. Type 1 rows use columns 19
                 ' and 20. Other rows use only columns 0 to 12.
-                If tvType = 0 Then
+                If tvType = AssetType.Asset Then
                     Dim grpKey As String = If(IsDBNull(row(13)), String.Empty, CStr(row(13)))
                     Dim sGrpKey As String = If(IsDBNull(row(14)), String.Empty, CStr(row(14)))
                     Dim locKey As String = If(IsDBNull(row(15)), String.Empty, CStr(row(15)))
@@ -79,7 +79,7 @@ Friend Module TreeNodeHelper
                     Dim invNr As String = If(IsDBNull(row(21)), String.Empty, CStr(row(21)))
                     Dim attachCount As Integer = CInt(row(22))
                     node = New TreeNode(client, key, id, tvType, parentNode, name, eImgIndex, isExpanded, order1, order2, order3, childrenCount, parentGroupKey, parentPlaceKey, parentOrgUnitKey, invNr, attachCount, grpKey, sGrpKey, locKey, sLocKey, ouKey, sOUKey)
-                ElseIf tvType = 1 Then
+                ElseIf tvType = AssetType.Group Then
                     Dim deprctPlanCount As Integer = CInt(row(19))
                     Dim invFieldCount As Integer = CInt(row(20))
                     node = New TreeNode(client, key, id, tvType, parentNode, name, eImgIndex, isExpanded, order1, order2, order3, childrenCount, parentGroupKey, parentPlaceKey, parentOrgUnitKey, deprctPlanCount, invFieldCount)

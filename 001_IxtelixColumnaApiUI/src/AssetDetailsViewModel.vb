@@ -215,10 +215,12 @@ Public Class AssetDetailsViewModel
                 LoadCboItems()
                 ' Both assignments after Then are conditional: an empty PlaceKey also resets the
                 ' sub-location index to 0.
-                If String.IsNullOrWhiteSpace(Me.Asset.PlaceKey) Then SelLocIndx = 0 : SelSubLocIndx = 0
-                If String.IsNullOrWhiteSpace(Me.Asset.SubPlaceKey) Then SelSubLocIndx = 0
-                If String.IsNullOrWhiteSpace(Me.Asset.OrgUnitKey) Then SelOrgUnitIndx = 0 : SelSubOrgUnitIndx = 0
-                If String.IsNullOrWhiteSpace(Me.Asset.SubOrgUnitKey) Then SelSubOrgUnitIndx = 0
+                If Not (Me.Asset Is Nothing) Then
+                    If String.IsNullOrWhiteSpace(Me.Asset.PlaceKey) Then SelLocIndx = 0 : SelSubLocIndx = 0
+                    If String.IsNullOrWhiteSpace(Me.Asset.SubPlaceKey) Then SelSubLocIndx = 0
+                    If String.IsNullOrWhiteSpace(Me.Asset.OrgUnitKey) Then SelOrgUnitIndx = 0 : SelSubOrgUnitIndx = 0
+                    If String.IsNullOrWhiteSpace(Me.Asset.SubOrgUnitKey) Then SelSubOrgUnitIndx = 0
+                End If
         End Select
 
         RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(propertyName))

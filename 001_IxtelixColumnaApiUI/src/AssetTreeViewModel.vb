@@ -200,7 +200,9 @@ Public Class AssetTreeViewModel
                 ' When noCallPB is clear, the asset window is left to the host through
                 ' AssetClick, and any open node window is closed first.
                 If noCallPB Then
-                    OpenAssetDetails(TryCast(SelNode, Api.Asset))
+                    OpenAssetDetails((From itm As Asset In App.Assets
+                                      Where Object.Equals(itm.Key, SelNode.Key)
+                                      ).FirstOrDefault)
                 Else
                     If NodeDetWin IsNot Nothing Then NodeDetWin.Close()
                     OnAssetClick()
@@ -262,8 +264,8 @@ Public Class AssetTreeViewModel
             ' created, copied or removed is reflected.
             parentNode.LoadNodes(True)
             SelNode = SearchInExpandedTree(parentNode, nodeKey)
-            UIHelper.RemoveWaitCursor
         End If
+        UIHelper.RemoveWaitCursor
     End Sub
 
     ''' <summary>
@@ -673,7 +675,10 @@ Public Class AssetTreeViewModel
         Dim foundAsset As Asset = (From itm As Asset In App.Assets
                                    Where Object.Equals(itm.Key, node.Key)
                                    ).FirstOrDefault
-        If foundAsset Is Nothing Then Return
+        If foundAsset Is Nothing Then
+            UIHelper.RemoveWaitCursor
+            Return
+        End If
         Dim copiedAsset = foundAsset.Copy
         Dim pbAssetKey = copiedAsset.Key
         Dim pbAssPrentGrpKey = copiedAsset.ParentGroupKey
@@ -839,6 +844,7 @@ Public Class AssetTreeViewModel
     Private Sub MenuAddAsset()
         If SelNode Is Nothing Then Return
         If noCallPB Then
+            If SelNode.NodeType <> NodeType.Asset AndAlso SelNode.NodeType <> NodeType.Group AndAlso SelNode.NodeType <> NodeType.SubGroup Then Return
             UIHelper.SetWaitCursor
             Dim newAsset As Asset = App.Assets.AddNew()
             Dim parentNode As ITreeNode = Nothing
@@ -919,6 +925,7 @@ Public Class AssetTreeViewModel
         ' Sub-assets can only be added in the product tree view type.
         If SelNode.TvType <> TreeViewType.Product Then Return
         If noCallPB Then
+            If SelNode.NodeType <> NodeType.Asset AndAlso SelNode.NodeType <> NodeType.SubAsset Then Return
             UIHelper.SetWaitCursor
             Dim parentNode As ITreeNode = Nothing
             Dim newSubAsset As Asset = App.Assets.AddNew()

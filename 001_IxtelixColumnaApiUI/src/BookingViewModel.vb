@@ -269,6 +269,7 @@ Public Class BookingViewModel
                 ' Negating the residual value books it down to exactly zero. For example, a
                 ' residual of 1500 gives an amount of -1500.
                 NewBookingAnbu = Asset.AnbuResidualValue * -1
+                NoAnbuCopy = False
             Case AccountingType.Fibu
                 NewBookingFibu = Asset.FibuResidualValue * -1
             Case AccountingType.Kore

@@ -68,6 +68,10 @@ Public Class ViewModelTests
         vm.RestValueCommand.Execute(AccountingType.Anbu)
         Assert.Equal(-400, vm.NewBookingAnbu)
         Assert.Equal(-100, vm.NewBookingKore)
+        ' Asked again while the amount already stands there, the next Anbu entry is copied still.
+        vm.RestValueCommand.Execute(AccountingType.Anbu)
+        vm.NewBookingAnbu = -50
+        Assert.Equal(-50, vm.NewBookingKore)
         vm.CleanBookingFieldsCommand.Execute(Nothing)
         Assert.Equal(0, vm.NewBookingFibu)
         app.Dispose()

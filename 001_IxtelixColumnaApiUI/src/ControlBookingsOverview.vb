@@ -32,9 +32,14 @@ Public Class ControlBookingsOverview
             If Not Object.Equals(_asset, value) Then
                 _asset = value
                 TextBox20.Text = _asset.PurchasePrice
-                ' This fires RadioButton4_CheckedChanged only if the button was not already
-                ' checked, which sets Type to "F" and reloads the bookings.
-                RadioButton4.Checked = True
+                ' Checking the button fires RadioButton4_CheckedChanged, which sets Type to "F"
+                ' and reloads the bookings; when it is already checked, that is done here.
+                If RadioButton4.Checked Then
+                    Type = "F"
+                    ResetDataSource()
+                Else
+                    RadioButton4.Checked = True
+                End If
             End If
         End Set
     End Property
@@ -163,6 +168,10 @@ Public Property Position() As Integer
 
     Protected Overridable Sub OnPositionChanged()
         RaiseEvent PositionChanged(Me, EventArgs.Empty)
+    End Sub
+
+    Private Sub BookingsBindingSource_PositionChanged(sender As Object, e As EventArgs) Handles BookingsBindingSource.PositionChanged
+        OnPositionChanged()
     End Sub
 
     Public Event PositionChanged As EventHandler

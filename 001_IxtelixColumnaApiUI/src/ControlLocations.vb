@@ -222,6 +222,10 @@ AttributeProvider(GetType(IListSource)), RefreshProperties(RefreshProperties.Rep
     Protected Overridable Sub OnPositionChanged()
         RaiseEvent PositionChanged(Me, EventArgs.Empty)
     End Sub
+
+    Private Sub LocationsBindingSource_PositionChanged(sender As Object, e As EventArgs) Handles LocationsBindingSource.PositionChanged
+        OnPositionChanged()
+    End Sub
     Public Event PositionChanged As EventHandler
 
 #End Region
@@ -254,6 +258,7 @@ AttributeProvider(GetType(IListSource)), RefreshProperties(RefreshProperties.Rep
     End Sub
 
     Private Sub cmdNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdNew.Click
+        If Locations Is Nothing Then Exit Sub
         NewLocation(Locations)
     End Sub
     Private Sub cmdEdit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdEdit.Click
@@ -326,11 +331,6 @@ AttributeProvider(GetType(IListSource)), RefreshProperties(RefreshProperties.Rep
             ' The return of message 502 is treated as a dialog result. Only vbYes leads to
             ' removal, and each removal is followed at once by a Save.
             Dim result As Integer = CInt(GetLabelsMessages.GetMsg(502, Nothing))
-            If result = vbYes Then
-                locationsParam.Remove(currentLocParam)
-                locationsParam.Save(False)
-            End If
-
             If result = vbNo Then
                 Exit Sub
             End If

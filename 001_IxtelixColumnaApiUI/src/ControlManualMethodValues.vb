@@ -323,9 +323,8 @@ Public Class ControlManualMethodValues
 
 
     ''' <summary>
-    ''' Checks only editable amount cells. Empty and negative entries are rejected, then the column
-    ''' total is checked. Text that is not a number makes CDbl or Convert throw, and the exception
-    ''' leaves the handler.
+    ''' Checks only editable amount cells. Empty, non-numeric and negative entries are rejected,
+    ''' then the column total is checked.
     ''' </summary>
     Private Sub dgvManualMethodValues_CellValidating(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellValidatingEventArgs) Handles dgvManualMethodValues.CellValidating
         Try
@@ -339,7 +338,13 @@ Public Class ControlManualMethodValues
                         e.Cancel = True
                         Exit Sub
                     End If
-                    If CDbl(ValCell.EditedFormattedValue) < 0 Then
+                    Dim enteredValue As Double
+                    If Not Double.TryParse(Convert.ToString(ValCell.EditedFormattedValue), enteredValue) Then
+                        MessageBox.Show(lblError, lblError, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                        e.Cancel = True
+                        Exit Sub
+                    End If
+                    If enteredValue < 0 Then
                         MessageBox.Show(GetLabelsMessages.GetLabel(230, 10, "Eingabe von Minuswerten ist nicht erlaubt") _
                         , lblError, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                         e.Cancel = True

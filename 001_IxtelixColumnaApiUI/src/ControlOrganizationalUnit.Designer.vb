@@ -51,6 +51,7 @@ Partial Class ControlOrganizationalUnit
         '
         'lblKst
         '
+        Me.lblKst.AutoSize = True
         Me.lblKst.Location = New System.Drawing.Point(3, 52)
         Me.lblKst.Name = "lblKst"
         Me.lblKst.Size = New System.Drawing.Size(39, 13)

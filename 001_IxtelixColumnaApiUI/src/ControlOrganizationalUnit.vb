@@ -25,7 +25,7 @@ Public Class ControlOrganizationalUnit
     <System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Hidden)>
     Public Property CurrentOrganizationalUnit() As OrganizationalUnit
         Get
-            Return OrganizationalUnitBindingSource.DataSource
+            Return TryCast(OrganizationalUnitBindingSource.DataSource, OrganizationalUnit)
         End Get
         Set(ByVal value As OrganizationalUnit)
             If value Is Nothing Then

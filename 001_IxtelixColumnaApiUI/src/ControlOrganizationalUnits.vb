@@ -162,6 +162,10 @@ Public Class ControlOrganizationalUnits
     Protected Overridable Sub OnPositionChanged()
         RaiseEvent PositionChanged(Me, EventArgs.Empty)
     End Sub
+
+    Private Sub OrganizationalUnitsBindingSource_PositionChanged(sender As Object, e As EventArgs) Handles OrganizationalUnitsBindingSource.PositionChanged
+        OnPositionChanged()
+    End Sub
     ''' <summary>
     ''' Event raised when the position changes.
     ''' </summary>
@@ -298,6 +302,7 @@ Public Class ControlOrganizationalUnits
     End Sub
 
     Private Sub cmdNew_Click(sender As Object, e As EventArgs) Handles cmdNew.Click
+        If OrganizationalUnits Is Nothing Then Return
         NewOU(OrganizationalUnits)
     End Sub
     Private Sub cmdEdit_Click(sender As Object, e As EventArgs) Handles cmdEdit.Click

@@ -445,8 +445,12 @@ Public Class LocsAndOrgUnitsViewModel
     ''' shown and neither the sub-locations nor the parent are removed.
     ''' </summary>
     Private Sub DeleteLocWithSubLoc()
+        If SelLocation.Assets.Count > 0 Then
+            MessageBox.Show(UIStrings.msgCannotDelete, UIStrings.txtCnotDel, MessageBoxButton.OK, MessageBoxImage.Information)
+            Exit Sub
+        End If
         If SelLocation.SubLocations.Count <> 0 Then
-            ' Only the sub-locations are checked for assets, not the selected location itself.
+            ' The selected location was checked above. Here the sub-locations are checked for assets.
             If CanDelete(SelLocation.SubLocations) Then
                 For Each Sub_Loc As Location In SelLocation.SubLocations
                     App.Locations.Remove(Sub_Loc)

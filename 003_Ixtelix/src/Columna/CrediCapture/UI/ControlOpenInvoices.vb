@@ -193,7 +193,7 @@ Public Class ControlOpenInvoices
     End Sub
 
     Private Sub dgvData_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvData.CellDoubleClick
-        If SelectedOpenInvoices().Count > 0 Then
+        If origOpenInvoices IsNot Nothing AndAlso SelectedOpenInvoices().Count > 0 Then
             Using f As New FormOpenInvoiceDetails
                 f.OpenInvoice = OpenInvoices.ItemById(SelectedOpenInvoices().Item(0).Id)
                 f.ShowDialog(Me)

@@ -112,7 +112,9 @@ Public Class CrediCaptureTests
         _credi.Manager.OverTakeOptions.ApplyFibuInitialValue = True
         _credi.Manager.OverTakeOptions.ImportPersonalAccount = True
         Dim keys As String() = Nothing
-        Answer(Sub() keys = _credi.TakeInvestmentsFromOP(0, asset.Id), Pick("102", "cmdApply"), Click("cmdOK"))
+        ' The options are cancelled once, then confirmed: the run ends as not cancelled.
+        Answer(Sub() keys = _credi.TakeInvestmentsFromOP(0, asset.Id), Pick("102", "cmdApply"), Click("cmdCancel"), Pick("102", "cmdApply"), Click("cmdOK"))
+        Assert.Equal("end False", _events.Last())
         _app.Bookings.Requery()
         Dim bookings = keys.Select(Function(k) _app.Bookings.ItemByKey(k)).ToList()
         Assert.Equal(New BookingEventType() {BookingEventType.Anbu, BookingEventType.Fibu}, bookings.Select(Function(b) b.EventType).ToArray())

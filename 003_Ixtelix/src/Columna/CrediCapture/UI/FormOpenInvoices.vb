@@ -242,7 +242,8 @@ Public Class FormOpenInvoices
                     End If
                     ' The invoice text is stripped of line breaks before it is matched, so it can
                     ' be removed from an asset description that holds it on a single line.
-                    asset.Description = asset.Description.Replace(selectecRow.Text.Replace(vbCrLf, ""), "")
+                    Dim invoiceText As String = selectecRow.Text.Replace(vbCrLf, "")
+                    If invoiceText <> "" Then asset.Description = asset.Description.Replace(invoiceText, "")
                     asset = Nothing
                     ' These resets return the invoice to its state before takeover: shown, not
                     ' taken over, and with no asset or accounting type.
@@ -366,6 +367,7 @@ Public Class FormOpenInvoices
                         Return
                     Else
                         Me.CCManager.SaveOverTakeOptions() 'Speichern der SelectionChoice
+                        canceled = False
                         ' This is the only place NewCreatedBookings is filled. After any other
                         ' path it stays Nothing.
                         Me._newCreatedBookings = Me.CCManager.TakeInvestmentsFromOP(ControlOpenInvoices1.SelectedOpenInvoices)

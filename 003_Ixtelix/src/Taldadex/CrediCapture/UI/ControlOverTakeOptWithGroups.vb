@@ -53,6 +53,7 @@ Public Class ControlOverTakeOptWithGroups
             _app = Value
             If _app Is Nothing Then
                 GroupsBindingSource.DataSource = GetType(CboItems)
+                groupsCboItems = Nothing
                 _selGroupKey = ""
                 _selSubGroupKey = ""
             Else
@@ -128,7 +129,7 @@ Public Class ControlOverTakeOptWithGroups
 
     Friend Sub FillComboBoxes()
         If _app Is Nothing Then
-            If Not TypeOf OverTakeOptionsBindingSource.DataSource Is CboItems Then
+            If Not TypeOf GroupsBindingSource.DataSource Is CboItems Then
                 ' Placeholder lists used while no Application is set: one "<Keine>" group whose
                 ' sublist holds one "<Keine>" entry, so both combo boxes still have an item to
                 ' show.
@@ -158,8 +159,10 @@ Public Class ControlOverTakeOptWithGroups
         ' subgroup.
         _selGroupKey = If(Group Is Nothing, "", Group.Key)
         _selSubGroupKey = ""
-        OverTakeOptions.SubGroupKey = ""
-        OverTakeOptions.SubGroup = Nothing
+        If OverTakeOptions IsNot Nothing Then
+            OverTakeOptions.SubGroupKey = ""
+            OverTakeOptions.SubGroup = Nothing
+        End If
     End Sub
 
     Private Sub cboAssetSubGroup_SelectionChangeCommitted(sender As Object, e As EventArgs) Handles cboAssetSubGroup.SelectionChangeCommitted
@@ -275,7 +278,7 @@ Public Class ControlOverTakeOptWithGroups
                 End If
             ' WM_DESTROY: disposes with the window, guarded so Dispose runs only once.
             Case ActiveXControlHelpers.WM_DESTROY
-                If Not IsDisposed AndAlso Not Disposing Then Dispose()
+                If Not IsDisposed AndAlso Not Disposing AndAlso Not RecreatingHandle Then Dispose()
         End Select
 
         ' The base handler always runs after the cases above, so default message processing is

@@ -43,7 +43,7 @@ Partial Class ControlOverTakeOptions
         'TableLayoutPanel1
         '
         resources.ApplyResources(TableLayoutPanel1, "TableLayoutPanel1")
-        TableLayoutPanel1.Controls.Add(Me.chkApplySetBookingTextAsAssetName, 0, 9)
+        TableLayoutPanel1.Controls.Add(Me.chkApplySetBookingTextAsAssetName, 0, 10)
         TableLayoutPanel1.Controls.Add(Me.chkApplyFibuInitialValue, 0, 1)
         TableLayoutPanel1.Controls.Add(Me.chkApplyBebuInitialValue, 0, 2)
         TableLayoutPanel1.Controls.Add(Me.chkApplyMarketValue, 0, 5)

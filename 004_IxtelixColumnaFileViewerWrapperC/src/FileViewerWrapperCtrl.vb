@@ -19,12 +19,14 @@ Public Class FileViewerWrapperCtrl
     Public Delegate Sub DblClickEventHandler()
     Public Delegate Sub SavedEventHandler()
 
+    Shared Sub New()
+        ' This is registered once, before the first InitializeComponent, so the handler is already
+        ' in place when the viewer and ElementHost types first load.
+        AddHandler System.AppDomain.CurrentDomain.AssemblyResolve, AddressOf Resolver.ResolveEventHandler
+    End Sub
+
     Public Sub New()
         MyBase.New()
-
-        ' This is registered before InitializeComponent so the handler is already in place when
-        ' the viewer and ElementHost types first load.
-        AddHandler System.AppDomain.CurrentDomain.AssemblyResolve, AddressOf Resolver.ResolveEventHandler
 
         'This call is required by the Windows Form Designer.
         InitializeComponent()

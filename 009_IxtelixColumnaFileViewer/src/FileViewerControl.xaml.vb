@@ -138,7 +138,7 @@ Public Class FileViewerPanel
         ' Delete removes the entry only when focus is outside a TextBox. Deleting text in a cell
         ' must not delete the record.
         If e.Key = Key.Delete And focusedTextBox Is Nothing AndAlso Not curfile Is Nothing Then
-            Delete(curfile.Id)
+            DeleteFile()
         End If
     End Sub
 
@@ -301,7 +301,7 @@ Public Class FileViewerPanel
 
     Private Sub OpenFile()
         If Me.Application Is Nothing Then Throw New InvalidOperationException("Application is not initialized!")
-        If Me.Application.IsViewOnly = False Then
+        If Not Me.Application Is Nothing Then
             Try
                 ' if the curfile is valid file write it into a temp folder and open it.
                 If Not curfile Is Nothing Then
@@ -529,8 +529,9 @@ Public Class FileViewerPanel
 
                     'Write FileStore path to Registry
                     Dim regKey As RegistryKey
-                    regKey = Registry.CurrentUser.OpenSubKey("Software\IXTELIX\Anlage\Einstellungen", True)
+                    regKey = Registry.CurrentUser.CreateSubKey("Software\IXTELIX\Anlage\Einstellungen")
                     regKey.SetValue("fileStorePath", FinalPath, RegistryValueKind.String)
+                    regKey.Close()
 
                     ' Do upload
                     Upload(fld.FileName())
@@ -659,17 +660,20 @@ Public Class FileViewerPanel
     Private Sub Delete(ByVal fileId As Integer)
         If Me.Application Is Nothing Then Throw New InvalidOperationException("Application is not initialized!")
         Mouse.OverrideCursor = Cursors.Wait
-        ' The default button is No. On Yes, the removal is saved right away together with all
-        ' other pending storage changes. On No, the same entry is reselected.
-        If System.Windows.MessageBox.Show(FileViewerStrings.msgAttachmentDelete, FileViewerStrings.msgAttachmentDeleteTitle, MessageBoxButton.YesNo, MessageBoxImage.Question, MessageBoxResult.No) = MessageBoxResult.Yes Then
-            Me.Application.FileStorage.Remove(Me.Application.FileStorage.ItemById(fileId))
-            Me.Application.FileStorage.Save(False)
-            Refresh(True)
-            OnSaved()
-        Else
-            Refresh(False, 0, fileId)
-        End If
-        Mouse.OverrideCursor = Cursors.Arrow
+        Try
+            ' The default button is No. On Yes, the removal is saved right away together with all
+            ' other pending storage changes. On No, the same entry is reselected.
+            If System.Windows.MessageBox.Show(FileViewerStrings.msgAttachmentDelete, FileViewerStrings.msgAttachmentDeleteTitle, MessageBoxButton.YesNo, MessageBoxImage.Question, MessageBoxResult.No) = MessageBoxResult.Yes Then
+                Me.Application.FileStorage.Remove(Me.Application.FileStorage.ItemById(fileId))
+                Me.Application.FileStorage.Save(False)
+                Refresh(True)
+                OnSaved()
+            Else
+                Refresh(False, 0, fileId)
+            End If
+        Finally
+            Mouse.OverrideCursor = Cursors.Arrow
+        End Try
     End Sub
 
     Private Function GetOpenFolderDialog() As System.Windows.Forms.FolderBrowserDialog
@@ -691,7 +695,10 @@ Public Class FileViewerPanel
         regKey = Registry.CurrentUser.OpenSubKey("Software\IXTELIX\Anlage\Einstellungen")
         ' Documents is used when the value is missing, blank, or names a folder that no longer
         ' exists.
-        sSpeicherPfad = regKey.GetValue("fileStorePath", System.Environment.GetFolderPath(System.Environment.SpecialFolder.Personal))
+        If Not regKey Is Nothing Then
+            sSpeicherPfad = regKey.GetValue("fileStorePath", System.Environment.GetFolderPath(System.Environment.SpecialFolder.Personal))
+            regKey.Close()
+        End If
 
         If String.IsNullOrWhiteSpace(sSpeicherPfad) OrElse Not Directory.Exists(sSpeicherPfad) Then
             sSpeicherPfad = System.Environment.GetFolderPath(System.Environment.SpecialFolder.Personal)
@@ -765,13 +772,13 @@ Public Class FileViewerPanel
                 ' then saves the storage, raises Saved and disables Save.
                 txt = FindChild(Of TextBox)(row, "txtDescription")
                 If Not txt Is Nothing Then
-                    If Not txt.BorderBrush Is Brushes.Red Then
-                        .Description = txt.Text
-                    End If
+                    .Description = txt.Text
                 End If
                 txt = FindChild(Of TextBox)(row, "txtCustomDate")
                 If Not txt Is Nothing Then
-                    .CustomDate = txt.Text
+                    If Not txt.BorderBrush Is Brushes.Red Then
+                        .CustomDate = txt.Text
+                    End If
                 End If
                 txt = FindChild(Of TextBox)(row, "txtTitle")
                 If Not txt Is Nothing Then

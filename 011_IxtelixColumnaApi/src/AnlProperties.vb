@@ -152,6 +152,7 @@ Public Class AnlProperties
             ' The stored text is converted to T. Any failure in lookup or conversion returns
             ' defaultValue, so a stored "abc" read as Integer looks the same as a missing
             ' entry.
+            If GetType(T).IsEnum Then Return CType([Enum].Parse(GetType(T), CStr(prop)), T)
             Return CType(prop, T)
         Catch ex As Exception
             Return defaultValue

@@ -213,12 +213,12 @@ Public Class BusinessYear
   End Function
 
   Public Overloads Shared Operator =(ByVal objA As BusinessYear, ByVal objB As BusinessYear) As Boolean
-    If objA Is Nothing Then Return False
+    If objA Is Nothing Then Return objB Is Nothing
     Return objA.Equals(objB)
   End Operator
 
   Public Overloads Shared Operator <>(ByVal objA As BusinessYear, ByVal objB As BusinessYear) As Boolean
-    If objA Is Nothing Then Return False
+    If objA Is Nothing Then Return objB IsNot Nothing
     Return Not objA.Equals(objB)
   End Operator
 

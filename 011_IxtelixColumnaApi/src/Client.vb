@@ -138,6 +138,9 @@ Public Class Client
 		ResetNodes(Me)
 
 		_nodes.Clear()
+		_groupTreeItemsSource = Nothing
+		_locationTreeItemsSource = Nothing
+		_orgUnitTreeItemsSource = Nothing
 		nodeLoaded = False
 		OnPropertyChanged("Nodes")
 	End Sub
@@ -232,10 +235,9 @@ Public Class Client
 	''' </summary>
 	''' <returns>HashCode</returns>
 	Public Overrides Function GetHashCode() As Integer
-		' The hash is taken from the upper-cased Name, which reads as an empty string when
-		' missing, so it does not throw on an empty row. Renaming a client changes its hash,
-		' so rename it only while it is not held in a hash-based collection.
-		Return Name.ToUpperInvariant().GetHashCode()
+		' The hash is taken from the Id, which reads 0 when missing, so it does not throw on an
+		' empty row and matches Equals, which also compares by Id alone.
+		Return Id.GetHashCode()
 	End Function
 
 	''' <summary>
@@ -255,14 +257,14 @@ Public Class Client
 	End Function
 
 	Public Shared Operator =(objA As Client, objB As Client) As Boolean
-		Return If(objA Is Nothing, False, objA.Equals(objB))
+		Return If(objA Is Nothing, objB Is Nothing, objA.Equals(objB))
 	End Operator
 
 	''' <summary>
 	''' Operation != nachbilden
 	''' </summary>
 	Public Shared Operator <>(objA As Client, objB As Client) As Boolean
-		Return If(objA Is Nothing, False, Not objA.Equals(objB))
+		Return If(objA Is Nothing, objB IsNot Nothing, Not objA.Equals(objB))
 	End Operator
 
 

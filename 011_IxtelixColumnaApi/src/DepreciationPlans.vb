@@ -31,10 +31,9 @@ Public Class DepreciationPlans
     ''' <param name="id">Wert der Id.</param>
     ''' <param name="type">Wert der Buchungsart.</param>
     Public Function ItemByAssetIdAndType(ByVal id As String, ByVal type As String) As DepreciationPlan
-        ' Returns the first match in enumeration order, or Nothing. Object.Equals does no
-        ' conversion, so each argument matches only when the property holds the same type and
-        ' value.
-        Return Me.Where(Function(itm) Object.Equals(itm.AssetId, id) AndAlso Object.Equals(itm.Type, type)).FirstOrDefault
+        ' Returns the first match in enumeration order, or Nothing. Both are compared as text:
+        ' the asset id in digits and the booking type as its stored letter (C, F, B or M).
+        Return Me.Where(Function(itm) String.Equals(CStr(itm.AssetId), id) AndAlso String.Equals(Booking.ConvertEventType(itm.Type), type)).FirstOrDefault
     End Function
 
 

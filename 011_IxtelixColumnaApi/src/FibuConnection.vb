@@ -163,6 +163,9 @@ Public Class FibuConnection
                 Return -1
             End If
         Else
+            If b Is Nothing Then
+                Return 1
+            End If
             ' String.Compare without options uses the current culture and is case-sensitive,
             ' so ordering can treat case differently from the case-blind hash.
             Return String.Compare(a.ConnectionInfo, b.ConnectionInfo)
@@ -170,23 +173,22 @@ Public Class FibuConnection
     End Function
 
     ''' <summary>
-    ''' A Nothing left side gives False even when the right side is Nothing, so test for null
-    ''' with Is Nothing.
+    ''' With a Nothing left side, = returns True only when the right side is Nothing too.
     ''' </summary>
     Public Shared Operator =(ByVal objA As FibuConnection, ByVal objB As FibuConnection) As Boolean
         If objA Is Nothing Then
-            Return False
+            Return objB Is Nothing
         Else
             Return objA.Equals(objB)
         End If
     End Operator
 
     ''' <summary>
-    ''' With a Nothing left side, both = and &lt;&gt; return False at the same time.
+    ''' With a Nothing left side, &lt;&gt; returns True only when the right side is a record.
     ''' </summary>
     Public Shared Operator <>(ByVal objA As FibuConnection, ByVal objB As FibuConnection) As Boolean
         If objA Is Nothing Then
-            Return False
+            Return objB IsNot Nothing
         Else
             Return objA.Equals(objB) = False
         End If

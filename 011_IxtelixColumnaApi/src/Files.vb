@@ -74,7 +74,7 @@ Public Class FileAttachment : Inherits DataRowObject(Of Application) : Implement
             If Me.FileType = "Image" Then
                 ' Also reached when the row has no stored content. The icon is not tried as a
                 ' fallback.
-                If imageData Is Nothing Then Return Nothing
+                If imageData Is Nothing OrElse imageData.Length < 1 Then Return Nothing
                 Using ms = New MemoryStream(imageData, 0, imageData.Length)
                     ms.Write(imageData, 0, imageData.Length)
                     ms.Seek(0, SeekOrigin.Begin)
@@ -90,17 +90,19 @@ Public Class FileAttachment : Inherits DataRowObject(Of Application) : Implement
                 End Using
             Else
                 Using ms = New MemoryStream()
-                    If Me.FileTypeBitmap Is Nothing Then Return Nothing
-                    ' The System.Drawing icon is re-encoded as PNG so the WPF decoder can read
-                    ' it. PNG keeps the transparency set in GetFileTypeBitmap.
-                    Me.FileTypeBitmap.Save(ms, System.Drawing.Imaging.ImageFormat.Png)
-                    ms.Position = 0
-                    Dim bmp = New System.Windows.Media.Imaging.BitmapImage()
-                    bmp.BeginInit()
-                    bmp.StreamSource = ms
-                    bmp.CacheOption = System.Windows.Media.Imaging.BitmapCacheOption.OnLoad
-                    bmp.EndInit()
-                    Return bmp
+                    Using ftBmp = Me.FileTypeBitmap
+                        If ftBmp Is Nothing Then Return Nothing
+                        ' The System.Drawing icon is re-encoded as PNG so the WPF decoder can read
+                        ' it. PNG keeps the transparency set in GetFileTypeBitmap.
+                        ftBmp.Save(ms, System.Drawing.Imaging.ImageFormat.Png)
+                        ms.Position = 0
+                        Dim bmp = New System.Windows.Media.Imaging.BitmapImage()
+                        bmp.BeginInit()
+                        bmp.StreamSource = ms
+                        bmp.CacheOption = System.Windows.Media.Imaging.BitmapCacheOption.OnLoad
+                        bmp.EndInit()
+                        Return bmp
+                    End Using
                 End Using
             End If
         End Get
@@ -199,14 +201,15 @@ Public Class FileAttachment : Inherits DataRowObject(Of Application) : Implement
         ' from it.
         Dim appPath = Ixtelix.Utilities.APICalls.FindExecutable(filePath)
         If Not String.IsNullOrWhiteSpace(appPath) Then
-            Dim iIcon = System.Drawing.Icon.ExtractAssociatedIcon(appPath)
-            If iIcon IsNot Nothing Then
-                Dim bmp = iIcon.ToBitmap()
-                ' Every pure black pixel becomes transparent, including black drawn inside the
-                ' icon itself.
-                bmp.MakeTransparent(System.Drawing.Color.Black)
-                Return bmp
-            End If
+            Using iIcon = System.Drawing.Icon.ExtractAssociatedIcon(appPath)
+                If iIcon IsNot Nothing Then
+                    Dim bmp = iIcon.ToBitmap()
+                    ' Every pure black pixel becomes transparent, including black drawn inside the
+                    ' icon itself.
+                    bmp.MakeTransparent(System.Drawing.Color.Black)
+                    Return bmp
+                End If
+            End Using
         End If
         Return Nothing
     End Function
@@ -440,6 +443,8 @@ Public Class FileAttachment : Inherits DataRowObject(Of Application) : Implement
     End Function
 
     Public Function ImageDataWrite(binData() As Byte) As Boolean
+        ' The copy that HasBinData and ImagePreview keep is dropped, so they read the new data.
+        imageData = Nothing
         Return WriteBinaryData("fst_imagedata", binData)
     End Function
 

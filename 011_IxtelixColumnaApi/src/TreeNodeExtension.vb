@@ -64,6 +64,7 @@ Public Module TreeNodeExtension
         If item Is Nothing Then Return
         If afterNode Is Nothing Then Throw New ArgumentNullException(NameOf(afterNode))
         RemoveNodes(item)
+        InsertNodes(item, afterNode)
     End Sub
 
     Private Sub RemoveNodes(item As SortTreeNode)
@@ -421,33 +422,36 @@ Public Module TreeNodeExtension
         ' A call made while a renumber is running returns without doing anything.
         If _sortingInProgress Then Return
         _sortingInProgress = True
-        If realodOneNodeList Then
-            LoadOneNodeList(client)
-        End If
-
-        If newPbAssetSortNr <> -1 Then
-            Dim OneNodeOfSortNrMinusOne = OneNodeList.Where(Function(itm) itm.TvType = AssetType.Asset AndAlso itm.SortNr = newPbAssetSortNr - 1).FirstOrDefault
-            ' The asset that still has SortNr 0 is the one being placed. It is given the requested
-            ' number and then moved in the list to just after the asset numbered one lower.
-            Dim AssetToMove = OneNodeList.Where(Function(itm) itm.TvType = AssetType.Asset AndAlso itm.SortNr = 0).FirstOrDefault
-            If AssetToMove IsNot Nothing Then AssetToMove.SortNr = newPbAssetSortNr
-            If OneNodeOfSortNrMinusOne IsNot Nothing Then
-                ' Removal comes before insertion so that IndexOf in InsertAfterNode is computed on
-                ' the list without the moved item.
-                OneNodeList.Remove(AssetToMove)
-                InsertAfterNode(AssetToMove, OneNodeOfSortNrMinusOne)
+        Try
+            If realodOneNodeList Then
+                LoadOneNodeList(client)
             End If
-        End If
 
-        ' Sort numbers are reassigned as 1..n in list order, so list position, not the stored
-        ' value, decides the final numbering. For example, with assets 1, 2 and 3 and a new asset
-        ' at 0 with newPbAssetSortNr 3, the new asset ends up as 3 and the old 3 becomes 4.
-        Dim nmbr As Integer = 0
-        For Each item In OneNodeList
-            nmbr += 1
-            item.UpdateSortNr(nmbr)
-        Next
-        _sortingInProgress = False
+            If newPbAssetSortNr <> -1 Then
+                Dim OneNodeOfSortNrMinusOne = OneNodeList.Where(Function(itm) itm.TvType = AssetType.Asset AndAlso itm.SortNr = newPbAssetSortNr - 1).FirstOrDefault
+                ' The asset that still has SortNr 0 is the one being placed. It is given the requested
+                ' number and then moved in the list to just after the asset numbered one lower.
+                Dim AssetToMove = OneNodeList.Where(Function(itm) itm.TvType = AssetType.Asset AndAlso itm.SortNr = 0).FirstOrDefault
+                If AssetToMove IsNot Nothing Then AssetToMove.SortNr = newPbAssetSortNr
+                If OneNodeOfSortNrMinusOne IsNot Nothing Then
+                    ' Removal comes before insertion so that IndexOf in InsertAfterNode is computed on
+                    ' the list without the moved item.
+                    OneNodeList.Remove(AssetToMove)
+                    InsertAfterNode(AssetToMove, OneNodeOfSortNrMinusOne)
+                End If
+            End If
+
+            ' Sort numbers are reassigned as 1..n in list order, so list position, not the stored
+            ' value, decides the final numbering. For example, with assets 1, 2 and 3 and a new asset
+            ' at 0 with newPbAssetSortNr 3, the new asset ends up as 3 and the old 3 becomes 4.
+            Dim nmbr As Integer = 0
+            For Each item In OneNodeList
+                nmbr += 1
+                item.UpdateSortNr(nmbr)
+            Next
+        Finally
+            _sortingInProgress = False
+        End Try
     End Sub
 
     <Runtime.CompilerServices.Extension>

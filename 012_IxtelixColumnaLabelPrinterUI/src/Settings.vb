@@ -321,7 +321,7 @@ Public Class Settings
         ElseIf IsNumeric(Me.cboFontSize.Text) = False Then
             GetLabelsMessages.GetMsg(5, "1", "")
             Me.cboFontSize.Text = _currentFontSize
-        ElseIf CInt(Me.cboFontSize.Text) < 1 Or CInt(Me.cboFontSize.Text) > 1638 Then
+        ElseIf Math.Round(CDbl(Me.cboFontSize.Text)) < 1 Or Math.Round(CDbl(Me.cboFontSize.Text)) > 1638 Then
             GetLabelsMessages.GetMsg(6, "1", "")
             Me.cboFontSize.Text = _currentFontSize
         Else

@@ -190,6 +190,10 @@ Partial Public Class ControlCustomFields
     Protected Overridable Sub OnPositionChanged()
         RaiseEvent PositionChanged(Me, EventArgs.Empty)
     End Sub
+
+    Private Sub CustomFieldsBindingSource_PositionChanged(sender As Object, e As EventArgs) Handles CustomFieldsBindingSource.PositionChanged
+        OnPositionChanged()
+    End Sub
     ''' <exclude/>
     Public Event PositionChanged As EventHandler
 

@@ -218,7 +218,7 @@ Public Class BookingWrapperCtrl
             End If
 
         ElseIf m.Msg = ActiveXControlHelpers.WM_DESTROY Then
-            If Not Me.IsDisposed AndAlso Not Me.Disposing Then
+            If Not Me.IsDisposed AndAlso Not Me.Disposing AndAlso Not Me.RecreatingHandle Then
                 MyBase.Dispose()
             End If
         End If

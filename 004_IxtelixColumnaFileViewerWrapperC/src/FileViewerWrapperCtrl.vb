@@ -256,7 +256,7 @@ Public Class FileViewerWrapperCtrl
         ElseIf m.Msg = ActiveXControlHelpers.WM_DESTROY Then
             ' The guard stops this from disposing a second time when WM_DESTROY arrives during or
             ' after disposal.
-            If Not Me.IsDisposed AndAlso Not Me.Disposing Then
+            If Not Me.IsDisposed AndAlso Not Me.Disposing AndAlso Not Me.RecreatingHandle Then
                 MyBase.Dispose()
             End If
         End If

@@ -300,7 +300,7 @@ Public Class LocationsWrapperCtrl
         ElseIf m.Msg = WM_DESTROY Then
             ' The host has destroyed the window, so the control disposes itself; the guard stops a
             ' second or re-entrant Dispose.
-            If Not IsDisposed AndAlso Not Disposing Then
+            If Not IsDisposed AndAlso Not Disposing AndAlso Not RecreatingHandle Then
                 Dispose()
             End If
         End If

@@ -202,7 +202,7 @@ Public Class Settings
         ElseIf m.Msg = ActiveXControlHelpers.WM_DESTROY Then
             ' Dispose destroys the window handle, which can bring WM_DESTROY back; the guard keeps
             ' Dispose from running twice.
-            If Not IsDisposed AndAlso Not Disposing Then
+            If Not IsDisposed AndAlso Not Disposing AndAlso Not RecreatingHandle Then
                 Me.Dispose()
             End If
         End If

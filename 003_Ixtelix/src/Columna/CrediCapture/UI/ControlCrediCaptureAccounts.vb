@@ -260,7 +260,7 @@ Public Class ControlCrediCaptureAccounts
         If m.Msg = ActiveXControlHelpers.WM_DESTROY Then
             ' The guard keeps Dispose from being entered twice when WM_DESTROY arrives during or
             ' after disposal.
-            If Not (Me.IsDisposed) AndAlso Not (Me.Disposing) Then
+            If Not (Me.IsDisposed) AndAlso Not (Me.Disposing) AndAlso Not Me.RecreatingHandle Then
                 Me.Dispose()
             End If
         End If

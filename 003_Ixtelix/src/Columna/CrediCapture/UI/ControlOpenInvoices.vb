@@ -357,7 +357,7 @@ Public Class ControlOpenInvoices
             ' This message is sent to the usercontrol when the 
             ' host form is destroyed.
 
-            If Not Me.IsDisposed AndAlso Not Me.Disposing Then
+            If Not Me.IsDisposed AndAlso Not Me.Disposing AndAlso Not Me.RecreatingHandle Then
                 MyBase.Dispose()
             End If
         End If

@@ -180,7 +180,7 @@ Partial Public Class ControlOpenInvoiceDetails
             End If
         ElseIf m.Msg = WM_DESTROY Then
             ' Make sure the control is disposed when the host destroys its window
-            If Not IsDisposed AndAlso Not Disposing Then
+            If Not IsDisposed AndAlso Not Disposing AndAlso Not RecreatingHandle Then
                 ' The guard avoids re-entering Dispose when the window is being destroyed by
                 ' Dispose itself.
                 MyBase.Dispose()

@@ -167,7 +167,7 @@ Namespace Taldadex.CrediCapture.UI
                 Case ActiveXControlHelpers.WM_DESTROY
                     ' The guard keeps Dispose from running again while the control is already
                     ' being disposed.
-                    If Not Me.IsDisposed AndAlso Not Me.Disposing Then
+                    If Not Me.IsDisposed AndAlso Not Me.Disposing AndAlso Not Me.RecreatingHandle Then
                         Me.Dispose()
                     End If
             End Select

@@ -240,18 +240,17 @@ Public Class Booking
     End Function
 
     Public Shared Operator =(objA As Booking, objB As Booking) As Boolean
-        ' If either side is Nothing, this operator returns False, and so does <> below; with a
-        ' Nothing operand neither comparison holds. Two records are equal when their Id values
-        ' match, even if they are different instances.
-        If objA Is Nothing Or objB Is Nothing Then Return False
+        ' Nothing equals only Nothing. Two records are equal when their Id values match, even
+        ' if they are different instances.
+        If objA Is Nothing Or objB Is Nothing Then Return objA Is objB
         If objA.Id = objB.Id Then Return True
         Return False
     End Operator
 
     Public Shared Operator <>(objA As Booking, objB As Booking) As Boolean
-        ' The Nothing rule matches =, so for a record and Nothing both = and <> return False.
-        ' For two records the result is the opposite of =, based on Id.
-        If objA Is Nothing Or objB Is Nothing Then Return False
+        ' The Nothing rule matches =, so a record and Nothing are unequal. For two records the
+        ' result is the opposite of =, based on Id.
+        If objA Is Nothing Or objB Is Nothing Then Return objA IsNot objB
         If objA.Id <> objB.Id Then Return True
         Return False
     End Operator

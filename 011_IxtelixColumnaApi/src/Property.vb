@@ -267,16 +267,16 @@ Public Class [Property]
     End Function
 
     Public Shared Operator =(objA As [Property], objB As [Property]) As Boolean
-        ' A Nothing left operand gives False, even when the right one is also Nothing.
+        ' A Nothing left operand equals only Nothing.
         If objA Is Nothing Then
-            Return False
+            Return objB Is Nothing
         End If
         Return objA.Equals(objB)
     End Operator
 
     Public Shared Operator <>(objA As [Property], objB As [Property]) As Boolean
         If objA Is Nothing Then
-            Return False
+            Return objB IsNot Nothing
         End If
         Return Not objA.Equals(objB)
     End Operator

@@ -152,9 +152,8 @@ Public Class DepreciationPlans
     ''' <param name="type">Buchungsartkey der Planungsbuchungsdatensatzes.</param>
     ''' <param name="assetId">AssetId der Planungsbuchungsdatensatzes.</param>
     ''' <param name="id">Id der Planungsbuchungsdatensatzes.</param>
-    ''' <remarks>Diese Methode wurde neu angelegt (Bugfix): 
-    ''' Komponenten implementierten die Suche nach einem DepreciationPlan
-    ''' über Type, AssetId und Id alle selbst.</remarks>
+    ''' <remarks>Die Komponenten suchen einen DepreciationPlan über Type, AssetId und Id hiermit,
+    ''' nicht jede selbst.</remarks>
     Public Function ItemByUk(ByVal type As BookingEventType, ByVal assetId As Integer, ByVal  id As Integer) As [DepreciationPlan] Implements IDepreciationPlans.ItemByUk
         ' A row matches only when type, asset id and id all agree. Object.Equals compares
         ' boxed values, so the properties must hold a BookingEventType and two Integers to

@@ -200,9 +200,7 @@ Public Class AssetTreeViewModel
                 ' When noCallPB is clear, the asset window is left to the host through
                 ' AssetClick, and any open node window is closed first.
                 If noCallPB Then
-                    OpenAssetDetails((From itm As Asset In App.Assets
-                                      Where Object.Equals(itm.Key, SelNode.Key)
-                                      ).FirstOrDefault)
+                    OpenAssetDetails(App.Assets.FindByKey(SelNode.Key))
                 Else
                     If NodeDetWin IsNot Nothing Then NodeDetWin.Close()
                     OnAssetClick()

@@ -66,6 +66,7 @@ Partial Public Class CreateEditContactTypeWindow
         ' If the check fails, the dialog stays open and focus returns to the text box.
         If Not UIHelper.CheckData(Me.ContactType, Me.Title, True, True) Then
             txtDescription.Focus()
+            buttonClicked = False
             Return
         End If
 

@@ -83,6 +83,8 @@ namespace Columna.Tests.CSharp
             // The connection info has no "|": all of it, trimmed, is the server.
             IManager manager = new TopalManager(_app);
             manager.LoadOpenInvoices(0);
+            // Loaded again by the same manager: a new status window and login, the same entry.
+            manager.LoadOpenInvoices(0);
 
             _app.OpenInvoices.Requery();
             var invoice = _app.OpenInvoices.Single();

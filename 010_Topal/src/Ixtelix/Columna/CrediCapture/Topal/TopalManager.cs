@@ -196,6 +196,7 @@ namespace Ixtelix.Columna.CrediCapture.Topal
                 status.Close();
             if (status != null)
                 status.Dispose();
+            status = null;
             System.Windows.Forms.Application.UseWaitCursor = false;
         }
 
@@ -239,8 +240,7 @@ namespace Ixtelix.Columna.CrediCapture.Topal
         }
 
         /// <summary>
-        /// The manager is disposed but the field keeps its reference, so later null checks still
-        /// see the old instance.
+        /// The manager is disposed and the field cleared, so the next login creates a new one.
         /// </summary>
         private void Logout()
         {
@@ -248,6 +248,7 @@ namespace Ixtelix.Columna.CrediCapture.Topal
             {
                 topalManager.Logout();
                 topalManager.Dispose();
+                topalManager = null;
             }
         }
 

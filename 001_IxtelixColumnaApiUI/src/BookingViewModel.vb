@@ -306,7 +306,8 @@ Public Class BookingViewModel
         If amount = Nothing Then Return
 
         ' The date and the amount must be on newItm before CheckDate and CheckResidualValues
-        ' run, because both read from it. If a check fails, the method returns before Save.
+        ' run, because both read from it. If a check fails, the new booking is taken back out of
+        ' the collection before the method returns, so it is never saved.
         Dim newItm = App.Bookings.AddNew
         newItm.AssetKey = Asset.Key
         newItm.BookingType = BookingType.Wertveränderung
@@ -317,16 +318,16 @@ Public Class BookingViewModel
         Select Case accType
             Case AccountingType.Anbu
                 newItm.Anbu = amount
-                If CheckDate(newItm, accType) = False Then Return
-                If CheckResidualValues(newItm, accType, amount) = False Then Return
+                If CheckDate(newItm, accType) = False Then newItm.Cancel() : Return
+                If CheckResidualValues(newItm, accType, amount) = False Then newItm.Cancel() : Return
             Case AccountingType.Fibu
                 newItm.Fibu = amount
-                If CheckDate(newItm, accType) = False Then Return
-                If CheckResidualValues(newItm, accType, amount) = False Then Return
+                If CheckDate(newItm, accType) = False Then newItm.Cancel() : Return
+                If CheckResidualValues(newItm, accType, amount) = False Then newItm.Cancel() : Return
             Case AccountingType.Kore
                 newItm.Kore = amount
-                If CheckDate(newItm, accType) = False Then Return
-                If CheckResidualValues(newItm, accType, amount) = False Then Return
+                If CheckDate(newItm, accType) = False Then newItm.Cancel() : Return
+                If CheckResidualValues(newItm, accType, amount) = False Then newItm.Cancel() : Return
         End Select
 
         ' After a successful save the list is rebuilt and the new booking is selected.

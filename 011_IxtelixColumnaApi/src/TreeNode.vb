@@ -559,13 +559,13 @@ Public Class TreeNode
                     If Not asset Is Nothing Then
                         Me.DisplayName = asset.Name
                         Me.PicIndex = asset.IconIndex
-                        ' When this changes the value, OnPropertyChanged calls SaveNode. The
-                        ' record is then saved again with the fields restored so far.
-                        Me.IsExpanded = asset.Expanded
                         Me.GrpOrder1 = asset.Order1
                         Me.LocOrder2 = asset.Order2
                         Me.OrgOrder3 = asset.Order3
                         Me.InventoryNumber = asset.InventoryNumber
+                        ' Last: when this changes the value, OnPropertyChanged calls SaveNode, which
+                        ' then saves the record with all fields restored.
+                        Me.IsExpanded = asset.Expanded
                     End If
                 End If
                 Exit Sub
@@ -579,10 +579,10 @@ Public Class TreeNode
                     If Not group Is Nothing Then
                         Me.DisplayName = group.Name
                         Me.PicIndex = group.IconIndex
-                        Me.IsExpanded = group.Expanded
                         Me.GrpOrder1 = group.Order1
                         Me.LocOrder2 = group.Order2
                         Me.OrgOrder3 = group.Order3
+                        Me.IsExpanded = group.Expanded
                     End If
                 End If
 
@@ -595,10 +595,10 @@ Public Class TreeNode
                     If Not place Is Nothing Then
                         Me.DisplayName = place.Name
                         Me.PicIndex = place.IconIndex
-                        Me.IsExpanded = place.Expanded
                         Me.GrpOrder1 = place.Order1
                         Me.LocOrder2 = place.Order2
                         Me.OrgOrder3 = place.Order3
+                        Me.IsExpanded = place.Expanded
                     End If
                 End If
             Case AssetType.OrgUnit
@@ -610,10 +610,10 @@ Public Class TreeNode
                     If Not orgUnit Is Nothing Then
                         Me.DisplayName = orgUnit.Name
                         Me.PicIndex = orgUnit.IconIndex
-                        Me.IsExpanded = orgUnit.Expanded
                         Me.GrpOrder1 = orgUnit.Order1
                         Me.LocOrder2 = orgUnit.Order2
                         Me.OrgOrder3 = orgUnit.Order3
+                        Me.IsExpanded = orgUnit.Expanded
                     End If
                 End If
 

@@ -61,6 +61,16 @@ Public Class TreeTests
         ' The expanded state is stored with the group.
         app.Groups.Requery()
         Assert.True(app.Groups.FindByName("Maschinen").Expanded)
+        ' Cancelling an edited asset node takes back its edits, also where the stored record was
+        ' expanded meanwhile (by the asset's node in another tree).
+        Dim drehbank = dreh.Nodes.Single()
+        app.Assets.FindByKey(drehbank.Key).Expanded = True
+        drehbank.GrpOrder1 = 99
+        drehbank.InventoryNumber = "INV-999"
+        drehbank.CancelNode()
+        Assert.Equal("INV-003", drehbank.InventoryNumber)
+        app.Assets.Requery()
+        Assert.Equal("INV-003", app.Assets.FindByKey(drehbank.Key).InventoryNumber)
         app.Dispose()
     End Sub
 

@@ -1503,9 +1503,10 @@ Public Class Application
                 If fileClient < 1 Then Throw New InvalidOperationException("Keine Mandanten-Nr in Dateiname gefunden.")
                 If id < 1 Then Throw New InvalidOperationException("Keine ID in Dateiname gefunden.")
 
+                Me.BranchNumber = branch
                 Me.ClientNumber = fileClient
-                ' The attachment is looked up under the client taken from the file name. Files
-                ' whose id is not found there are skipped silently.
+                ' The attachment is looked up under the branch and client taken from the file name.
+                ' Files whose id is not found there are skipped silently.
                 Dim fs = Me.FileStorage.ItemById(id)
                 If fs IsNot Nothing Then
                     fs.ImportFile(fi.FullName)

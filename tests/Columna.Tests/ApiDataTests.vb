@@ -179,6 +179,10 @@ Public Class ApiDataTests
         IO.File.WriteAllText(exported, "second")
         Assert.True(app.ImportAllFileStoreData(IO.Path.Combine(dir, "out")))
         Assert.Equal("second", Text.Encoding.UTF8.GetString(file.ImageDataRead()))
+        ' A file of branch 2 is looked up there, so it doesn't reach branch 1's attachment of that id.
+        IO.File.WriteAllText(IO.Path.Combine(dir, "out", $"2_1_{file.Id}.txt"), "branch 2")
+        Assert.True(app.ImportAllFileStoreData(IO.Path.Combine(dir, "out")))
+        Assert.Equal("second", Text.Encoding.UTF8.GetString(file.ImageDataRead()))
         ' A file exported under an old key goes into the given attachment of a client and year.
         IO.File.WriteAllText(exported, "third")
         Assert.True(app.ImportFileStoreData($"1_1_{file.Id}", IO.Path.Combine(dir, "out"), 1, 1, file.Id))

@@ -618,16 +618,16 @@ namespace Ixtelix.Columna.Dal
 
             try
             {
-                // Each statement gets its own transaction, so deletes that already succeeded stay
-                // committed when a later one fails; only the failing one is rolled back.
+                // All statements share one transaction, so when a later one fails the deletes
+                // that already ran are rolled back with it.
+                this.BeginTransaction();
+
                 foreach (var sql in delStatements)
                 {
-                    this.BeginTransaction();
-
                     this.ExecuteNonQuery(sql);
-
-                    this.CommitTransaction();
                 }
+
+                this.CommitTransaction();
 
                 // True means every statement ran, including when no table matched and nothing was
                 // deleted.

@@ -67,6 +67,9 @@ namespace Columna.Tests.CSharp
     <Column Name=""eh_num"" DataType=""Int32"" PrimaryKey=""true"" AutoIncrement=""true"" />
     <Column Name=""eh_EmployeeNr"" DataType=""Int32"" />
   </Table>
+  <Table Name=""emp_notes"" Active=""true"">
+    <Column Name=""en_EmployeeNr"" DataType=""Int32"" />
+  </Table>
 </Dbdf>";
 
         [Fact]
@@ -77,6 +80,19 @@ namespace Columna.Tests.CSharp
 
             Assert.False(_ds.DeleteRefData("", 5));
             Assert.False(_ds.DeleteRefData("EmployeeNr", null));
+            Assert.Equal(1L, Convert.ToInt64(_ds.ExecuteScalar("SELECT COUNT(*) FROM [emp_hours]")));
+        }
+
+        [Fact]
+        public void DeleteRefData_WhenALaterDeleteFails_KeepsTheEarlierRows()
+        {
+            // The schema lists emp_notes, but the database has lost it: its delete fails after
+            // the one on emp_hours has run, and that one is rolled back with it.
+            _ds.LoadDbdfFromResx(Dbdf);
+            _ds.ExecuteNonQuery("INSERT INTO [emp_hours] ([eh_EmployeeNr]) VALUES (5)");
+            _ds.ExecuteNonQuery("DROP TABLE [emp_notes]");
+
+            Assert.ThrowsAny<Exception>(() => _ds.DeleteRefData("EmployeeNr", 5));
             Assert.Equal(1L, Convert.ToInt64(_ds.ExecuteScalar("SELECT COUNT(*) FROM [emp_hours]")));
         }
     }
